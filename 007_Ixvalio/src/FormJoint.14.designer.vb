@@ -1,0 +1,64 @@
+Partial Class FormJoint
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbl_WSbordo As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_a2Xt As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_a1Xt As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_na2t As System.Windows.Forms.TextBox
+    Friend WithEvents txt_WS_na1t As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_a3a4UNIt As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_a3a4t As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_a2UNIt As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_a2t As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_a2t As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_a1UNIt As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_a1t As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_a1t As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_a3m As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WSlembi As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_TUNI As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_T As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_T As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_MUNI As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_M As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_M As System.Windows.Forms.Label
+    Friend WithEvents cmb_WS_acciaioLame As System.Windows.Forms.ComboBox
+    Friend WithEvents cmb_WS_noLame As System.Windows.Forms.ComboBox
+    Friend WithEvents lbl_WS_noxspX As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_spLame As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_noxspUNI As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_noxsp As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_a2Xm As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_a1Xm As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_na2m As System.Windows.Forms.TextBox
+    Friend WithEvents txt_WS_na1m As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_a3a4UNIm As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_a4m As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_a3 As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_a2UNIm As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_a2m As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_a2m As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_a1UNIm As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_a1m As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_a1m As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_tipo As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_alfaNUNI As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_alfaN As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_alfaN As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_bxhX As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_altezza As System.Windows.Forms.TextBox
+    Friend WithEvents txt_WS_base As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_bxhUNI As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_bxh As System.Windows.Forms.Label
+    Friend WithEvents lbl_WS_NUNI As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_N As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_N As System.Windows.Forms.Label
+    Friend WithEvents cmb_WS_legno As System.Windows.Forms.ComboBox
+    Friend WithEvents lbl_WS_tipoX As System.Windows.Forms.Label
+    Friend WithEvents txt_WS_Lperni As System.Windows.Forms.TextBox
+    Friend WithEvents txt_WS_dPerno As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_WS_tipoUNI As System.Windows.Forms.Label
+    Friend WithEvents cmb_WS_acciaioConnettori As System.Windows.Forms.ComboBox
+    Friend WithEvents pnl_class6 As System.Windows.Forms.Panel
+
+End Class
