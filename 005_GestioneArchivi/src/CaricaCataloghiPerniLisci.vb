@@ -1,4 +1,4 @@
-Imports cataloghiPerniLisci
+Imports Gestione_Archivi.cataloghiPerniLisci
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.Runtime.Serialization
 Imports System.IO

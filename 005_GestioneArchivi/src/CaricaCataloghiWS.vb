@@ -1,5 +1,5 @@
 Imports DTG.Excel
-Imports CataloghiWS
+Imports Gestione_Archivi.CataloghiWS
 Imports Jointlib
 Imports System.IO
 Imports System.Runtime.Serialization.Formatters.Binary
