@@ -1,5 +1,5 @@
 Public Class Form1
-    Dim DirLingue As String = Application.StartupPath + "Lingue"
+    Dim DirLingue As String = IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "Lingue")).FullName + IO.Path.DirectorySeparatorChar
     Private Lingue_tmp As ParametriLingua
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
         MessageBox.Show("Attenzione! l'archivio non verrà analizzato, ma solo caricato. Eventuali errori di compilazione potranno rendere il software instabile")

@@ -42,7 +42,7 @@ Module A1_Joint_connettori
                 'l'input è stato controllato e quindi è possibile lanciare il calcolo.
                 Dim NomeConnettore = CalcolaConnettore(scheda)
                 If NomeConnettore.ret Then
-                    Controlli.AzioniAllerteERisultatiSintesi(scheda, 2, Dichiarazioni_generali.tipoWshow.nessunaAzione)
+                    Controlli.AzioniAllerteERisultatiSintesi(scheda, 2, Dichiarazioni.tipoWshow.nessunaAzione)
                 Else
                     ' A single stringaritorno is set by most failures. The list in stringheRitorno
                     ' is used only when the single string is Nothing.
@@ -53,10 +53,10 @@ Module A1_Joint_connettori
                     Else
                         scheda.lbx_allerta.Items.Add(NomeConnettore.stringaritorno)
                     End If
-                    Controlli.AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni_generali.tipoWshow.nessunaAzione)
+                    Controlli.AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni.tipoWshow.nessunaAzione)
                 End If
             Else
-                Controlli.AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni_generali.tipoWshow.nessunaAzione)
+                Controlli.AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni.tipoWshow.nessunaAzione)
             End If
         End If
     End Sub

@@ -42,12 +42,12 @@ Module A3_Joint_giunto
                 calcolato = CalcolaGiunto(scheda)
 
                 If calcolato = True Then
-                    AzioniAllerteERisultatiSintesi(scheda, 2, Dichiarazioni_generali.tipoWshow.nessunaAzione)
+                    AzioniAllerteERisultatiSintesi(scheda, 2, Dichiarazioni.tipoWshow.nessunaAzione)
                 Else
-                    AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni_generali.tipoWshow.nessunaAzione)
+                    AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni.tipoWshow.nessunaAzione)
                 End If
             Else
-                AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni_generali.tipoWshow.nessunaAzione)
+                AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni.tipoWshow.nessunaAzione)
 
             End If
         End If
@@ -1848,5 +1848,12 @@ Module A3_Joint_giunto
             End With
 
         Next
+    End Sub
+    ''' <summary>
+    ''' Scrive nella scheda giunto la distanza dal bordo del gruppo di connettori, che centrato
+    ''' sull'altezza trave vale (h - (nf - 1)·df) / 2 (geometriaConnettori).
+    ''' </summary>
+    Public Sub calcolaDistanzaBordo(ByVal scheda As FormJoint)
+        scheda.txt_Gdb.Text = Format(GIUNTOglobale.geometriaConnessioni.dBordoInf, "0")
     End Sub
 End Module

@@ -254,6 +254,9 @@ Module A41_Joint_vitiTuttoFiletto
     '------------
     Public vitiTUTTOFILETTOCorr As Gestione_Archivi.CataloghiViti
     '******************************************
+    Public Structure primaVisualizzazioneVGxC
+        Dim IstruzioniCorrenti As Boolean
+    End Structure
     Public WshowVGxC As primaVisualizzazioneVGxC
     Public WshowTypeVGxC As tipoWshow
     Public contaPassaggiTFxC As Short

@@ -168,17 +168,17 @@ Module A5_Joint_giuntoAcorona
 
             If calcolato Then
 
-                AzioniAllerteERisultatiSintesi(scheda, 2, Dichiarazioni_generali.tipoWshow.nessunaAzione)
+                AzioniAllerteERisultatiSintesi(scheda, 2, Dichiarazioni.tipoWshow.nessunaAzione)
 
             Else
 
-                AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni_generali.tipoWshow.nessunaAzione)
+                AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni.tipoWshow.nessunaAzione)
 
             End If
 
         Else
 
-            AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni_generali.tipoWshow.nessunaAzione)
+            AzioniAllerteERisultatiSintesi(scheda, 1, Dichiarazioni.tipoWshow.nessunaAzione)
 
         End If
 

@@ -254,7 +254,7 @@ Module A7_Joint_GiuntoAginocchio
     ''' </summary>
     Public ConnessioneGINOCCHIO As New TipiCollegamentiGINOCCHIO("2")
     Public contaPassaggiGINOCCHIO As Short
-    Public WshowTypeGINOCCHIO As Dichiarazioni_generali.tipoWshow
+    Public WshowTypeGINOCCHIO As Dichiarazioni.tipoWshow
     Public WshowGINOCCHIO As primaVisualizzazioneGINOCCHIO
     Public ArchivioGiuntoGINOCCHIO As dati_giuntoGINOCCHIO
     Public Sub inizializaGINOCCHIO()

@@ -1,7 +1,6 @@
 Imports Ixvalio.Utilità
 Imports Ixvalio.Dichiarazioni
 Imports Ixvalio.Dichiarazioni_Zenrotec
-Imports Ixvalio.Dichiarazioni_generali
 Imports Ixvalio.ModCalc
 Imports Ixvalio.A7_Joint_GiuntoAginocchio
 Imports Ixvalio.Controlli

@@ -120,7 +120,7 @@ Module Caratteristiche_generali_connessioni
     ''' but its connettore array is shared with the caller, so the caller's points are rotated too.
     ''' Passing the returned value in again rotates them a second time.
     ''' </summary>
-    Public Function definisceCaratteristicheGeneraliInsiemeConnettori(connettori As GeometriaGeneraleConnessioni, angoloMatrice As Single, angoloForza As Single, Materiale As materiali, altroMateriale As materiali, flagPreforo As Boolean, flagSfalsatura As Boolean, tipoPannello As tipo_GenericoPannello, massaMateriale As Single, elemento As Int16) As GeometriaGeneraleConnessioni
+    Public Function definisceCaratteristicheGeneraliInsiemeConnettori(connettori As GeometriaGeneraleConnessioni, angoloMatrice As Single, angoloForza As Single, Materiale As materiali, altroMateriale As materiali, flagPreforo As Boolean, flagSfalsatura As Boolean, tipoPannello As ParametriPannelliEN636_300_312.tipo_GenericoPannello, massaMateriale As Single, elemento As Int16) As GeometriaGeneraleConnessioni
 
         ' The minimum spacings below depend on d, so a zero diameter is reported and execution
         ' breaks at Stop.

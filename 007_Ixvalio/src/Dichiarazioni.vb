@@ -17,7 +17,7 @@ Module Dichiarazioni
     Public EstensioneVersione As String = "RC"
     Public saltaRoutine As Boolean = False
     Public softwareRev As String
-    Public datiLicenza As STRdatiLicenza
+    Public datiLicenza As dati_licenzaH
     Public VERSIONElicenza As versioniLicenza
     Public VersioneEsecuzione As versioneRun
     Public azioneStampaCorrente As azioniStampa
@@ -296,6 +296,19 @@ Module Dichiarazioni
         VerificaSelezione = 1
         VerificaTutteEtrovaLaMigliore = 2
         VerificaSelezioneGrafica = 3
+        CalcolaMassimo = 4
+        RiCalcolaMassimo = 5
+        VerificaMassimo = 6
+    End Enum
+
+    ''' <summary>
+    ''' Cosa mostrare dopo un controllo: istruzioni (1° passo), vista 3D (3° passo), risultati (dopo un calcolo riuscito) o nulla.
+    ''' </summary>
+    Public Enum tipoWshow
+        nessunaAzione
+        istruzioni
+        risultati
+        view3D
     End Enum
 
     ''' <summary>

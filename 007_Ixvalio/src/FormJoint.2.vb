@@ -64,7 +64,7 @@ Partial Public Class FormJoint
         Dim x As Short = sender.selectedindex
         viti.IndexViteCorrente = x
 
-        Dim _Vite As CataloghiViti.viti
+        Dim _Vite As Gestione_Archivi.CataloghiViti.viti
 
         ' The screw type comes from IndexTipoViteCorrente, which cmb_TipoViti sets. A type must
         ' therefore be chosen before a screw.
@@ -200,10 +200,10 @@ Partial Public Class FormJoint
         ' list names exactly.
         Select Case sender.name
             Case "lst_Angolari_Anc1"
-                ferramentaStandardAngolare.AngolareStandard.SettaIndiceConnettore(sender.text, lati.lato1, sender.selectedindex)
+                ferramentaStandardAngolare.AngolareStandard.SettaIndiceConnettore(sender.text, RitegniExc.lati.lato1, sender.selectedindex)
 
             Case "lst_Angolari_Anc2"
-                ferramentaStandardAngolare.AngolareStandard.SettaIndiceConnettore(sender.text, lati.lato2, sender.selectedindex)
+                ferramentaStandardAngolare.AngolareStandard.SettaIndiceConnettore(sender.text, RitegniExc.lati.lato2, sender.selectedindex)
 
         End Select
 
@@ -341,6 +341,7 @@ Partial Public Class FormJoint
         ' Both parameter sets are rebuilt before the Carica exit, so they match the selected code
         ' even during loading. Only the first one writes the partial factors to the labels.
         parNorma = New ParametriNormaZenrotec(opzioniJoint.norma, lbl_gammaMl, lbl_gammaMa)
+        stringaNorma = parNorma.NormaCorrenteString
 
         parametriNormaPARETEservizio = New ParametriNormaZenrotec(opzioniJoint.norma, Nothing, Nothing)
 
@@ -554,7 +555,7 @@ Partial Public Class FormJoint
     Private Sub lbl_MassaPannello_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbl_MassaPannello.Click
 
     End Sub
-    Private Sub cm_classeServ1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmb_classeServ7.SelectedIndexChanged, cmb_clsCarico5.SelectedIndexChanged, cmb_classeServ8.SelectedIndexChanged, cmb_classeServ6.SelectedIndexChanged, cmb_clsCarico6.SelectedIndexChanged, cmb_clsCarico7.SelectedIndexChanged, cmb_clsCarico2.SelectedIndexChanged, cmb_clsCarico1.SelectedIndexChanged, cmb_clsCarico0.SelectedIndexChanged, cmb_classeServ5.SelectedIndexChanged, cmb_classeServ2.SelectedIndexChanged, cmb_classeServ1.SelectedIndexChanged, cmb_classeServ0.SelectedIndexChanged, cmb_clsCarico4.SelectedIndexChanged, cmb_classeServ4.SelectedIndexChanged, cmb_clsCarico3.SelectedIndexChanged, cmb_classeServ3.SelectedIndexChanged
+    Private Sub cm_classeServ1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmb_classeServ7.SelectedIndexChanged, cmb_clsCarico5.SelectedIndexChanged, cmb_classeServ8.SelectedIndexChanged, cmb_classeServ6.SelectedIndexChanged, cmb_clsCarico6.SelectedIndexChanged, cmb_clsCarico7.SelectedIndexChanged, cmb_clsCarico2.SelectedIndexChanged, cmb_clsCarico1.SelectedIndexChanged, cmb_clsCarico0.SelectedIndexChanged, cmb_classeServ5.SelectedIndexChanged, cmb_classeServ2.SelectedIndexChanged, cmb_classeServ1.SelectedIndexChanged, cmb_classeServ0.SelectedIndexChanged, cmb_clsCarico4.SelectedIndexChanged, cmb_classeServ4.SelectedIndexChanged, cmb_clsCarico3.SelectedIndexChanged, cmb_classeServ3.SelectedIndexChanged, ckb_Connessioni_controllato.CheckedChanged
         'Questo sub gestice gli eventi di tutte le combo con le  classi di servizio e le classi di carico.
         If inizializza Then Exit Sub
         If Not Carica Then

@@ -44,6 +44,8 @@ Partial Class FormJoint
     Friend WithEvents pnl_scheda0 As System.Windows.Forms.Panel
     Friend WithEvents pbx_norma_ As System.Windows.Forms.PictureBox
     Friend WithEvents cmb_norma_ As System.Windows.Forms.ComboBox
+    Friend WithEvents lbl_gammaMl As System.Windows.Forms.Label
+    Friend WithEvents lbl_gammaMa As System.Windows.Forms.Label
     Friend WithEvents Lingue As System.Windows.Forms.ImageList
     Friend WithEvents Norme As System.Windows.Forms.ImageList
     Friend WithEvents pnl_scheda1 As System.Windows.Forms.Panel

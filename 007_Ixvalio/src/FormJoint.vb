@@ -15,7 +15,6 @@ Imports Ixvalio.Dichiarazioni
 Imports Ixvalio.ModCalc
 Imports Ixvalio.Controlli
 Imports Ixvalio.GestioneFormPrincipale
-Imports Ixvalio.Dichiarazioni_generali
 
 Partial Public Class FormJoint
     Inherits System.Windows.Forms.Form
@@ -26,6 +25,16 @@ Partial Public Class FormJoint
     Public commentoCollegati() As String = {"Collegamento:" & vbCrLf & "legno-legno", "Collegamento:" & vbCrLf & "acciaio-legno", "Collegamento:" & vbCrLf & "legno-legno-legno", "Collegamento:" & vbCrLf & "acciaio-legno-acciaio", "Collegamento:" & vbCrLf & "legno-acciaio-legno", "Collegamento:" & vbCrLf & "pannello-legno", "Collegamento:" & vbCrLf & "pannello-legno-pannello", "Collegamento:" & vbCrLf & "legno-pannello-legno"}
     Public commentoConnettori() As String = {"Connettore: chiodo liscio", "Connettore: chiodo Anker", "Connettore: vite legno", "Connettore: perno liscio", "Connettore: bullone", "Connettore: graffa"}
     Public monitor3D As New Stacco3D
+    Public TabAttiva As Integer
+    Public inApertura As Boolean
+    Public xcontrol As Integer
+    Public ycontrol As Integer
+    Public frmSize As structFrm
+    Public captionForm As String
+    Public tabFEselezionata As Integer
+    Public Dconnettore As Single
+    Public puntoX As Single
+    Public puntoy As Single
 
     Public Sub New()
 
@@ -211,6 +220,7 @@ Partial Public Class FormJoint
         '   definizione norma
         '
         parNorma = New ParametriNormaZenrotec(opzioniJoint.norma, lbl_gammaMl, lbl_gammaMa)
+        stringaNorma = parNorma.NormaCorrenteString
 
 
         lbl_utente.Text = opzioniJoint.RagioneSociale
@@ -610,5 +620,53 @@ Partial Public Class FormJoint
 
         combo.SelectedIndex = index
 
+    End Sub
+    ''' <summary>
+    ''' Riga di lst_typeConnettori -> tipo di connettore (stesso ordine di A0_caricaDatiConnettoreDaFile), e input relativi.
+    ''' Agisce solo per la riga selezionata, perché DrawItem la chiama per ogni riga disegnata.
+    ''' </summary>
+    Public Sub selezioneTypeConnettori(ByVal index As Short)
+        If index <> lst_typeConnettori.SelectedIndex Then Exit Sub
+        Select Case index
+            Case 0
+                TmpFerramenta = tipoFerramenta.ChiodoLiscio
+            Case 1
+                TmpFerramenta = tipoFerramenta.ChiodoAderenzaMigliorata
+            Case 2
+                TmpFerramenta = tipoFerramenta.vite
+            Case 3
+                TmpFerramenta = tipoFerramenta.PernoAcciaio
+            Case 4
+                TmpFerramenta = tipoFerramenta.Bullone
+            Case 5
+                TmpFerramenta = tipoFerramenta.Cambretta
+        End Select
+        settaInput(Me, TmpFerramenta)
+    End Sub
+    ''' <summary>
+    ''' Elenca in lst_soll le combinazioni scelte in FormSollecitazioni (come FormSollecitazioni.compilaSollecitazioni).
+    ''' </summary>
+    Public Sub compila_sollecitazioni()
+        Dim vet(4) As String
+        With lst_soll
+            .Clear()
+            .View = View.Details
+            .GridLines = True
+            .Columns.Add("combinazione", 300, HorizontalAlignment.Left)
+            .Columns.Add("Nodo", 50, HorizontalAlignment.Left)
+            .Columns.Add("N (daN)", 80, HorizontalAlignment.Left)
+            .Columns.Add("M (daNm)", 80, HorizontalAlignment.Left)
+            .Columns.Add("T (daN)", 80, HorizontalAlignment.Left)
+        End With
+        With GIUNTOglobale.SollecitazioniEsterneDaVerificare
+            For num As Short = 1 To .NumeroCombinazioni
+                vet(0) = .SollecitazioniCombinazioni(num).descrizioneCombinazione
+                vet(1) = .nodo
+                vet(2) = Format(.SollecitazioniCombinazioni(num).SollNodo.SfNormale * 0.1, "0 ")
+                vet(3) = Format(.SollecitazioniCombinazioni(num).SollNodo.Momento * 0.0001, "0 ")
+                vet(4) = Format(.SollecitazioniCombinazioni(num).SollNodo.Taglio * 0.1, "0 ")
+                scrive_item_multi(lst_soll, vet, False)
+            Next
+        End With
     End Sub
 End Class

@@ -100,30 +100,6 @@ Public Class FormSollecitazioni
     End Sub
 
     ''' <summary>
-    ''' Appends one row to the list. s_f(0) becomes the item text and the remaining entries become
-    ''' subitems in order. rosso selects red text instead of black.
-    ''' </summary>
-    Public Sub scrive_item_multi(ByVal lsv As System.Windows.Forms.ListView, ByVal s_f() As String, ByVal rosso As Boolean)
-        Dim i As Short, n As Short
-        Dim k As Short
-        Dim item As System.Windows.Forms.ListViewItem
-        Dim subitem(s_f.Length - 1) As System.Windows.Forms.ListViewItem.ListViewSubItem
-        k = s_f.Length - 1 'numero di subitem da scrivere
-        With lsv
-            n = .Items.Count
-            item = .Items.Add(s_f(0))
-            If rosso = True Then
-                item.ForeColor = Color.Red
-            Else
-                item.ForeColor = Color.Black
-            End If
-            For i = 1 To k
-                subitem(i) = item.SubItems.Add(s_f(i))
-            Next
-        End With
-    End Sub
-
-    ''' <summary>
     ''' nomeFile must be set before the form is shown. passaDati has to be loaded before
     ''' compilaSollecitazioni and the diagram images can use it.
     ''' </summary>

@@ -716,4 +716,13 @@ Module GestioneFormPrincipale
 		IncassoReticolare
 	End Enum
 
+	''' <summary>
+	''' Svuota i valori consigliati della scheda connettori (interassi minimi, lunghezze minime,
+	''' rondella massima) prima di caricare i dati di un file.
+	''' </summary>
+	Public Sub azzeraConsigli(ByVal scheda As FormJoint)
+		For Each l As Label In {scheda.lbl_distParallMin, scheda.lbl_distPerpMin, scheda.lbl_LchiodoMin, scheda.lbl_LviteMin, scheda.lbl_drondMax}
+			l.Text = ""
+		Next
+	End Sub
 End Module

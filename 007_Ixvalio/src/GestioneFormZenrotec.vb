@@ -68,7 +68,7 @@ Module GestioneFormZenrotec
             ' Both norm groups load the same nine strings, so stringhe needs at least nine
             ' entries. Any other norm leaves the list as it was before the call.
             Select Case Dichiarazioni_Zenrotec.parNorma.NormaCorrente
-                Case ParametriNormaZenrotec.norme.EC5, ParametriNormaZenrotec.norme.NTC2008
+                Case ParametriNormaZenrotec.norme.EC2009_EU, ParametriNormaZenrotec.norme.NTC2008
                     cmbCar.Items.Clear()
                     cmbCar.Items.Add(stringhe(0))
                     cmbCar.Items.Add(stringhe(1))

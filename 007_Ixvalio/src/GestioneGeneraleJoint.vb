@@ -278,7 +278,7 @@ Module GestioneGeneraleJoint
             Case Idschede.CollegamentiLegnoLegno
                 Select Case calcoloLegnoLegno
 
-                    Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.codaRondine
+                    Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.codaDiRondine
                         With A8_Joint_LegnoLegno.ArchivioCodaRondine
                             .generali.data = DTP_data
                             .generali.progetto = txt_NomeProgetto
@@ -427,7 +427,7 @@ Module GestioneGeneraleJoint
             Case Idschede.CollegamentiLegnoLegno
                 Select Case calcoloLegnoLegno
 
-                    Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.codaRondine
+                    Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.codaDiRondine
                         With A8_Joint_LegnoLegno.ArchivioCodaRondine
                             DTP_data = .generali.data
                             txt_NomeProgetto = .generali.progetto

@@ -86,7 +86,7 @@ Module GestioneOpzioniJoint
                     .Telefono = ""
                     .rev = versioneSoftware
                     .norma = ParametriNormaZenrotec.norme.NTC2008
-                    .lingua = Gestione_Archivi.ParametriLingua.lingue.ITA
+                    .lingua = Gestione_Archivi.ParametriLingua.lingue.italiano
                     salvaOpzioniJoint()
                 End With
 

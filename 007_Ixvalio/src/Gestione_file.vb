@@ -472,7 +472,7 @@ Module Gestione_file
             If GIUNTOglobale.geometriaCaricata Then
                 Dim test As String
                 Select Case GIUNTOglobale.geometriaConnessioni.tipoInsieme
-                    Case tipoInsiemeConnettori.filettoFile
+                    Case tipoInsiemeConnettori.grigliaRegolare
                         test = "Numero totale " & .geometriaConnessioni.strElementi & " = " & (GIUNTOglobale.geometriaConnessioni.numero).ToString & vbCrLf
                         test = test & "Numero file " & .geometriaConnessioni.strElementi & " = " & (GIUNTOglobale.geometriaConnessioni.nFile).ToString & vbCrLf
                         test = test & "Interasse file " & .geometriaConnessioni.strElementi & " = " & (GIUNTOglobale.geometriaConnessioni.iFile).ToString & vbCrLf
@@ -657,7 +657,7 @@ Module Gestione_file
             End Select
             Dim azienda As Gestione_Archivi.CataloghiAngolariSchede
             Select Case .duttilita
-                Case tipiDuttilita.caso1
+                Case tipiDuttilita.bassa
                     scheda.cmb_Parete_duttilita.SelectedIndex = (0)
             End Select
             scheda.lbl_Parete_sovraresistenza.Text = (.sovraresistenza)

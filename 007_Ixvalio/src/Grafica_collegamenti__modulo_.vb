@@ -157,6 +157,46 @@ Module Grafica_collegamenti__modulo_
             Return graficaConnessioniGlobali(pb, width, height, zoom, buffer, .chk_griglia.Checked, .num_X.Value, .num_y.Value, .bord_X.Value, .bord_Y.Value, connettori)
         End With
     End Function
+    ''' <summary>
+    ''' Aggiunge alla lista una riga di quattro celle, ciascuna con i suoi colori di sfondo (bc) e
+    ''' di testo (fc); grassetto mette il carattere in grassetto.
+    ''' </summary>
+    Public Sub scrive_item(ByVal lsv As System.Windows.Forms.ListView, ByVal s1 As String, ByVal s2 As String, ByVal s3 As String, ByVal s4 As String,
+                           ByVal colori As Ixvalio.ModCalc.struttura_colori, ByVal carattere As Font, ByVal grassetto As Boolean)
+        Dim item As System.Windows.Forms.ListViewItem = lsv.Items.Add(s1)
+        item.UseItemStyleForSubItems = False
+        item.SubItems.AddRange({s2, s3, s4})
+        Dim bc() As Color = {colori.bc1, colori.bc2, colori.bc3, colori.bc4}, fc() As Color = {colori.fc1, colori.fc2, colori.fc3, colori.fc4}
+        For i As Integer = 0 To 3
+            item.SubItems(i).BackColor = bc(i)
+            item.SubItems(i).ForeColor = fc(i)
+            item.SubItems(i).Font = If(grassetto, New Font(carattere, FontStyle.Bold), carattere)
+        Next
+    End Sub
+    ''' <summary>
+    ''' Appends one row to the list. s_f(0) becomes the item text and the remaining entries become
+    ''' subitems in order. rosso selects red text instead of black.
+    ''' </summary>
+    Public Sub scrive_item_multi(ByVal lsv As System.Windows.Forms.ListView, ByVal s_f() As String, ByVal rosso As Boolean)
+        Dim i As Short, n As Short
+        Dim k As Short
+        Dim item As System.Windows.Forms.ListViewItem
+        Dim subitem(s_f.Length - 1) As System.Windows.Forms.ListViewItem.ListViewSubItem
+        k = s_f.Length - 1 'numero di subitem da scrivere
+        With lsv
+            n = .Items.Count
+            item = .Items.Add(s_f(0))
+            If rosso = True Then
+                item.ForeColor = Color.Red
+            Else
+                item.ForeColor = Color.Black
+            End If
+            For i = 1 To k
+                subitem(i) = item.SubItems.Add(s_f(i))
+            Next
+        End With
+    End Sub
+
     Public Function scriveListaConnettori(scheda As Grafica_collegamenti, connettori As Ixvalio.Dichiarazioni.GeomConnessioni) As GeomConnessioni
         'procedura che riempie le varie liste delle connessioni divise per filo, colonna e riassunto
         Try

@@ -5,10 +5,15 @@ Imports devDept.Geometry
 Module Joint_3D_generali
 
     ''' <summary>
+    ''' True mentre la finestra 3D staccata (Stacco3D) è visibile.
+    ''' </summary>
+    Public FlagStacco3D As Boolean
+
+    ''' <summary>
     ''' Cuts a cylindrical hole through solido at coord, tilted by ang degrees about Y. If
     ''' Solid.Difference returns Nothing, the input solid comes back unchanged.
     ''' </summary>
-    Function creaforo(ByVal solido As Solid, ByVal coord As Point2D, ByVal diametro As Single, ByVal lungh As Single, ByVal ang As Single) As Solid
+    Function creaforo(ByVal solido As Solid, ByVal coord As Point2D, ByVal diametro As Single, ByVal lungh As Single, Optional ByVal ang As Single = 0) As Solid
         Dim foro As Solid
         Dim solForo As Solid
 

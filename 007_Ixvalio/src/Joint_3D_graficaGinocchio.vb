@@ -118,9 +118,9 @@ Module Joint_3D_graficaGinocchio
         ' The *Tag fields are filled only for the sciolta plate types. For ginocchioDistribuzioneO
         ' they keep the structure's zero defaults and are not checked.
         Select Case tmpFerramenta.TipoPiastra
-            Case A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.piastra1miSciolta,
-                   A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.piastra2miSciolta,
-                   A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.piastra4miSciolta
+            Case A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.DrittaSciolta,
+                   A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.DritaUnica,
+                   A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.ginocchioDistribuzioneH
                 connettori2D.ncolTag = tmpFerramenta.na1t
                 If tmpFerramenta.na1t = 0 Then mostraAncoraggi = False
                 connettori2D.dcolTag = tmpFerramenta.a1t

@@ -401,14 +401,6 @@ Partial Module Joint_Grafica3D
         End Try
     End Sub
     ''' <summary>
-    ''' Parallel arrays of length noSequenze, filled only for the ncol values in the table.
-    ''' </summary>
-    Structure structSequenze
-        Dim noSequenze As Integer
-        Dim sequenze() As String
-        Dim elementiSequenza() As Short ' numero di connettori (bool=1, con 1 per bullone, con zero per barra filettata)
-    End Structure
-    ''' <summary>
     ''' Returns the index of the last pattern whose bolt count equals n. If none matches, the
     ''' function result keeps its default of 0, and the first pattern is used.
     ''' </summary>

@@ -12,10 +12,13 @@ Partial Module Joint_Grafica3D
         Public diametro As Single
     End Structure
 
+    ''' <summary>
+    ''' Parallel arrays of length noSequenze, filled only for the ncol values in the table.
+    ''' </summary>
     Public Structure structSequenze
         Public noSequenze As Short
         Public sequenze() As String
-        Public elementiSequenza() As Short
+        Public elementiSequenza() As Short ' numero di connettori (bool=1, con 1 per bullone, con zero per barra filettata)
     End Structure
 
     Public Enum tipoMaterialeDisegno

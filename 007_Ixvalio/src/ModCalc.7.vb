@@ -3,11 +3,12 @@ Option Explicit On
 
 Partial Module ModCalc
 
-    Public Sub compila(ByRef stringhe() As strutturaStringa, ByVal str1$, ByVal str2$, ByVal str3$, ByVal col As Short, ByVal bold As Boolean, ByVal str4$, Optional ByVal cancella As Boolean = False)
+    Public Sub compila(ByRef stringhe() As strutturaStringa, Optional ByVal str1$ = "", Optional ByVal str2$ = "", Optional ByVal str3$ = "", Optional ByVal col As Short = 1, Optional ByVal bold As Boolean = False, Optional ByVal str4$ = "", Optional ByVal cancella As Boolean = False)
         Dim x As Short
+        ' A vector still Nothing is only initialised, as with cancella: compila(x) prepares x.
+        If IsNothing(stringhe) Then cancella = True
         If Not cancella Then
             Try
-                ' If stringhe is Nothing, UBound throws and the line is silently skipped.
                 x = UBound(stringhe) + 1
                 ReDim Preserve stringhe(x)
                 With stringhe(x)

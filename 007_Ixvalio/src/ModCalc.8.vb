@@ -18,7 +18,7 @@ Partial Module ModCalc
                                        ByRef stringheOutSint() As strutturaStringa, _
                                        ByVal kmod_ As Single, _
                                        ByVal yM_ As Single, _
-                                       ByVal CaricaSint As Boolean _
+                                       Optional ByVal CaricaSint As Boolean = False _
                                        ) As dati_connessione
 
         Dim minimo As resistenza

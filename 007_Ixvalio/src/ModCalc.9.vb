@@ -423,6 +423,9 @@ Partial Module ModCalc
         TraviTubo = 3
         TraviTrave = 4
         lameTrave = 5
+        travePannello = 6
+        traveCappuccio = 7
+        traveGrecale = 8
     End Enum
 
     <Serializable()> _
@@ -438,6 +441,18 @@ Partial Module ModCalc
         sisma_sovraresistenza0
         sisma_sovraresistenza11
         sisma_sovraresistenza13
+        ''' <summary>
+        ''' Casi di carico per i coefficienti parziali (HBS_e_viti.definisce_yM_Kmod): da 10 in su, per non coincidere con classiCarico.
+        ''' </summary>
+        TOTALE = 10
+        VENTO = 11
+        NEVE_TERRENO = 12
+        NEVE_TERRENO_T = 13
+        SISMA_SLV = 14
+        SISMAA_SLD = 15
+        SISMAL_SLV = 16
+        SISMAL_SLD = 17
+        SISMAM_SLD = 18
     End Enum
 
 

@@ -78,7 +78,7 @@ Partial Module ModCalc
 
 
     Public TolleranzaIntaglioG As Short
-    Public TolleranzaIntaglioBMF As Short
+    Public TolleranzaIntaglioBMF As Short = GestioneOpzioniJoint.StrutturaOpzioniJoint.tolleranzaIntaglio    ' (mm) modificabile da Form_opzioniJoint
     Public TolleranzaIntaglioALU As Short
 
 #End Region

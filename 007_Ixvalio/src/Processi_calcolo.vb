@@ -41,11 +41,11 @@ Module Processi_calcolo
     ''' Setkmod meets a listed pair, and an unlisted pair keeps the previous kmod.
     ''' </summary>
     <Serializable()> Public Structure classiServizio_carico
-        Public Property classeServizio As ModuloCalcolo.ClasseServ
+        Public Property classeServizio As ModCalc.ClasseServ
             Get
                 Return classeServizio_
             End Get
-            Set(value As ModuloCalcolo.ClasseServ)
+            Set(value As ModCalc.ClasseServ)
                 classeServizio_ = value
                 ' The two setters guard differently: this one needs classeCarico_ >= 0, the
                 ' load-class setter needs classeServizio_ > 0. A service class whose value is 0 or
@@ -53,11 +53,11 @@ Module Processi_calcolo
                 If classeCarico_ >= 0 Then Setkmod()
             End Set
         End Property
-        Public Property classeCarico As ModuloCalcolo.classeCar
+        Public Property classeCarico As ModCalc.classeCar
             Get
                 Return classeCarico_
             End Get
-            Set(value As ModuloCalcolo.classeCar)
+            Set(value As ModCalc.classeCar)
                 classeCarico_ = value
                 If classeServizio_ > 0 Then Setkmod()
             End Set
@@ -71,97 +71,97 @@ Module Processi_calcolo
             Select Case classeCarico_
 
                 Case classeCar.permanente
-                    classeCarico_ = ModuloCalcolo.classeCar.permanente
+                    classeCarico_ = ModCalc.classeCar.permanente
                     Select Case classeServizio_
-                        Case ModuloCalcolo.ClasseServ.classe1
+                        Case ModCalc.ClasseServ.classe1
                             kmod_ = 0.6
-                        Case ModuloCalcolo.ClasseServ.classe2
+                        Case ModCalc.ClasseServ.classe2
                             kmod_ = 0.6
-                        Case ModuloCalcolo.ClasseServ.classe3
+                        Case ModCalc.ClasseServ.classe3
                             kmod_ = 0.5
                     End Select
 
                 Case classeCar.lunga
-                    classeCarico_ = ModuloCalcolo.classeCar.lunga
+                    classeCarico_ = ModCalc.classeCar.lunga
                     Select Case classeServizio_
-                        Case ModuloCalcolo.ClasseServ.classe1
+                        Case ModCalc.ClasseServ.classe1
                             kmod_ = 0.7
-                        Case ModuloCalcolo.ClasseServ.classe2
+                        Case ModCalc.ClasseServ.classe2
                             kmod_ = 0.7
-                        Case ModuloCalcolo.ClasseServ.classe3
+                        Case ModCalc.ClasseServ.classe3
                             kmod_ = 0.55
                     End Select
 
                 Case classeCar.media
-                    classeCarico_ = ModuloCalcolo.classeCar.media
+                    classeCarico_ = ModCalc.classeCar.media
                     Select Case classeServizio_
-                        Case ModuloCalcolo.ClasseServ.classe1
+                        Case ModCalc.ClasseServ.classe1
                             kmod_ = 0.8
-                        Case ModuloCalcolo.ClasseServ.classe2
+                        Case ModCalc.ClasseServ.classe2
                             kmod_ = 0.8
-                        Case ModuloCalcolo.ClasseServ.classe3
+                        Case ModCalc.ClasseServ.classe3
                             kmod_ = 0.65
                     End Select
 
                 Case classeCar.breve
-                    classeCarico_ = ModuloCalcolo.classeCar.breve
+                    classeCarico_ = ModCalc.classeCar.breve
                     Select Case classeServizio_
-                        Case ModuloCalcolo.ClasseServ.classe1
+                        Case ModCalc.ClasseServ.classe1
                             kmod_ = 0.9
-                        Case ModuloCalcolo.ClasseServ.classe2
+                        Case ModCalc.ClasseServ.classe2
                             kmod_ = 0.9
-                        Case ModuloCalcolo.ClasseServ.classe3
+                        Case ModCalc.ClasseServ.classe3
                             kmod_ = 0.7
                     End Select
 
                 Case classeCar.istantaneo
-                    classeCarico_ = ModuloCalcolo.classeCar.istantaneo
+                    classeCarico_ = ModCalc.classeCar.istantaneo
                     Select Case classeServizio_
-                        Case ModuloCalcolo.ClasseServ.classe1
+                        Case ModCalc.ClasseServ.classe1
                             kmod_ = 1
-                        Case ModuloCalcolo.ClasseServ.classe2
+                        Case ModCalc.ClasseServ.classe2
                             kmod_ = 1
-                        Case ModuloCalcolo.ClasseServ.classe3
+                        Case ModCalc.ClasseServ.classe3
                             kmod_ = 0.9
                     End Select
 
                 Case classeCar.sisma_sovraresistenza0
-                    classeCarico_ = ModuloCalcolo.classeCar.sisma_sovraresistenza0
+                    classeCarico_ = ModCalc.classeCar.sisma_sovraresistenza0
                     Select Case classeServizio_
-                        Case ModuloCalcolo.ClasseServ.classe1
+                        Case ModCalc.ClasseServ.classe1
                             kmod_ = 1
-                        Case ModuloCalcolo.ClasseServ.classe2
+                        Case ModCalc.ClasseServ.classe2
                             kmod_ = 1
-                        Case ModuloCalcolo.ClasseServ.classe3
+                        Case ModCalc.ClasseServ.classe3
                             kmod_ = 1
                     End Select
 
                 Case classeCar.sisma_sovraresistenza11
-                    classeCarico_ = ModuloCalcolo.classeCar.sisma_sovraresistenza11
+                    classeCarico_ = ModCalc.classeCar.sisma_sovraresistenza11
                     Select Case classeServizio_
-                        Case ModuloCalcolo.ClasseServ.classe1
+                        Case ModCalc.ClasseServ.classe1
                             kmod_ = 1
-                        Case ModuloCalcolo.ClasseServ.classe2
+                        Case ModCalc.ClasseServ.classe2
                             kmod_ = 1
-                        Case ModuloCalcolo.ClasseServ.classe3
+                        Case ModCalc.ClasseServ.classe3
                             kmod_ = 1
                     End Select
 
                 Case classeCar.sisma_sovraresistenza13
-                    classeCarico_ = ModuloCalcolo.classeCar.sisma_sovraresistenza13
+                    classeCarico_ = ModCalc.classeCar.sisma_sovraresistenza13
                     Select Case classeServizio_
-                        Case ModuloCalcolo.ClasseServ.classe1
+                        Case ModCalc.ClasseServ.classe1
                             kmod_ = 1
-                        Case ModuloCalcolo.ClasseServ.classe2
+                        Case ModCalc.ClasseServ.classe2
                             kmod_ = 1
-                        Case ModuloCalcolo.ClasseServ.classe3
+                        Case ModCalc.ClasseServ.classe3
                             kmod_ = 1
                     End Select
             End Select
         End Sub
 
-        Private classeServizio_ As ModuloCalcolo.ClasseServ
-        Private classeCarico_ As ModuloCalcolo.classeCar
+        Private classeServizio_ As ModCalc.ClasseServ
+        Private classeCarico_ As ModCalc.classeCar
         Private kmod_ As Single
         ''' <summary>
         ''' Untyped, so kmod comes back as an Object holding a Single.
@@ -179,12 +179,12 @@ Module Processi_calcolo
     ''' </summary>
     <Serializable()> Public Structure InputGiunto
         '-------------------------------------------------------------------------giunti
-        Public tipoConnettore As ModuloCalcolo.tipoFerramenta 'pernoAcciaio,Bullone,BulloneCalibrato
+        Public tipoConnettore As ModCalc.tipoFerramenta 'pernoAcciaio,Bullone,BulloneCalibrato
 
         Public GLegno1 As ParametriLegno_EN14080_EN14081
         Public GLegno2 As ParametriLegno_EN14080_EN14081
-        Public GFconnessioni As ModuloCalcolo.tipoAcciaio
-        Public GFanima As ModuloCalcolo.tipoAcciaio
+        Public GFconnessioni As ModCalc.tipoAcciaio
+        Public GFanima As ModCalc.tipoAcciaio
         '-------------------------------------------geom connessione
         'generali:
         Public generali As DatiGenerali

@@ -453,5 +453,109 @@ Partial Public Class RitegniExc
 
     End Sub
 
+    ''' <summary>
+    ''' Sceglie il ritegno index: copia i dati dei lati in ritegnoSelezionato, ricarica in comboCon(lato)
+    ''' i connettori ammessi sul materiale del lato, scrive i fori in labelCon(2 + lato) e sceglie il primo connettore.
+    ''' </summary>
+    Public Sub azioni_selectCombo(ByVal index As Short)
+        IndexScelto = index
+        Dim rit As Listaritegni = ritegno(index)
+        ritegnoSelezionato = New DatiritegnoSelezionato
+        With ritegnoSelezionato
+            .Descrizione = rit.Descrizione
+            .Tipo = rit.Tipo
+            .immagine = rit.immagine
+            .FileDxfLato = rit.FileDxfLato
+            .FileDwg3D = rit.FileDwg3D
+            .nLati = rit.nLati
+            .azioniPossibili = rit.azioniPossibili
+            ReDim .Lato(rit.nLati)
+        End With
+
+        For ilato As Short = 1 To rit.nLati
+            Dim sel As New caratteristicheLatoSelezionato
+            With rit.Lato(ilato)
+                sel.materialeSuLato = .materialeSuLato
+                sel.pianoLato = .pianoLato
+                sel.diametroForoConnettoriLato = .DiametroForoConnettoriLato
+                sel.NoConnettoriLato = .NoConnettoriLato
+                sel.NoMinConnettoriLato = .NoMinConnettoriLato
+                sel.HLato = .HLato
+                sel.BLato = .BLato
+                sel.SpLato = .SpLato
+                sel.NoEffettiXLato = .NoEffettiXLato
+                sel.NoEffettiYLato = .NoEffettiYLato
+                sel.NoEffettiZLato = .NoEffettiZLato
+                sel.EffettiXLato = .EffettiXLato
+                sel.EffettiYLato = .EffettiYLato
+                sel.EffettiZLato = .EffettiZLato
+                sel.vettoreFori = .vettoreFori
+                sel.stringaFori = .stringaFori
+                sel.nFori0pro = .nFori0pro
+                sel.vettoreFori0pro = .vettoreFori0pro
+                sel.nFori90pro = .nFori90pro
+                sel.vettoreFori90pro = .vettoreFori90pro
+            End With
+            ritegnoSelezionato.Lato(ilato) = sel
+
+            ' le liste dei connettori sono due (lato 1 e lato 2); senza controlli (annullaControlli) si aggiornano solo i dati
+            If ilato <= 2 And IsNothing(comboCon) = False Then
+                If IsNothing(comboCon(ilato)) = False Then
+                    comboCon(ilato).Items.Clear()
+                    For id = 0 To rit.nTipoConnettori - 1
+                        If rit.connettori(id).materiale = sel.materialeSuLato Then comboCon(ilato).Items.Add(rit.connettori(id).descrizione)
+                    Next
+                    If IsNothing(labelCon(2 + ilato)) = False Then labelCon(2 + ilato).text = sel.NoConnettoriLato & " fori Ø " & Format(sel.diametroForoConnettoriLato, "0.0")
+                    If comboCon(ilato).Items.Count > 0 Then
+                        SettaIndiceConnettore(comboCon(ilato).Items(0), ilato, 0)
+                        comboCon(ilato).SelectedIndex = 0
+                    End If
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Connettore scelto sul lato: quello della tabella del ritegno con questa descrizione e il materiale del lato.
+    ''' indice è la sua riga nella lista; fuk e immagine vanno in labelCon(lato) e picCon(lato).
+    ''' </summary>
+    Public Sub SettaIndiceConnettore(ByVal descrizione As String, ByVal lato As lati, ByVal indice As Short)
+        With ritegno(IndexScelto)
+            For id = 0 To .nTipoConnettori - 1
+                If .connettori(id).descrizione = descrizione And .connettori(id).materiale = .Lato(lato).materialeSuLato Then
+                    ritegnoSelezionato.Lato(lato).connettori = .connettori(id)
+                    ritegnoSelezionato.Lato(lato).indiceConnettori = id
+                    Exit For
+                End If
+            Next
+        End With
+        ritegnoSelezionato.Lato(lato).indiceListboxConnettori = indice
+
+        If IsNothing(labelCon) = False Then
+            If IsNothing(labelCon(lato)) = False Then labelCon(lato).text = ritegnoSelezionato.Lato(lato).connettori.fuk.ToString
+        End If
+        If IsNothing(picCon) = False Then
+            If IsNothing(picCon(lato)) = False Then
+                Try
+                    picCon(lato).Image = Image.FromFile(Dir_supporto & ritegnoSelezionato.Lato(lato).connettori.img)
+                Catch
+                    picCon(lato).Image = Nothing
+                End Try
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Sceglie il ritegno per descrizione (il testo della combo); se è un altro da quello corrente ricarica i lati.
+    ''' </summary>
+    Public Sub SettaIndiceRitegno(ByVal nome As String, ByVal analisi As tipoCalcolo)
+        tipoCalc = analisi
+        For idx As Short = 0 To noRitegni - 1
+            If ritegno(idx).Descrizione = nome Then
+                If idx <> IndexScelto Then azioni_selectCombo(idx)
+                Exit Sub
+            End If
+        Next
+    End Sub
 
 End Class

@@ -216,7 +216,7 @@ Public Class Scrivi_su_bmp
 
 
     Function disegna_immagine(ByVal immagine As System.Drawing.Image, ByVal x As Short, ByVal y As Short, ByVal scala As Single _
-    , ByVal borda As Boolean, ByVal titolo As String, Optional ByVal w As Short = 0, Optional ByVal h As Short = 0) As Size
+    , Optional ByVal borda As Boolean = False, Optional ByVal titolo As String = "", Optional ByVal w As Short = 0, Optional ByVal h As Short = 0) As Size
 
         Try
             ' Sizing rules: if both w and h are 0, scala is applied. If only one is 0, it is
@@ -321,7 +321,7 @@ Public Class Scrivi_su_bmp
         dispositivo.DrawLine(coloreLinea, X0, ya, X0 + width_, ya)
     End Sub
 
-    Sub scrive_stringa(ByVal Stringa As String, ByVal TipoFont As stile, ByVal TipoColore As colore, ByVal x As Short, ByVal No_righe As Single)
+    Sub scrive_stringa(ByVal Stringa As String, ByVal TipoFont As stile, ByVal TipoColore As colore, Optional ByVal x As Short = 0, Optional ByVal No_righe As Single = 0)
 
         Dim font As Font = Nothing
         Dim dh As Short = 0
@@ -563,6 +563,24 @@ Public Class Scrivi_su_bmp
         dispositivo.FillRectangle(coloreFondo, rec)
 
         dispositivo.DrawString(Stringa, TipoFont, coloreStringa, xx, Y_prog + deltaHeigthRectangle / 2)
+
+        dh_prec = dh
+
+        X_prog = xx + dispositivo.MeasureString(Stringa, TipoFont).Width
+
+    End Sub
+
+    ''' <summary>
+    ''' Titolo di paragrafo senza riquadro: No_righe righe sotto la posizione corrente, a x dal margine.
+    ''' </summary>
+    Overloads Sub scrive_titoloParagrafo(ByVal Stringa As String, ByVal TipoFont As Font, ByVal coloreStringa As Brush, ByVal x As Short, ByVal No_righe As Single)
+        Dim dh As Single = TipoFont.GetHeight(dispositivo)
+
+        controllo_pagina(Y_prog + dh * (No_righe + 1))
+        Y_prog += dh * No_righe
+        Dim xx As Short = X0 + x
+
+        dispositivo.DrawString(Stringa, TipoFont, coloreStringa, xx, Y_prog)
 
         dh_prec = dh
 
@@ -820,7 +838,7 @@ Public Class Scrivi_su_bmp
         End Get
     End Property
 
-    Sub salta_righe(ByVal No_righe As Single)
+    Sub salta_righe(Optional ByVal No_righe As Single = 1)
         Dim font As Font = PF_descrizione
         Dim dh As Short = dh_d
 

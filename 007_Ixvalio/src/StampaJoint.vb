@@ -1197,7 +1197,7 @@ Module StampaJoint
                 ' A regular grid also prints the row and column spacings. Any other distribution
                 ' prints only the counts and edge distances.
                 Select Case Dichiarazioni.GIUNTOglobale.geometriaConnessioni.tipoInsieme
-                    Case tipoInsiemeConnettori.griglia_regolare
+                    Case tipoInsiemeConnettori.grigliaRegolare
                         strInput = "Tipo distribuzione " & "|" & "" & "|" & "=" & "|" & "Griglia regolare"
                         cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
                         Dim numero As String = Format(.geometriaConnessioni.numero, "0")

@@ -22,11 +22,11 @@ Module HBS_e_viti
         ModCalc.classeCarico = clCar
         ModCalc.classeServizio = clSer
         parNorma.classeServizio = clSer
-        parNorma.pannello = clP
+        parNorma.pannello(clP)
         ' The Short is cast straight to the enum with no range check.
         dati.kmodLegno = parNorma.kmodLegno(CType(clCar, ParametriNormaZenrotec.classiCarico))
         dati.kmodPannello = parNorma.kmodPannello(CType(clCar, ParametriNormaZenrotec.classiCarico))
-        dati.yMlegnoMat = parNorma.yM(clL)
+        dati.yMlegnoMat = parNorma.yMlegno(clL)
         dati.yMlegnoColl = parNorma.yMcollegamentiLegno
         dati.yMacciaio = parNorma.yMacciaio
         dati.yM2acciaio = parNorma.yMcollegamentiAcciaio
