@@ -832,7 +832,7 @@ Module A1_Joint_connettori
             Dim stringaprofili_sintesi() As Int16 = {340, 70, 70, 60}
             abilitaStampa = True
 
-            immagine.immagine = System.Drawing.Image.FromFile(dirImage & "\Immagini\Disposizione.bmp")
+            immagine.immagine = immagineDaFile(dirImage & "\Immagini\Disposizione.bmp")
             immagine.scala = 4
 
 

@@ -736,10 +736,10 @@ Module A2_Joint_ScarpaInterna
                 Dim Ampiezze() As Short = {300, 60, 60, 110}
 
                 abilitaStampa = True
-                ' Image.FromFile throws if the file is absent. Inside this Try, that resets
+                ' immagineDaFile throws if the file is absent. Inside this Try, that resets
                 ' calcoloEseguitoJoint and returns False after the grids may already have been
                 ' partly written.
-                immagineBMF.immagine = Image.FromFile(dirImage & "\Immagini\BMF help.png")
+                immagineBMF.immagine = immagineDaFile(dirImage & "\Immagini\BMF help.png")
                 immagineBMF.scala = 2
 
                 scriveSuDGWJoint(scheda.dgw_risultati, JointStampaPrincChiodi, stringaIntestazione, Ampiezze)
@@ -771,11 +771,11 @@ Module A2_Joint_ScarpaInterna
         ' other than 1–3 leave ImmagineStampa1 unchanged.
         Select Case ScarpaInternaGlobale.ncP
             Case 1
-                ImmagineStampa1 = Image.FromFile(dirImage & "\Immagini\BMF1.bmp")
+                ImmagineStampa1 = immagineDaFile(dirImage & "\Immagini\BMF1.bmp")
             Case 2
-                ImmagineStampa1 = Image.FromFile(dirImage & "\Immagini\BMF2.bmp")
+                ImmagineStampa1 = immagineDaFile(dirImage & "\Immagini\BMF2.bmp")
             Case 3
-                ImmagineStampa1 = Image.FromFile(dirImage & "\Immagini\BMF3.bmp")
+                ImmagineStampa1 = immagineDaFile(dirImage & "\Immagini\BMF3.bmp")
         End Select
 
         Return True

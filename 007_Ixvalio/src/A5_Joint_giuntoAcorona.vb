@@ -1087,7 +1087,7 @@ Module A5_Joint_giuntoAcorona
 
             '*** scheda giunto 3d ****
 
-            immagineGiuntoCorona.immagine = Image.FromFile(dirImage & "\Immagini\Giunti portale.png")
+            immagineGiuntoCorona.immagine = immagineDaFile(dirImage & "\Immagini\Giunti portale.png")
             immagineGiuntoCorona.scala = 1.5
 
             'scrive ris sintesi

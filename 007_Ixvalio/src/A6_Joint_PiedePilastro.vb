@@ -123,15 +123,15 @@ Module A6_Joint_PiedePilastro
         Select Case tipo
             Case Ixvalio.A6_Joint_PiedePilastro.tipoCalcoloPiedePilastro.pilastroTubolare
                 ArchivioPiedePilastro.tipoGiunto = Ixvalio.A6_Joint_PiedePilastro.tipoCalcoloPiedePilastro.pilastroTubolare
-                ArchivioPiedePilastro.imgCalcolo = Image.FromFile(dirImage & "\Immagini\Giunto pilastro 1.png")
-                ArchivioPiedePilastro.imgStampa = Image.FromFile(dirImage & "\Immagini\Giunto pilastro 1.png")
-                scheda.pbx_principale.Image = Image.FromFile(dirImage & "\Immagini\Giunto pilastro 1.png")
+                ArchivioPiedePilastro.imgCalcolo = immagineDaFile(dirImage & "\Immagini\Giunto pilastro 1.png")
+                ArchivioPiedePilastro.imgStampa = immagineDaFile(dirImage & "\Immagini\Giunto pilastro 1.png")
+                scheda.pbx_principale.Image = immagineDaFile(dirImage & "\Immagini\Giunto pilastro 1.png")
 
             Case Ixvalio.A6_Joint_PiedePilastro.tipoCalcoloPiedePilastro.pilastroCroce
                 ArchivioPiedePilastro.tipoGiunto = Ixvalio.A6_Joint_PiedePilastro.tipoCalcoloPiedePilastro.pilastroCroce
-                ArchivioPiedePilastro.imgCalcolo = Image.FromFile(dirImage & "\Immagini\Giunto pilastro 2.png")
-                ArchivioPiedePilastro.imgStampa = Image.FromFile(dirImage & "\Immagini\Giunto pilastro 2.png")
-                scheda.pbx_principale.Image = Image.FromFile(dirImage & "\Immagini\Giunto pilastro 2.png")
+                ArchivioPiedePilastro.imgCalcolo = immagineDaFile(dirImage & "\Immagini\Giunto pilastro 2.png")
+                ArchivioPiedePilastro.imgStampa = immagineDaFile(dirImage & "\Immagini\Giunto pilastro 2.png")
+                scheda.pbx_principale.Image = immagineDaFile(dirImage & "\Immagini\Giunto pilastro 2.png")
         End Select
     End Sub
     ''' <summary>

@@ -2210,8 +2210,7 @@ Module A7_Joint_GiuntoAginocchio
     End Function
     ''' <summary>
     ''' Loads the picture of the chosen joint type and assigns the two plate-type icons to the radio
-    ''' buttons, then lays out the input fields. Image.FromFile keeps the file open while the image
-    ''' is in use.
+    ''' buttons, then lays out the input fields.
     ''' </summary>
     Public Sub GestioneGINOCCHIO(ByVal coll As TipigiuntiGINOCCHIO, ByVal scheda As FormJoint)
         Dim nomeFile As String = ""
@@ -2229,7 +2228,7 @@ Module A7_Joint_GiuntoAginocchio
                 scheda.rdb_WSpiastraTP2.ImageIndex = 3
         End Select
         scheda.pbx_principale.SizeMode = PictureBoxSizeMode.StretchImage
-        scheda.pbx_principale.Image = Image.FromFile(Dir_Immagini & nomeFile)
+        scheda.pbx_principale.Image = immagineDaFile(Dir_Immagini & nomeFile)
 
         Call settaLayoutGINOCCHIO(scheda, coll)
     End Sub
@@ -2649,13 +2648,13 @@ Module A7_Joint_GiuntoAginocchio
         Select Case ArchivioGiuntoGINOCCHIO.TipoPiastra
 
             Case tipiPiastraGINOCCHIO.DritaUnica
-                immagineGiunto.immagine = Image.FromFile(Dir_Immagini & "CONFIGURAZIONI GG-01.jpg")
+                immagineGiunto.immagine = immagineDaFile(Dir_Immagini & "CONFIGURAZIONI GG-01.jpg")
             Case tipiPiastraGINOCCHIO.DrittaSciolta
-                immagineGiunto.immagine = Image.FromFile(Dir_Immagini & "CONFIGURAZIONI GG-02.jpg")
+                immagineGiunto.immagine = immagineDaFile(Dir_Immagini & "CONFIGURAZIONI GG-02.jpg")
             Case tipiPiastraGINOCCHIO.ginocchioDistribuzioneH
-                immagineGiunto.immagine = Image.FromFile(Dir_Immagini & "CONFIGURAZIONI GG-03.jpg")
+                immagineGiunto.immagine = immagineDaFile(Dir_Immagini & "CONFIGURAZIONI GG-03.jpg")
             Case tipiPiastraGINOCCHIO.ginocchioDistribuzioneO
-                immagineGiunto.immagine = Image.FromFile(Dir_Immagini & "CONFIGURAZIONI GG-04.jpg")
+                immagineGiunto.immagine = immagineDaFile(Dir_Immagini & "CONFIGURAZIONI GG-04.jpg")
         End Select
         scheda.pbx_principale.Image = immagineGiunto.immagine
     End Sub

@@ -20,7 +20,7 @@ Public Class Form_opzioniJoint
         Dim apri As New OpenFileDialog
         apri.Filter = "Immagini|*.bmp;*.jpg;*.png;*.gif"
         If apri.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            pbx_logo.Image = Image.FromFile(apri.FileName)
+            pbx_logo.Image = immagineDaFile(apri.FileName)
         End If
     End Sub
 

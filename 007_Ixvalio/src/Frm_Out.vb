@@ -418,7 +418,7 @@ Public Class Frm_Out
 
         ' Pages are read from Output1.jpg upward, one file per PrintPage call; the bitmap is
         ' disposed at the end of the call.
-        Dim img As Bitmap = DirectCast(Image.FromFile(DirOutputJoint & "Output" & Format(i, "0") & ".jpg"), Bitmap)
+        Dim img As Bitmap = DirectCast(immagineDaFile(DirOutputJoint & "Output" & Format(i, "0") & ".jpg"), Bitmap)
         e.Graphics.DrawImage(img, 20, 20)
 
 

@@ -129,7 +129,7 @@ Public Class Frm_stampa
             totalWidth = temp
         End If
         Dim oImage As Bitmap
-        oImage = Image.FromFile(DirOutputJoint & "Output" & Format(i, "0") & ".jpg")
+        oImage = immagineDaFile(DirOutputJoint & "Output" & Format(i, "0") & ".jpg")
         e.Graphics.DrawImage(oImage, 20, 20)
         If i < temp_calcolo.pagine_output Then
             i += 1
@@ -138,8 +138,7 @@ Public Class Frm_stampa
             i = 1
             e.HasMorePages = False
         End If
-        ' Image.FromFile keeps the jpg locked until the image is disposed. Releasing it here lets
-        ' a later run rewrite or copy the same Output files.
+        ' The image is released here once it has been drawn.
         oImage.Dispose()
     End Sub
 
@@ -377,7 +376,7 @@ Public Class Frm_stampa
                         distY = 20
                         Dim pt_X As Short = 300
                         pt_Y = 150
-                        BMP_definitivo.disegna_immagine(Image.FromFile(dirImage & "\Immagini\Angolare pct.jpg"), pt_X, pt_Y, 2.3F)
+                        BMP_definitivo.disegna_immagine(immagineDaFile(dirImage & "\Immagini\Angolare pct.jpg"), pt_X, pt_Y, 2.3F)
                         pt_X = 1500
                         pt_Y = 120
                         BMP_definitivo.disegna_immagine(ferramentaStandardAngolare.imgLato1, pt_X, pt_Y, 1F, , , 700, 900)

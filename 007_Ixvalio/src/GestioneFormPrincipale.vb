@@ -6,10 +6,9 @@ Module GestioneFormPrincipale
 
 		Select Case stringa
 			Case "VitiTFcorr"
-				' Image.FromFile throws if the file is missing and keeps the file open while the
-				' Image exists. The image is kept in immagineCGtuttofiletto so other code can
+				' immagineDaFile throws if the file is missing. The image is kept in immagineCGtuttofiletto so other code can
 				' reuse the same instance.
-				immagineCGtuttofiletto.immagine = Image.FromFile(dirImage & "\immagini\GCtuttofiletto 0.jpg")
+				immagineCGtuttofiletto.immagine = immagineDaFile(dirImage & "\immagini\GCtuttofiletto 0.jpg")
 				scheda.pbx_principale.Image = immagineCGtuttofiletto.immagine
 
 				A41_Joint_vitiTuttoFiletto.AzioniControlloEcalcoloTUTTOFILETTOCorrente(scheda, "ingresso")
@@ -35,7 +34,7 @@ Module GestioneFormPrincipale
 				Catch ex As Exception
 					nAng = 0
 				End Try
-				scheda.pbx_principale.Image = Image.FromFile(dirImage & "\immagini\Angolare 1.jpg")
+				scheda.pbx_principale.Image = immagineDaFile(dirImage & "\immagini\Angolare 1.jpg")
 
 			Case Else
 
@@ -57,8 +56,8 @@ Module GestioneFormPrincipale
 		Select Case calcLL
 			Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.codaDiRondine
 				'impostazioni grafiche scehda
-				scheda.pbx_principale.Image = Image.FromFile(dirImage & "\immagini\coda di rondine.jpg")
-				scheda.pbx_CR.Image = Image.FromFile(dirImage & "\immagini\coda.png")
+				scheda.pbx_principale.Image = immagineDaFile(dirImage & "\immagini\coda di rondine.jpg")
+				scheda.pbx_CR.Image = immagineDaFile(dirImage & "\immagini\coda.png")
 
 				scheda.lbl_CR_beta.Visible = True
 				scheda.txt_CR_beta.Visible = True
@@ -72,11 +71,11 @@ Module GestioneFormPrincipale
 
 			Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.Tenone
 				'impostazioni grafiche scehda
-				scheda.pbx_principale.Image = Image.FromFile(dirImage & "\immagini\Tenone.png")
+				scheda.pbx_principale.Image = immagineDaFile(dirImage & "\immagini\Tenone.png")
 				' If neither tenon shape is selected, pbx_CR keeps the image it already had.
 				Select Case True
-					Case scheda.rdb_CR_tenCur.Checked : scheda.pbx_CR.Image = Image.FromFile(dirImage & "\immagini\teno.png")
-					Case scheda.rdb_CR_tenRet.Checked : scheda.pbx_CR.Image = Image.FromFile(dirImage & "\immagini\tenoR.png")
+					Case scheda.rdb_CR_tenCur.Checked : scheda.pbx_CR.Image = immagineDaFile(dirImage & "\immagini\teno.png")
+					Case scheda.rdb_CR_tenRet.Checked : scheda.pbx_CR.Image = immagineDaFile(dirImage & "\immagini\tenoR.png")
 				End Select
 
 				scheda.lbl_CR_beta.Visible = False
@@ -507,17 +506,17 @@ Module GestioneFormPrincipale
 
 			Select Case tipo
 				Case 1
-					immagineGiunto.immagine = Image.FromFile(dirImage & "\Immagini\Giunto L+A+L P.png")
-					immagineGiuntoSTA.immagine = Image.FromFile(dirImage & "\Immagini\Giunto L+A+L P(sta).jpg")
+					immagineGiunto.immagine = immagineDaFile(dirImage & "\Immagini\Giunto L+A+L P.png")
+					immagineGiuntoSTA.immagine = immagineDaFile(dirImage & "\Immagini\Giunto L+A+L P(sta).jpg")
 				Case 2
-					immagineGiunto.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LAL P.png")
-					immagineGiuntoSTA.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LAL P(sta).jpg")
+					immagineGiunto.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LAL P.png")
+					immagineGiuntoSTA.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LAL P(sta).jpg")
 				Case 3
-					immagineGiunto.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LTL P.png")
-					immagineGiuntoSTA.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LTL P(sta).jpg")
+					immagineGiunto.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LTL P.png")
+					immagineGiuntoSTA.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LTL P(sta).jpg")
 				Case 4
-					immagineGiunto.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LLL P.png")
-					immagineGiuntoSTA.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LLL P(sta).jpg")
+					immagineGiunto.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LLL P.png")
+					immagineGiuntoSTA.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LLL P(sta).jpg")
 				Case 5
 			End Select
 		Else
@@ -540,17 +539,17 @@ Module GestioneFormPrincipale
 
 			Select Case tipo
 				Case 1
-					immagineGiunto.immagine = Image.FromFile(dirImage & "\Immagini\Giunto L+A+L B.png")
-					immagineGiuntoSTA.immagine = Image.FromFile(dirImage & "\Immagini\Giunto L+A+L B(sta).jpg")
+					immagineGiunto.immagine = immagineDaFile(dirImage & "\Immagini\Giunto L+A+L B.png")
+					immagineGiuntoSTA.immagine = immagineDaFile(dirImage & "\Immagini\Giunto L+A+L B(sta).jpg")
 				Case 2
-					immagineGiunto.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LAL B.png")
-					immagineGiuntoSTA.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LAL B(sta).jpg")
+					immagineGiunto.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LAL B.png")
+					immagineGiuntoSTA.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LAL B(sta).jpg")
 				Case 3
-					immagineGiunto.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LTL B.png")
-					immagineGiuntoSTA.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LTL B(sta).jpg")
+					immagineGiunto.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LTL B.png")
+					immagineGiuntoSTA.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LTL B(sta).jpg")
 				Case 4
-					immagineGiunto.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LLL B.png")
-					immagineGiuntoSTA.immagine = Image.FromFile(dirImage & "\Immagini\Giunto LLL B(sta).jpg")
+					immagineGiunto.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LLL B.png")
+					immagineGiuntoSTA.immagine = immagineDaFile(dirImage & "\Immagini\Giunto LLL B(sta).jpg")
 				' Type 5 takes only the bolt diameter. The depth field and washer row are hidden,
 				' and the diameter box moves to 317.
 				Case 5
@@ -561,8 +560,8 @@ Module GestioneFormPrincipale
 					scheda.lbl_G6.Visible = False : scheda.txt_G6dr.Visible = False : scheda.lbl_G6m.Visible = False
 
 
-					immagineGiunto.immagine = Image.FromFile(dirImage & "\Immagini\Giunto ALA B.png")
-					immagineGiuntoSTA.immagine = Image.FromFile(dirImage & "\Immagini\Giunto ALA B(sta).jpg")
+					immagineGiunto.immagine = immagineDaFile(dirImage & "\Immagini\Giunto ALA B.png")
+					immagineGiuntoSTA.immagine = immagineDaFile(dirImage & "\Immagini\Giunto ALA B(sta).jpg")
 
 			End Select
 		End If

@@ -23,9 +23,8 @@ Module GestioneFormZenrotec
         End Select
         pbx_principale.SizeMode = PictureBoxSizeMode.StretchImage
         ' The file is loaded twice, so the preview and the print image are separate objects.
-        ' Image.FromFile keeps each file open while its image is alive.
-        pbx_principale.Image = Image.FromFile(Dichiarazioni_Zenrotec.DirImmaginiZenrotec & dir)
-        Dichiarazioni.ImmagineStampa1 = Image.FromFile(Dichiarazioni_Zenrotec.DirImmaginiZenrotec & dir)
+        pbx_principale.Image = immagineDaFile(Dichiarazioni_Zenrotec.DirImmaginiZenrotec & dir)
+        Dichiarazioni.ImmagineStampa1 = immagineDaFile(Dichiarazioni_Zenrotec.DirImmaginiZenrotec & dir)
     End Sub
 
     ''' <summary>

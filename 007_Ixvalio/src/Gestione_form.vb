@@ -104,7 +104,7 @@ Module Gestione_form
             ' Clearing first means a failed load leaves an empty picture rather than the previous
             ' screw's image.
             pbx_imgVite.Image = Nothing
-            pbx_imgVite.Image = Image.FromFile(Dichiarazioni.Dir_supporto & viti_.ArchivioCatalogi.catalogo(indice).FileGraph)
+            pbx_imgVite.Image = immagineDaFile(Dichiarazioni.Dir_supporto & viti_.ArchivioCatalogi.catalogo(indice).FileGraph)
         Catch
             pbx_imgVite.Image = Nothing
         End Try

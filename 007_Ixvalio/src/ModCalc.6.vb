@@ -440,10 +440,10 @@ Partial Module ModCalc
         End Select
 
         pbx_principale.SizeMode = PictureBoxSizeMode.StretchImage
-        ' dirImage must be set before this call. Image.FromFile throws if the file is missing. The
+        ' dirImage must be set before this call. immagineDaFile throws if the file is missing. The
         ' second load gives the print image its own Image object, separate from the picture box.
-        pbx_principale.Image = Image.FromFile(dirImage & "\Immagini\" & stringa_img)
-        ImmagineStampa1 = Image.FromFile(dirImage & "\Immagini\" & stringa_img)
+        pbx_principale.Image = immagineDaFile(dirImage & "\Immagini\" & stringa_img)
+        ImmagineStampa1 = immagineDaFile(dirImage & "\Immagini\" & stringa_img)
 
     End Sub
 

@@ -537,7 +537,7 @@ Partial Public Class RitegniExc
         If IsNothing(picCon) = False Then
             If IsNothing(picCon(lato)) = False Then
                 Try
-                    picCon(lato).Image = Image.FromFile(Dir_supporto & ritegnoSelezionato.Lato(lato).connettori.img)
+                    picCon(lato).Image = immagineDaFile(Dir_supporto & ritegnoSelezionato.Lato(lato).connettori.img)
                 Catch
                     picCon(lato).Image = Nothing
                 End Try

@@ -22,7 +22,7 @@ Public Class Scrivi_su_bmp
     ''' <summary>
     ''' This single template image is the drawing surface for every page.
     ''' </summary>
-    Dim LayoutFile As System.Drawing.Image = System.Drawing.Image.FromFile(Dir_supporto & "Layoutfile.jpg")
+    Dim LayoutFile As System.Drawing.Image = immagineDaFile(Dir_supporto & "Layoutfile.jpg")
     Dim flag_pieDiPag As Boolean
     Dim LogoFile As System.Drawing.Image
     Dim l_logo As Short = 381
@@ -717,7 +717,7 @@ Public Class Scrivi_su_bmp
         If pos > margine_inf Then
             ' outDirectory is joined without a separator, so it must end with one. The page is
             ' saved as prefix plus page number, for example "Output3.jpg".
-            LayoutFile.Save(outDirectory & nomeFileOutput & ".jpg")
+            salvaImmagine(LayoutFile, outDirectory & nomeFileOutput & ".jpg")
             pagina += 1
             nomeFileOutput = prefissoNomeFile & Format(pagina, "0")
             ' The same template image is reused for every page: it is cleared to white here, then
@@ -740,7 +740,7 @@ Public Class Scrivi_su_bmp
     ''' step.
     ''' </summary>
     Sub cambioPagina()
-        LayoutFile.Save(outDirectory & nomeFileOutput & ".jpg")
+        salvaImmagine(LayoutFile, outDirectory & nomeFileOutput & ".jpg")
         pagina += 1
         nomeFileOutput = prefissoNomeFile & Format(pagina, "0")
         dispositivo.Clear(Color.White)
@@ -871,7 +871,7 @@ Public Class Scrivi_su_bmp
     ''' drawing is possible.
     ''' </summary>
     Sub chiudi()
-        LayoutFile.Save(outDirectory & nomeFileOutput & ".jpg")
+        salvaImmagine(LayoutFile, outDirectory & nomeFileOutput & ".jpg")
         LayoutFile.Dispose()
         dispositivo.Dispose()
     End Sub

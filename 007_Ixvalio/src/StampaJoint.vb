@@ -128,7 +128,7 @@ Module StampaJoint
                             ' Each connector picture is loaded inside its own Try. A missing file
                             ' then only drops the picture (Figura stays False) instead of ending
                             ' the whole report in the outer Catch.
-                            fileBitmap = Image.FromFile(Dir_relazioneJoint & "C_Chiodo liscio.bmp")
+                            fileBitmap = immagineDaFile(Dir_relazioneJoint & "C_Chiodo liscio.bmp")
                             Figura = True
                         Catch
                             Figura = False
@@ -140,7 +140,7 @@ Module StampaJoint
                         cls_bmp.scrive_stringa(strInput, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note)
                         'disegna immagine bmp
                         Try
-                            fileBitmap = Image.FromFile(Dir_relazioneJoint & "C_Chiodo AM.bmp")
+                            fileBitmap = immagineDaFile(Dir_relazioneJoint & "C_Chiodo AM.bmp")
                             Figura = True
                         Catch
                             Figura = False
@@ -152,7 +152,7 @@ Module StampaJoint
                         cls_bmp.scrive_stringa(strInput, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note)
                         'disegna immagine bmp
                         Try
-                            fileBitmap = Image.FromFile(Dir_relazioneJoint & "C_Graffa.bmp")
+                            fileBitmap = immagineDaFile(Dir_relazioneJoint & "C_Graffa.bmp")
                             Figura = True
                         Catch
                             Figura = False
@@ -170,7 +170,7 @@ Module StampaJoint
                             cls_bmp.scrive_stringa(strInput, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note)
                             'disegna immagine bmp
                             Try
-                                fileBitmap = Image.FromFile(Dir_relazioneJoint & "C_vite legno.bmp")
+                                fileBitmap = immagineDaFile(Dir_relazioneJoint & "C_vite legno.bmp")
                                 Figura = True
                             Catch
                                 Figura = False
@@ -189,7 +189,7 @@ Module StampaJoint
                             cls_bmp.scrive_stringa(strInput, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note)
                             'disegna immagine bmp
                             Try
-                                fileBitmap = Image.FromFile(Dir_relazioneJoint & .viti.viteCorrente.FileGraph)
+                                fileBitmap = immagineDaFile(Dir_relazioneJoint & .viti.viteCorrente.FileGraph)
                                 Figura = True
                             Catch
                                 Figura = False
@@ -202,7 +202,7 @@ Module StampaJoint
                         cls_bmp.scrive_stringa(strInput, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note)
                         'disegna immagine bmp
                         Try
-                            fileBitmap = Image.FromFile(Dir_relazioneJoint & "C_perno.bmp")
+                            fileBitmap = immagineDaFile(Dir_relazioneJoint & "C_perno.bmp")
                             Figura = True
                         Catch
                             Figura = False
@@ -223,7 +223,7 @@ Module StampaJoint
                         cls_bmp.scrive_stringa(strInput, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note)
                         'disegna immagine bmp
                         Try
-                            fileBitmap = Image.FromFile(Dir_relazioneJoint & "C_bullone.bmp")
+                            fileBitmap = immagineDaFile(Dir_relazioneJoint & "C_bullone.bmp")
                             Figura = True
                         Catch
                             Figura = False
@@ -569,7 +569,7 @@ Module StampaJoint
                 strInput = "Giunto piede pilastro "
                 ' This drawing is loaded inside the outer Try. A missing file stops the report
                 ' before any body text is written.
-                fileBitmap = Image.FromFile(Dir_relazioneJoint & "Giunto pilastro 0.png")
+                fileBitmap = immagineDaFile(Dir_relazioneJoint & "Giunto pilastro 0.png")
                 cls_bmp.scrive_titoloParagrafo(strInput, New Font(font_W, hTitolo), Brushes.Black, 0, 2)
                 offimage = 150
                 Dim startHeightImage1 As Single = cls_bmp.y
@@ -830,7 +830,7 @@ Module StampaJoint
                 strInput = "Staffa interna generica"
                 ' A missing drawing throws inside the outer Try and ends the report before the
                 ' title.
-                fileBitmap = Image.FromFile(Dir_relazioneJoint & "Scarpa interna.png")
+                fileBitmap = immagineDaFile(Dir_relazioneJoint & "Scarpa interna.png")
                 cls_bmp.scrive_titoloParagrafo(strInput, New Font(font_W, hTitolo), Brushes.Black, 0, 2)
                 Dim offimage As Single = 150
                 Dim startHeightImage1 As Single = cls_bmp.y
@@ -1086,19 +1086,19 @@ Module StampaJoint
                 ' leaves fileBitmap as Nothing and the title without a suffix.
                 Select Case .tipoGiunto
                     Case GiuntiGenerici.lameTrave
-                        fileBitmap = Image.FromFile(dirImage & "\Immagini\Giunto ALA B(sta).jpg")
+                        fileBitmap = immagineDaFile(dirImage & "\Immagini\Giunto ALA B(sta).jpg")
                         strInput = strInput & "(Doppia lama con trave interna)"
                     Case GiuntiGenerici.TraveLama
-                        fileBitmap = Image.FromFile(dirImage & "\Immagini\Giunto L+A+L B(sta).jpg")
+                        fileBitmap = immagineDaFile(dirImage & "\Immagini\Giunto L+A+L B(sta).jpg")
                         strInput = strInput & "(Trave con lama interna)"
                     Case GiuntiGenerici.TraviLama
-                        fileBitmap = Image.FromFile(dirImage & "\Immagini\Giunto LAL B(sta).jpg")
+                        fileBitmap = immagineDaFile(dirImage & "\Immagini\Giunto LAL B(sta).jpg")
                         strInput = strInput & "(Doppia trave con lama interna)"
                     Case GiuntiGenerici.TraviTrave
-                        fileBitmap = Image.FromFile(dirImage & "\Immagini\Giunto LLL B(sta).jpg")
+                        fileBitmap = immagineDaFile(dirImage & "\Immagini\Giunto LLL B(sta).jpg")
                         strInput = strInput & "(Doppia trave con trave interna)"
                     Case GiuntiGenerici.TraviTubo
-                        fileBitmap = Image.FromFile(dirImage & "\Immagini\Giunto LTL B(sta).jpg")
+                        fileBitmap = immagineDaFile(dirImage & "\Immagini\Giunto LTL B(sta).jpg")
                         strInput = strInput & "(Doppia trave con tubolare interno)"
                 End Select
                 cls_bmp.scrive_titoloParagrafo(strInput, New Font(font_W, hTitolo), Brushes.Black, 0, 2)
@@ -1421,9 +1421,9 @@ Module StampaJoint
     Public Function ScriveIntestazioneJoint(ByVal cls_bmp As Scrivi_su_bmp, ByVal generali As Dichiarazioni.DatiGenerali) As Single
 
         Dim fileImage As Image
-        ' Image.FromFile throws if the file is missing or is not a valid image. Nothing in this
+        ' immagineDaFile throws if the file is missing or is not a valid image. Nothing in this
         ' function catches it.
-        fileImage = Image.FromFile(Dir_relazioneJoint & "Melmeno pagina.bmp")
+        fileImage = immagineDaFile(Dir_relazioneJoint & "Melmeno pagina.bmp")
         cls_bmp.disegna_immagineSfondo(fileImage)
 
         ' With the project data excluded, no text is written and y is simply fixed at 220. The
@@ -1574,7 +1574,7 @@ Module StampaJoint
                 'prima pagina stampa 
                 strInput = "Ancoraggio correnti con viti tutto filetto"
                 ' A missing drawing throws inside the outer Try and ends the report early.
-                fileBitmap = Image.FromFile(Dir_relazioneJoint & "GCtuttofiletto 0.jpg")
+                fileBitmap = immagineDaFile(Dir_relazioneJoint & "GCtuttofiletto 0.jpg")
 
                 cls_bmp.scrive_titoloParagrafo(strInput, New Font(font_W, hTitolo), Brushes.Black, 0, 2)
                 Dim offimage As Single = 150
@@ -1599,7 +1599,7 @@ Module StampaJoint
                 offimage = 150
                 ' The screw picture is loaded without a local Try. A missing FileGraph file
                 ' therefore ends the report in the outer Catch.
-                fileBitmap2 = Image.FromFile(Dir_relazioneJoint & .viti.viteCorrente.FileGraph)
+                fileBitmap2 = immagineDaFile(Dir_relazioneJoint & .viti.viteCorrente.FileGraph)
                 ' The screw picture is placed 150 below the current line in the right column.
                 cls_bmp.disegna_immagine(fileBitmap2, col_note, offimage + cls_bmp.y, 1.0, , , 1250, 200)
                 offimage = 250
@@ -1774,7 +1774,7 @@ Module StampaJoint
                 cls_bmp.y = cls_bmp.y + offy - 150
                 'prima pagina stampa 
                 strInput = "Giunto a corona portale"
-                fileBitmap = Image.FromFile(Dir_relazioneJoint & "Giunti portale.png")
+                fileBitmap = immagineDaFile(Dir_relazioneJoint & "Giunti portale.png")
                 cls_bmp.scrive_titoloParagrafo(strInput, New Font(font_W, hTitolo), Brushes.Black, 0, 2)
                 Dim offimage As Single = 150
                 Dim startHeightImage1 As Single = cls_bmp.y
@@ -2015,16 +2015,16 @@ Module StampaJoint
 
                 Select Case .TipoPiastra
                     Case A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.DritaUnica
-                        fileBitmap = Image.FromFile(Dir_Immagini & "CONFIGURAZIONI GG-01.jpg")
+                        fileBitmap = immagineDaFile(Dir_Immagini & "CONFIGURAZIONI GG-01.jpg")
                         commentoSTRPuntone = "Giunto di continuità  con piastra sagomata "
                     Case A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.DrittaSciolta
-                        fileBitmap = Image.FromFile(Dir_Immagini & "CONFIGURAZIONI GG-02.jpg")
+                        fileBitmap = immagineDaFile(Dir_Immagini & "CONFIGURAZIONI GG-02.jpg")
                         commentoSTRPuntone = "Giunto di continuità  con piastre distinte "
                     Case A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.ginocchioDistribuzioneH
-                        fileBitmap = Image.FromFile(Dir_Immagini & "CONFIGURAZIONI GG-03.jpg")
+                        fileBitmap = immagineDaFile(Dir_Immagini & "CONFIGURAZIONI GG-03.jpg")
                         commentoSTRPuntone = "Giunto a ginocchio con disposizione a H "
                     Case A7_Joint_GiuntoAginocchio.tipiPiastraGINOCCHIO.ginocchioDistribuzioneO
-                        fileBitmap = Image.FromFile(Dir_Immagini & "CONFIGURAZIONI GG-04.jpg")
+                        fileBitmap = immagineDaFile(Dir_Immagini & "CONFIGURAZIONI GG-04.jpg")
                         commentoSTRPuntone = "Giunto a ginocchio a matrice compatta "
 
                 End Select
@@ -2310,7 +2310,7 @@ Module StampaJoint
                 strInput = "Angolare (analisi da normativa)"
                 ' The drawing file name comes from the selected bracket and is looked up under
                 ' Dir_supporto.
-                fileBitmap = Image.FromFile(Dir_supporto & .AngolareStandard.ritegnoSelezionato.immagine)
+                fileBitmap = immagineDaFile(Dir_supporto & .AngolareStandard.ritegnoSelezionato.immagine)
 
                 cls_bmp.scrive_titoloParagrafo(strInput, New Font(font_W, hTitolo), Brushes.Black, 0, 2)
                 Dim offimage As Single = 150
@@ -2518,15 +2518,15 @@ Module StampaJoint
                 ' also on whether it is curved or straight.
                 Select Case .tipoCalcolo
                     Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.codaDiRondine
-                        fileBitmap = Image.FromFile(Dir_relazioneJoint & "Coda di rondine.png")
-                        fileBitmapTipoCoda = Image.FromFile(Dir_relazioneJoint & "Coda.png")
+                        fileBitmap = immagineDaFile(Dir_relazioneJoint & "Coda di rondine.png")
+                        fileBitmapTipoCoda = immagineDaFile(Dir_relazioneJoint & "Coda.png")
                     Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.Tenone
-                        fileBitmap = Image.FromFile(Dir_relazioneJoint & "Tenone.png")
+                        fileBitmap = immagineDaFile(Dir_relazioneJoint & "Tenone.png")
                         Select Case .tipoTenone
                             Case A8_Joint_LegnoLegno.tipoGeometriaTenone.curvo
-                                fileBitmapTipoCoda = Image.FromFile(Dir_relazioneJoint & "teno.png")
+                                fileBitmapTipoCoda = immagineDaFile(Dir_relazioneJoint & "teno.png")
                             Case A8_Joint_LegnoLegno.tipoGeometriaTenone.retto
-                                fileBitmapTipoCoda = Image.FromFile(Dir_relazioneJoint & "tenoR.png")
+                                fileBitmapTipoCoda = immagineDaFile(Dir_relazioneJoint & "tenoR.png")
                         End Select
                 End Select
 
@@ -2539,7 +2539,7 @@ Module StampaJoint
                 ' Both are aligned with the top of the main drawing through startHeightImage1, not
                 ' with the current y.
                 cls_bmp.disegna_immagine(fileBitmapTipoCoda, 1300, offimage + startHeightImage1, 1.0, , , 500)
-                Dim img As Image = Image.FromFile(Dir_relazioneJoint & "piani verifica.png")
+                Dim img As Image = immagineDaFile(Dir_relazioneJoint & "piani verifica.png")
 
                 offimage = 150
                 cls_bmp.disegna_immagine(img, 2000, offimage + startHeightImage1, 1.0, , , 920, 540)

@@ -191,4 +191,22 @@ Module Utilità
         Return lista
     End Function
 
+    ''' <summary>
+    ''' Legge un'immagine attraverso il file system del runtime, che sotto Mono (MONO_IOMAP) riconosce
+    ''' i separatori "\" e le maiuscole dei percorsi; Image.FromFile passa il percorso alla libreria
+    ''' grafica così com'è. Il file non resta aperto.
+    ''' </summary>
+    Public Function immagineDaFile(ByVal percorso As String) As Image
+        Return Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(percorso)))
+    End Function
+
+    ''' <summary>
+    ''' Salva un'immagine jpg attraverso il file system del runtime, come immagineDaFile la legge.
+    ''' </summary>
+    Public Sub salvaImmagine(ByVal img As Image, ByVal percorso As String)
+        Using fs As New IO.FileStream(percorso, IO.FileMode.Create)
+            img.Save(fs, Imaging.ImageFormat.Jpeg)
+        End Using
+    End Sub
+
 End Module
