@@ -88,15 +88,17 @@ Partial Public Class FormJoint
             btn_salvaCome_Click(btn_salvaCome, e)
             Exit Sub
         End If
-        caricaDatiGeneraliJoint(True, DTP_data.Value, txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
+        registraDatiGenerali(True)
         salvaJoint(r.nomefile)
     End Sub
 
     ''' <summary>
     ''' Frm_stampa in modo salvataggio (il suo pannello di salvataggio) o in anteprima (le pagine
-    ''' della scheda attiva in Frm_Out).
+    ''' della scheda attiva in Frm_Out). Frm_stampa parte dai dati generali dell'archivio della
+    ''' scheda, che qui ricevono quelli del form.
     ''' </summary>
     Private Sub btn_salvaCome_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_salvaCome.Click, btn_anteprima_0.Click
+        registraDatiGenerali(False)
         Dim f As New Frm_stampa
         If sender Is btn_anteprima_0 Then
             azioneStampaCorrente = azioniStampa.anteprima
@@ -105,6 +107,7 @@ Partial Public Class FormJoint
         Else
             azioneStampaCorrente = azioniStampa.salvataggio
             f.ShowDialog()
+            f.Dispose()
         End If
     End Sub
 
@@ -112,8 +115,15 @@ Partial Public Class FormJoint
         cancellaDatiGeneraliJoint(Me)
     End Sub
 
-    Private Sub btn_help_0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_help_0.Click, btn_helpDist.Click
-        apriDocumentoPdf(docDaAprire.FileHelp)
+    ''' <summary>
+    ''' I documenti: la guida, l'ETA delle viti (Button1) e la documentazione dei prodotti (Button8).
+    ''' </summary>
+    Private Sub btn_help_0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_help_0.Click, btn_helpDist.Click, Button1.Click, Button8.Click
+        apriDocumentoPdf(If(sender Is Button1, docDaAprire.EtaViti, If(sender Is Button8, docDaAprire.FileLink, docDaAprire.FileHelp)))
+    End Sub
+
+    Private Sub Button19_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button19.Click
+        VPL_1.ZoomFit()
     End Sub
 
     ''' <summary>

@@ -2,7 +2,7 @@
 ''' Gestori degli input delle schede di calcolo. Ogni casella, scelta o combo di una scheda rilancia
 ''' il controllo e calcolo della sua scheda, come fanno i gestori di FormJoint.2.vb, dopo aver
 ''' aggiornato le variabili che solo queste scelte impostano (acciai, contrasto, tipo di giunto
-''' legno-legno, dati della parete).
+''' legno-legno).
 ''' </summary>
 Partial Public Class FormJoint
 
@@ -235,9 +235,9 @@ Partial Public Class FormJoint
     End Sub
 
     ''' <summary>
-    ''' Scheda 8, parete e diaframma. Le scelte vanno in VNCParete all'inverso di A9_apriPareteDaFile
-    ''' e mostrano il pannello o la pagina che le riguarda; i materiali e i dati dalle combo si
-    ''' leggono dopo il controllo di caricamento, perché a quel punto le combo hanno il loro Tag.
+    ''' Scheda 8, parete e diaframma. AzioniControlloEcalcoloParete legge la scheda in VNCParete;
+    ''' qui le scelte mostrano il pannello (telaio o crosslam) e le pagine dei ritegni che le
+    ''' riguardano, e l'azienda scelta carica i suoi ritegni.
     ''' </summary>
     Private Sub InputParete_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
         TextBox31.TextChanged, txt_PareteFo1.TextChanged, txt_PareteFo2.TextChanged, txt_PareteFv1_SLV.TextChanged, _
@@ -261,50 +261,14 @@ Partial Public Class FormJoint
         cmb_Parete_RIT1ancoranteL2CA.SelectedIndexChanged, cmb_Parete_RIT2ancoranteL1.SelectedIndexChanged, cmb_Parete_RIT2ancoranteL1direz.SelectedIndexChanged, _
         cmb_Parete_RIT2ancoranteL2.SelectedIndexChanged, cmb_preselezione1_0.SelectedIndexChanged, cmb_preselezione2_0.SelectedIndexChanged, _
         cmb_preselezione3_0.SelectedIndexChanged, Button5.Click
-        With VNCParete
-            If TypeOf sender Is RadioButton AndAlso sender.Checked Then
-                Select Case CStr(sender.Name)
-                    Case "rdb_pareteCL", "rdb_paretePF"
-                        .pareteTipo = If(rdb_pareteCL.Checked, tipiParete.Crosslam, tipiParete.PlatformFrame)
-                        pnl_paretiXL.Visible = rdb_pareteCL.Checked
-                        pnl_paretiPF.Visible = rdb_paretePF.Checked
-                    Case "rdb_pareteSingolo" : .pannelli.noPannelli = 1
-                    Case "rdb_pareteDoppio" : .pannelli.noPannelli = 2
-                    Case "rdb_PareteChiodi" : .pannelli.tipoConnessionePannello = tipiConnessionePannello.chiodi
-                    Case "rdb_PareteGraffa" : .pannelli.tipoConnessionePannello = tipiConnessionePannello.graffe
-                    Case "rdb_PareteGraffa30" : .pannelli.tipoConnessionePannello = tipiConnessionePannello.graffe30
-                    Case "rdb_T1", "rdb_T2", "rdb_T3"
-                        .tipoDistribuzione = If(rdb_T1.Checked, tipiDistribuzione.HDang_TAGang, If(rdb_T2.Checked, tipiDistribuzione.HDTAG_ang, tipiDistribuzione.HDang_TAGradice))
-                        Tab_pareteTerra.SelectedIndex = .tipoDistribuzione
-                    Case "rdb_T1_1", "rdb_T2_1"
-                        .tipoDistribuzione = If(rdb_T1_1.Checked, tipiDistribuzione.HDang_TAGang, tipiDistribuzione.HDTAG_ang)
-                        Tab_paretePiano.SelectedIndex = .tipoDistribuzione
-                    Case "rdbPareti_terra", "rdbPareti_piano"
-                        .piano = If(rdbPareti_terra.Checked, piani.terra, piani.nonTerra)
-                        TabPareti_ancorPiano.SelectedIndex = .piano - piani.terra
-                    Case "rdb_aliqCombMIN" : .qualeComb = tipiComb.min
-                    Case "rdb_aliqCombMAX" : .qualeComb = tipiComb.max
-                    Case "rdb_preselezione1lat1_0", "rdb_preselezione1lat2_0" : .lati_Ritegno_1 = If(rdb_preselezione1lat1_0.Checked, 1, 2)
-                    Case "rdb_preselezione2lat1_0", "rdb_preselezione2lat2_0" : .lati_Ritegno_2 = If(rdb_preselezione2lat1_0.Checked, 1, 2)
-                End Select
-            End If
-            If inCarica() Then Exit Sub
-            Select Case CStr(sender.Name)
-                Case "cmb_PareteLegno" : .Legno.indice_Classe = cmb_PareteLegno.Tag(cmb_PareteLegno.SelectedIndex)
-                Case "cmb_PareteLegnoRadice" : .LegnoRadice.indice_Classe = cmb_PareteLegnoRadice.Tag(cmb_PareteLegnoRadice.SelectedIndex)
-                Case "cmb_ParetePannello" : .pannelli.pannello.tipoPannello = cmb_ParetePannello.SelectedIndex
-                Case "cmb_ParetiAcciaioConn" : .pannelli.indiceAcciaioconnettore = cmb_ParetiAcciaioConn.SelectedIndex
-                Case "cmb_pareteCAR2_SLV" : .tipoCar1_SLV = cmb_pareteCAR2_SLV.SelectedIndex
-                Case "cmb_pareteCAR3_SLV" : .tipoCar2_SLV = cmb_pareteCAR3_SLV.SelectedIndex
-                Case "cmb_pareteCAR2_V" : .tipoCar1_V = cmb_pareteCAR2_V.SelectedIndex
-                Case "cmb_pareteCAR3_V" : .tipoCar2_V = cmb_pareteCAR3_V.SelectedIndex
-                Case "cmb_Parete_duttilita" : .duttilita = cmb_Parete_duttilita.SelectedIndex
-                Case "cmb_Pareti_hradice" : .Hradice = Val(cmb_Pareti_hradice.Text)
-                Case "cmb_pareti_aziende"
-                    .indiceAzienda = cmb_pareti_aziende.SelectedIndex
-                    azioniSettaggio_1(Me)
-            End Select
-        End With
+        If TypeOf sender Is RadioButton Then
+            pnl_paretiXL.Visible = rdb_pareteCL.Checked
+            pnl_paretiPF.Visible = Not rdb_pareteCL.Checked
+            Tab_pareteTerra.SelectedIndex = If(rdb_T2.Checked, 1, If(rdb_T3.Checked, 2, 0))
+            Tab_paretePiano.SelectedIndex = If(rdb_T2_1.Checked, 1, 0)
+            TabPareti_ancorPiano.SelectedIndex = If(rdbPareti_piano.Checked, 1, 0)
+        End If
+        If sender Is cmb_pareti_aziende And Not inCarica() Then azioniSettaggio_1(Me)
         ricalcola(sender, AddressOf AzioniControlloEcalcoloParete)
     End Sub
 
@@ -314,8 +278,15 @@ Partial Public Class FormJoint
     Private Sub DatiGenerali_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
         txt_NomeProgetto.TextChanged, txt_committente.TextChanged, txt_elementoProgetto.TextChanged, txt_indirizzoProgetto.TextChanged, _
         txt_note.TextChanged, txt_operatore.TextChanged, DTP_data.ValueChanged
-        If inCarica() Then Exit Sub
-        caricaDatiGeneraliJoint(False, DTP_data.Value, txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
+        If Not inCarica() Then registraDatiGenerali(False)
+    End Sub
+
+    ''' <summary>
+    ''' Porta i dati generali del form nell'archivio della scheda attiva; con intestazioni anche
+    ''' nell'elenco delle intestazioni recenti (al salvataggio).
+    ''' </summary>
+    Private Sub registraDatiGenerali(ByVal intestazioni As Boolean)
+        caricaDatiGeneraliJoint(intestazioni, DTP_data.Value, txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
     End Sub
 
     ''' <summary>

@@ -210,6 +210,8 @@ Partial Public Class FormJoint
         '   leggo gli eventuali settaggi salvati nell'utimao utilizzo del programma
         '
         LeggiOpzioniJoint()
+        ' le opzioni generali (font di griglie e relazione) seguono quelle di Joint
+        passaOpzioniJoint()
         parLingua = New Gestione_Archivi.ParametriLingua(Dichiarazioni.DirLingueJoint)
         parLingua.settaLingua = opzioniJoint.lingua
 

@@ -505,7 +505,7 @@ Partial Public Class RitegniExc
                     For id = 0 To rit.nTipoConnettori - 1
                         If rit.connettori(id).materiale = sel.materialeSuLato Then comboCon(ilato).Items.Add(rit.connettori(id).descrizione)
                     Next
-                    If IsNothing(labelCon(2 + ilato)) = False Then labelCon(2 + ilato).text = sel.NoConnettoriLato & " fori Ø " & Format(sel.diametroForoConnettoriLato, "0.0")
+                    If IsNothing(labelCon(2 + ilato)) = False Then labelCon(2 + ilato).text = sel.NoConnettoriLato & " fori"
                     If comboCon(ilato).Items.Count > 0 Then
                         SettaIndiceConnettore(comboCon(ilato).Items(0), ilato, 0)
                         comboCon(ilato).SelectedIndex = 0
