@@ -106,8 +106,7 @@ Partial Public Class FormJoint
             f.invioStampa(False)
         Else
             azioneStampaCorrente = azioniStampa.salvataggio
-            f.ShowDialog()
-            f.Dispose()
+            f.Show()
         End If
     End Sub
 
@@ -124,6 +123,13 @@ Partial Public Class FormJoint
 
     Private Sub Button19_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button19.Click
         VPL_1.ZoomFit()
+    End Sub
+
+    ''' <summary>
+    ''' Le viste del giunto 3D usate dal disegno: di lato, dimetrica e trimetrica.
+    ''' </summary>
+    Private Sub Button20_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button20.Click, Button21.Click, Button22.Click
+        VPL_1.SetView(If(sender Is Button20, viewType.Left, If(sender Is Button21, viewType.Dimetric, viewType.Trimetric)), True, VPL_1.AnimateCamera)
     End Sub
 
     ''' <summary>

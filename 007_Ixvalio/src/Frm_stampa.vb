@@ -12,7 +12,7 @@ Public Class Frm_stampa
         lbl_telutente.Text = opzioniJoint.Telefono
         lbl_EMutente.Text = opzioniJoint.IndirizzoEM
 
-        compilaDatiGeneraliJoint(DTP_data.Text, txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
+        compilaDatiGeneraliJoint(DTP_data.Value, txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
 
         caricaIntestazioni(Me)
 
@@ -60,7 +60,7 @@ Public Class Frm_stampa
         End Select
 
         'carica dati correnti e visualizza nel form
-        caricaDatiGeneraliJoint(False, CDate(DTP_data.Text), txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
+        caricaDatiGeneraliJoint(False, DTP_data.Value, txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
 
         ' Each Stampa routine writes the report pages for the active tab into DirOutputJoint.
         Select Case schedeLavoro.schedaAttiva
@@ -169,7 +169,7 @@ Public Class Frm_stampa
         scriveDatiFile(p_mod)
 
         'salvataggio dati corrente
-        caricaDatiGeneraliJoint(True, CDate(DTP_data.Text), txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
+        caricaDatiGeneraliJoint(True, DTP_data.Value, txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
         ' The header is passed with True only on this save path. The print paths pass False.
         salvaJoint(nomefile)
         ' Reloads the recent headers after saving.
@@ -241,7 +241,7 @@ Public Class Frm_stampa
         Dim valret As Boolean = True
 
         'carica dati correnti e visualizza nel form
-        caricaDatiGeneraliJoint(False, CDate(DTP_data.Text), txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
+        caricaDatiGeneraliJoint(False, DTP_data.Value, txt_NomeProgetto.Text, txt_committente.Text, txt_indirizzoProgetto.Text, txt_operatore.Text, txt_elementoProgetto.Text, txt_note.Text)
         ' Stays 0 when the FerramentaStandard sub-tab matches neither case.
         Dim pagStampa As Short = 0
         Select Case schedeLavoro.schedaAttiva

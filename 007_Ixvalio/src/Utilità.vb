@@ -10,7 +10,7 @@ Module Utilità
     ''' <summary>
     ''' Risultante di due forze e suo angolo (radianti) rispetto alla fibratura.
     ''' </summary>
-    Public Structure composizioneForze
+    <Serializable()> Public Structure composizioneForze
         Dim Risultante As Single
         Dim angoloCONfibre As Single
     End Structure
@@ -19,7 +19,7 @@ Module Utilità
     ''' Momento polare di una griglia di connettori, distanza massima dal baricentro e angolo
     ''' della forza da momento sul connettore più lontano.
     ''' </summary>
-    Public Structure Jp_data
+    <Serializable()> Public Structure Jp_data
         Dim Jp As Single
         Dim d_max As Single
         Dim ang As Single

@@ -9,7 +9,7 @@ Module distanze
     ''' a1 parallelo e a2 perpendicolare alla fibra; a3f/a3c testa sollecitata/scarica, a4f/a4c
     ''' bordo sollecitato/scarico; a3 e a4 quelle che valgono nel caso (di norma le sollecitate).
     ''' </summary>
-    Public Structure distanze_minime
+    <Serializable()> Public Structure distanze_minime
         Dim a1 As Single
         Dim a2 As Single
         Dim a3 As Single
