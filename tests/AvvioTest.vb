@@ -6,8 +6,10 @@ Imports Xunit
 Public Class AvvioTest
     ' Avvio come lo fa il programma: FormJoint mostrata, la sua Load apre AboutJoint, a cui
     ' si risponde OK come farebbe l'utente; le liste si riempiono dai dati installati.
-    <Fact>
-    Public Sub AvvioFormJoint()
+    ''' <summary>
+    ''' FormJoint mostrata sul thread del test; il timer risponde OK ad AboutJoint come l'utente.
+    ''' </summary>
+    Friend Shared Function apriFormJoint() As Ixvalio.FormJoint
         Dim t As New Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
@@ -21,6 +23,12 @@ Public Class AvvioTest
         Finally
             t.Dispose()
         End Try
+        Return scheda
+    End Function
+
+    <Fact>
+    Public Sub AvvioFormJoint()
+        Dim scheda As Ixvalio.FormJoint = apriFormJoint()
         Assert.Equal("Melmeno joint " & Ixvalio.Dichiarazioni.versioneSoftware, scheda.Text)
         Assert.True(scheda.cmb_legno1.Items.Count > 0)
         Assert.True(scheda.cmb_norma_.Items.Count > 0)

@@ -7,28 +7,15 @@ Imports Ixvalio
 <Collection("FormJoint")>
 Public Class PareteTests
 
-    Private Shared scheda As FormJoint
-
     ''' <summary>
     ''' FormJoint caricata (Load riempie le combo), norma EC, dati comuni delle prove: parete 2500 ×
-    ''' 2500, C24, classe di servizio 1, carico permanente 5 kN/m, quote 100 %.
+    ''' 2500, C24, classe di servizio 1, carico permanente 5 kN/m, quote 100 %. Ogni prova ha la sua
+    ''' FormJoint, creata sul proprio thread: i controlli si usano dal thread che li ha creati.
     ''' </summary>
     Private Function apriScheda() As FormJoint
-        If scheda Is Nothing Then
-            ' Load apre AboutJoint modale: il timer risponde OK come l'utente.
-            Dim th As New Threading.Thread(Sub()
-                                               Dim t As New Timer With {.Interval = 300}
-                                               AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of AboutJoint).ToList.ForEach(Sub(a) a.btn_OK.PerformClick())
-                                               t.Start()
-                                               scheda = New FormJoint
-                                               scheda.Show()
-                                               t.Dispose()
-                                           End Sub)
-            th.SetApartmentState(Threading.ApartmentState.STA)
-            th.Start()
-            th.Join()
-        End If
-        Dim f As FormJoint = scheda
+        Dim f As FormJoint = AvvioTest.apriFormJoint()
+        ' il catalogo dei ritegni si apre alla prima visita della scheda della nuova FormJoint
+        VNCParete.ancoraggiPareti = Nothing
         parNorma = New ParametriNormaZenrotec(ParametriNormaZenrotec.norme.EC2009_EU)
         Carica = True
         f.cmb_classeServ8.SelectedIndex = 0
