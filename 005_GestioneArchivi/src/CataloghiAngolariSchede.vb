@@ -443,37 +443,37 @@ Public Class CataloghiAngolariSchede
             Case tiposupporto.ca
                 Select Case azione
                     Case tipiAzione.taglio
-                        resist.Rk = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).RkTaglio
-                        resist.YM = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).yMTaglio
+                        resist.Rk = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).RkTaglio
+                        resist.YM = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).yMTaglio
 
                     Case tipiAzione.trazione
-                        resist.Rk = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).RkTrazione
-                        resist.YM = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).yMTrazione
+                        resist.Rk = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).RkTrazione
+                        resist.YM = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).yMTrazione
 
                     Case tipiAzione.trazioneEtaglio
-                        resist.Rk_ta = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).RkTaglio
-                        resist.YM_ta = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).yMTaglio
+                        resist.Rk_ta = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).RkTaglio
+                        resist.YM_ta = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).yMTaglio
 
 
-                        resist.Rk_tr = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).RkTrazione
-                        resist.YM_tr = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).yMTrazione
+                        resist.Rk_tr = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).RkTrazione
+                        resist.YM_tr = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).yMTrazione
 
                 End Select
                 Dim percResist As Single = 1
                 Select Case ca
                     Case cls_Materiali.parametriCalcestruzzo_EC2.classe.C20_25
-                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).Nrkp20_25
+                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).Nrkp20_25
                     Case cls_Materiali.parametriCalcestruzzo_EC2.classe.C25_30
-                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).Nrkp25_30
+                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).Nrkp25_30
 
                     Case cls_Materiali.parametriCalcestruzzo_EC2.classe.C30_37
-                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).Nrkp30_37
+                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).Nrkp30_37
 
                     Case cls_Materiali.parametriCalcestruzzo_EC2.classe.C35_45, cls_Materiali.parametriCalcestruzzo_EC2.classe.C40_50
-                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).Nrkp40_50
+                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).Nrkp40_50
 
                     Case cls_Materiali.parametriCalcestruzzo_EC2.classe.C50_60
-                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteAltezzaCorrente_).Nrkp50_60
+                        percResist = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).Nrkp50_60
 
                 End Select
                 resist.Rk = resist.Rk * percResist
@@ -483,17 +483,17 @@ Public Class CataloghiAngolariSchede
                 Select Case azione
                     Case tipiAzione.taglio
                         'verifica traverso
-                        resist.Rk = AngolareCorrente.ForiAltezza.fissanti(indexFissanteAltezzaCorrente_).RkTaglioTRAVE
+                        resist.Rk = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).RkTaglioTRAVE
                         resist.YM = 0
                     Case tipiAzione.trazione
                         'verifica traverso
-                        resist.Rk = AngolareCorrente.ForiAltezza.fissanti(indexFissanteAltezzaCorrente_).RkTrazioneTRAVE
+                        resist.Rk = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).RkTrazioneTRAVE
                         resist.YM = 0
                     Case tipiAzione.trazioneEtaglio
                         'verifica traverso
-                        resist.Rk_ta = AngolareCorrente.ForiAltezza.fissanti(indexFissanteAltezzaCorrente_).RkTaglioTRAVE
+                        resist.Rk_ta = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).RkTaglioTRAVE
                         resist.YM_ta = 0
-                        resist.Rk_tr = AngolareCorrente.ForiAltezza.fissanti(indexFissanteAltezzaCorrente_).RkTrazioneTRAVE
+                        resist.Rk_tr = AngolareCorrente.ForiBase.fissanti(indexFissanteBaseCorrente_).RkTrazioneTRAVE
                         resist.YM_tr = 0
                 End Select
         End Select
