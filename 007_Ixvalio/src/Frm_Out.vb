@@ -62,7 +62,7 @@ Public Class Frm_Out
                 Me.Controls.Add(pbx_pag(a))
                 ' DirOut is joined directly to the file name, so DirectoryOutput must be set, with
                 ' its trailing separator, before Load; box a shows Output(a + 1).jpg.
-                pbx_pag(a).Load(DirOut & "Output" & Format(a + 1, "0") & ".jpg")
+                pbx_pag(a).Image = immagineDaFile(DirOut & "Output" & Format(a + 1, "0") & ".jpg")
             End With 'fine pbx_pag(a)
         Next
 
