@@ -164,7 +164,8 @@ Partial Public Class FormJoint
         If TypeOf ent Is BlockReference Then
             Dim rif As BlockReference = ent
             Dim blocco As Block = Nothing
-            If VPL_1.Blocks.TryGetValue(rif.BlockName, blocco) Then
+            ' disegnaConnettori registra il blocco "connettore" vuoto (Nothing) per viti e graffe
+            If VPL_1.Blocks.TryGetValue(rif.BlockName, blocco) AndAlso blocco IsNot Nothing Then
                 For Each parte As Entity In blocco.Entities
                     scriviDXF(dxf, parte, Function(p) posiziona(rif.Posiziona(p)))
                 Next
