@@ -193,8 +193,8 @@ Module Utilità
 
     ''' <summary>
     ''' Legge un'immagine attraverso il file system del runtime, che sotto Mono (MONO_IOMAP) riconosce
-    ''' i separatori "\" e le maiuscole dei percorsi; Image.FromFile passa il percorso alla libreria
-    ''' grafica così com'è. Il file non resta aperto.
+    ''' i separatori "\" dei percorsi; Image.FromFile passa il percorso alla libreria grafica così
+    ''' com'è. Il file non resta aperto.
     ''' </summary>
     Public Function immagineDaFile(ByVal percorso As String) As Image
         Return Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(percorso)))
