@@ -1239,7 +1239,10 @@ Module Gestione_file
 
                 Case PlatformID.Win32NT
 
-
+                Case PlatformID.Unix
+                    ' Mono non apre un documento con la shell: lo apre xdg-open
+                    Process.Start("xdg-open", """" & DocToOpen.Replace("\", "/") & """")
+                    Exit Sub
             End Select
             Try
                 Dim startInfo As New ProcessStartInfo()
