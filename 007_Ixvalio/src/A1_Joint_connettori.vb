@@ -25,7 +25,7 @@ Module A1_Joint_connettori
 
             Select Case TmpFerramenta
                 Case ModCalc.tipoFerramenta.Bullone
-                    controlloCalcolaAbil = Controlli.controllaBullone(Utilità.TxtToSng(scheda.txt_dPerno.Text), scheda)
+                    controlloCalcolaAbil = Controlli.controllaBullone(Utilità.TxtToSng(scheda.txt_dBull.Text), scheda)
                 Case ModCalc.tipoFerramenta.ChiodoLiscio
                     controlloCalcolaAbil = Controlli.controllaChiodo(Utilità.TxtToSng(scheda.txt_dChiodo.Text), scheda)
                 Case ModCalc.tipoFerramenta.ChiodoAderenzaMigliorata

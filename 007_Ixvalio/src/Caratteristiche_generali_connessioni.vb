@@ -527,11 +527,12 @@ Module Caratteristiche_generali_connessioni
             Else
                 k = -1
                 Dim deltaSup As Single = 0
-                Dim deltaPrec As Single = 0
+                Dim deltaPrec As Single = -1
 
                 ' deltaSup is each element's gap to the next one, the last entry of its neighbour
                 ' list. Equal consecutive gaps, compared exactly, extend a group; a new gap opens
-                ' a group of 2. Example X = 0, 40, 80, 140 gives groups (40, 3) and (60, 2).
+                ' a group of 2, and so does the first gap, even 0. Example X = 0, 40, 80, 140 gives
+                ' groups (40, 3) and (60, 2).
                 For j = 0 To vect.Elemento.Count - 2
                     Dim element As DatiEstesiElemento = vect.Elemento(j)
                     If element.distanzaElementoVicino.Count > 0 Then

@@ -558,6 +558,7 @@ Partial Public Class FormJoint
     Private Sub cm_classeServ1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmb_classeServ7.SelectedIndexChanged, cmb_clsCarico5.SelectedIndexChanged, cmb_classeServ8.SelectedIndexChanged, cmb_classeServ6.SelectedIndexChanged, cmb_clsCarico6.SelectedIndexChanged, cmb_clsCarico7.SelectedIndexChanged, cmb_clsCarico2.SelectedIndexChanged, cmb_clsCarico1.SelectedIndexChanged, cmb_clsCarico0.SelectedIndexChanged, cmb_classeServ5.SelectedIndexChanged, cmb_classeServ2.SelectedIndexChanged, cmb_classeServ1.SelectedIndexChanged, cmb_classeServ0.SelectedIndexChanged, cmb_clsCarico4.SelectedIndexChanged, cmb_classeServ4.SelectedIndexChanged, cmb_clsCarico3.SelectedIndexChanged, cmb_classeServ3.SelectedIndexChanged, ckb_Connessioni_controllato.CheckedChanged
         'Questo sub gestice gli eventi di tutte le combo con le  classi di servizio e le classi di carico.
         If inizializza Then Exit Sub
+        parNorma.controllato = ckb_Connessioni_controllato.Checked
         If Not Carica Then
             ' One handler serves every service-class and load-class combo. The recalculation is
             ' chosen by the active page.

@@ -366,9 +366,6 @@ Partial Public Class FormJoint
         cmb_contrastoBull.SelectedIndex = 0
 
 
-        ' When an entry equals this text, it becomes the selection in place of the index 7 chosen
-        ' above.
-        cmb_Schiodo.SelectedItem = "Classe 6.8"
         '
         '   carica gli archivi sia per il connettore generale sia per le scarpe interne
         '

@@ -442,16 +442,8 @@ Partial Module ModCalc
         sisma_sovraresistenza11
         sisma_sovraresistenza13
         ''' <summary>
-        ''' Casi di carico per i coefficienti parziali (HBS_e_viti.definisce_yM_Kmod): da 10 in su, per non coincidere con classiCarico.
+        ''' Caso di HBS_e_viti.definisce_yM_Kmod (γM connessioni 1.6) che le combo delle classi di carico non offrono.
         ''' </summary>
-        TOTALE = 10
-        VENTO = 11
-        NEVE_TERRENO = 12
-        NEVE_TERRENO_T = 13
-        SISMA_SLV = 14
-        SISMAA_SLD = 15
-        SISMAL_SLV = 16
-        SISMAL_SLD = 17
         SISMAM_SLD = 18
     End Enum
 

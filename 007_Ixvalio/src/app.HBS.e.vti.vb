@@ -32,22 +32,22 @@ Module HBS_e_viti
         dati.yM2acciaio = parNorma.yMcollegamentiAcciaio
         Select Case clCar
             ' These load classes keep the partial factors read from parNorma.
-            Case ModCalc.classeCar.TOTALE, ModCalc.classeCar.PERMANENTE, ModCalc.classeCar.VENTO, ModCalc.classeCar.NEVE_TERRENO, ModCalc.classeCar.SISMA_SLV, ModCalc.classeCar.SISMAA_SLD
+            Case ModCalc.classeCar.permanente To ModCalc.classeCar.istantaneo
                 'non fa nulla
-            Case ModCalc.classeCar.NEVE_TERRENO_T
+            Case ModCalc.classeCar.sisma_sovraresistenza0
                 ' Sets every partial factor to 1.0; kmod values are not overridden in any case.
                 dati.yMlegnoMat = 1.0
                 dati.yMlegnoColl = 1.0
                 dati.yMacciaio = 1.0
                 dati.yM2acciaio = 1.0
             ' Seismic overrides set material and steel factors to 1.0; only the timber connection
-            ' factor differs: 1.1 here, 1.3 for SISMAL_SLD, 1.6 for SISMAM_SLD.
-            Case ModCalc.classeCar.SISMAL_SLV
+            ' factor differs: 1.1 here, 1.3 for sisma_sovraresistenza13, 1.6 for SISMAM_SLD.
+            Case ModCalc.classeCar.sisma_sovraresistenza11
                 dati.yMlegnoMat = 1.0
                 dati.yMlegnoColl = 1.1
                 dati.yMacciaio = 1.0
                 dati.yM2acciaio = 1.0
-            Case ModCalc.classeCar.SISMAL_SLD
+            Case ModCalc.classeCar.sisma_sovraresistenza13
                 dati.yMlegnoMat = 1.0
                 dati.yMlegnoColl = 1.3
                 dati.yMacciaio = 1.0
