@@ -419,7 +419,8 @@ Public Class Frm_Out
         ' Pages are read from Output1.jpg upward, one file per PrintPage call; the bitmap is
         ' disposed at the end of the call.
         Dim img As Bitmap = DirectCast(immagineDaFile(DirOutputJoint & "Output" & Format(i, "0") & ".jpg"), Bitmap)
-        e.Graphics.DrawImage(img, 20, 20)
+        ' la pagina intera, in scala dentro i margini
+        e.Graphics.DrawImage(img, StampaJoint.ScaleImageSizeToPrintRect(New Rectangle(marginX, marginY, width, height), img.Size))
 
 
         If i < temp_calcolo.pagine_output Then

@@ -1,0 +1,63 @@
+Imports Xunit
+Imports Ixvalio
+
+''' <summary>
+''' Stampa del rapporto dall'anteprima (Frm_Out, Button4) sulla coda PDF di CUPS: il PDF va in ~/PDF.
+''' </summary>
+<Collection("FormJoint")>
+Public Class StampaTests
+
+    <Fact>
+    Public Sub AnteprimaStampataSuDuePagineA4()
+        Dim f As FormJoint = AvvioTest.apriFormJoint()
+        ' scheda 0: chiodi lisci 4 × 60 con preforo, 2 file × 2 colonne, taglio 3 kN
+        Carica = False
+        Controlli.attivaControlloPerCambioTesto = True
+        schedeLavoro.schedaAttiva = Idschede.ConnessioniGeneriche
+        f.selezioneTypeConnettori(0)
+        caricaListaCollagati(f, 0)
+        f.txt_dChiodo.Text = "4" : f.txt_lChiodo.Text = "60" : f.txt_dTestaChiodo.Text = "8"
+        f.cbx_preforoChiodo.Checked = True
+        f.txt_t1.Text = "20" : f.txt_t2.Text = "60"
+        f.txt_NF.Text = "2" : f.txt_DF.Text = "60" : f.txt_NC.Text = "2" : f.txt_DC.Text = "100"
+        f.txt_Taglio.Text = "3"
+        AzioniControlloEcalcoloConnettoriJoint(f, "-")
+
+        Dim cartella As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        IO.Directory.CreateDirectory(cartella)
+        Dim prima As DateTime = DateTime.Now.AddSeconds(-1)
+        ' l'anteprima è modale: un timer stampa da Frm_Out e la chiude, l'altro dà OK al PrintDialog
+        Dim tOut As New Timer With {.Interval = 500}, tDlg As New Timer With {.Interval = 500}
+        AddHandler tOut.Tick, Sub()
+                                  Dim o = Application.OpenForms.OfType(Of Frm_Out).FirstOrDefault()
+                                  If o Is Nothing Then Exit Sub
+                                  tOut.Stop()
+                                  o.Button4.PerformClick()
+                                  o.Close()
+                              End Sub
+        AddHandler tDlg.Tick, Sub()
+                                  Dim d = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.AcceptButton IsNot Nothing AndAlso x.GetType.DeclaringType Is GetType(CommonDialog))
+                                  If d Is Nothing Then Exit Sub
+                                  tDlg.Stop()
+                                  d.AcceptButton.PerformClick()
+                              End Sub
+        tOut.Start() : tDlg.Start()
+        f.btn_anteprima_0.PerformClick()
+        tOut.Dispose() : tDlg.Dispose()
+
+        ' cups-pdf scrive il file poco dopo
+        Dim testo As String = ""
+        For n = 1 To 60
+            Threading.Thread.Sleep(500)
+            Dim pdf = New IO.DirectoryInfo(cartella).GetFiles("*.pdf").FirstOrDefault(Function(x) x.LastWriteTime > prima)
+            If pdf IsNot Nothing Then testo = Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(pdf.FullName))
+            If testo.TrimEnd().EndsWith("%%EOF") Then Exit For
+        Next
+        Dim pagine = Text.RegularExpressions.Regex.Matches(testo, "/Type\s*/Page\b.*?/MediaBox\s*\[([^\]]*)\]", Text.RegularExpressions.RegexOptions.Singleline)
+        Assert.Equal(2, pagine.Count)
+        For Each p As Text.RegularExpressions.Match In pagine
+            ' A4 (827 × 1169 centesimi di pollice) in punti: 595 × 841
+            Assert.Equal("0 0 595 841", p.Groups(1).Value.Trim())
+        Next
+    End Sub
+End Class
