@@ -34,6 +34,7 @@ Public Class Form_opzioniJoint
             .Telefono = txt_telefono.Text
             .IndirizzoEM = txt_email.Text
             .logo = pbx_logo.Image
+            .tolleranza = tolleranza
         End With
         salvaOpzioniJoint()
         DialogResult = Windows.Forms.DialogResult.OK

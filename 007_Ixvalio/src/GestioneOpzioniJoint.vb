@@ -31,6 +31,8 @@ Module GestioneOpzioniJoint
         Public aboutNONvisibile As Boolean
         Public rev As String
 
+        <Runtime.Serialization.OptionalField> Public tolleranza As Single   ' (mm) da Form_opzioniJoint; 0 nei file che non la hanno
+
     End Structure
 
     Public opzioniJoint As StrutturaOpzioniJoint
@@ -70,6 +72,7 @@ Module GestioneOpzioniJoint
             Dim desOpzioniJoint As Object
             desOpzioniJoint = formatter.Deserialize(FileStreamLeggi)
             opzioniJoint = CType(desOpzioniJoint, StrutturaOpzioniJoint)
+            If opzioniJoint.tolleranza > 0 Then TolleranzaIntaglioBMF = opzioniJoint.tolleranza
             FileStreamLeggi.Close()
         Catch
             If FileStreamLeggi IsNot Nothing Then FileStreamLeggi.Close()
