@@ -2,7 +2,8 @@ Imports Xunit
 Imports Ixvalio
 
 ''' <summary>
-''' Stampa del rapporto dall'anteprima (Frm_Out, Button4) sulla coda PDF di CUPS: il PDF va in ~/PDF.
+''' Stampa del rapporto dall'anteprima (Frm_Out, Button4) sulla coda PDF di CUPS: il PDF va in ~/PDF;
+''' la guida aperta con xdg-open.
 ''' </summary>
 <Collection("FormJoint")>
 Public Class StampaTests
@@ -59,5 +60,28 @@ Public Class StampaTests
             ' A4 (827 × 1169 centesimi di pollice) in punti: 595 × 841
             Assert.Equal("0 0 595 841", p.Groups(1).Value.Trim())
         Next
+    End Sub
+
+    <Fact>
+    Public Sub GuidaInIngleseApertaDaXdgOpen()
+        Dim f As FormJoint = AvvioTest.apriFormJoint()
+        ' un xdg-open finto, primo nel PATH, scrive il file che riceve
+        Dim cartella As String = IO.Path.Combine(IO.Path.GetTempPath(), "xdgfinto")
+        IO.Directory.CreateDirectory(cartella)
+        IO.File.Delete(cartella & "/aperto")
+        IO.File.WriteAllText(cartella & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$1"" > """ & cartella & "/aperto""" & vbLf)
+        Process.Start("chmod", "+x """ & cartella & "/xdg-open""").WaitForExit()
+        Dim path0 As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", cartella & ":" & path0)
+        GestioneOpzioni.opzioni.lingua = 1
+        f.btn_help_0.PerformClick()
+        GestioneOpzioni.opzioni.lingua = 0
+        Environment.SetEnvironmentVariable("PATH", path0)
+        For n = 1 To 20
+            If IO.File.Exists(cartella & "/aperto") Then Exit For
+            Threading.Thread.Sleep(250)
+        Next
+        Threading.Thread.Sleep(250)
+        Assert.Equal(Dir_AppData & "/Documenti/MyProject_Guida all'utilizzo_EN.pdf", IO.File.ReadAllText(cartella & "/aperto").Trim())
     End Sub
 End Class

@@ -61,7 +61,7 @@ Module StampaSuExcel
             s.dimensionaIntervalloRighe(4, 40, 20)
             s.lanciaStampa(Dir_AppData & "\prova.xlsx", True)
             ' This must follow lanciaStampa, which writes the file that is being opened here.
-            Process.Start(Dir_AppData & "\prova.xlsx")
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", """" & Dir_AppData & "/prova.xlsx""") Else Process.Start(Dir_AppData & "\prova.xlsx")
         End With
     End Sub
 
