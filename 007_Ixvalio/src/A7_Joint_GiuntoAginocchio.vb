@@ -641,7 +641,7 @@ Module A7_Joint_GiuntoAginocchio
         ' just entered.
         lanciaGrafica3D(scheda.VPL_1, scheda.VPprint, scheda.monitor3D.VP3D, ArchInputG, Dichiarazioni.tipoCalcoloJoint.GiuntoGinocchio)
         ' The archive holds the last checked input. calcolaGINOCCHIO starts from it, and
-        ' settaLayoutGINOCCHIO and settaImmagineGiuntoGinocchio read its plate type.
+        ' settaImmagineGiuntoGinocchio reads its plate type.
         ArchivioGiuntoGINOCCHIO = ArchInputG ' salva i dati in memoria
         Return controlloOK
     End Function
@@ -2415,10 +2415,10 @@ Module A7_Joint_GiuntoAginocchio
                     .lbl_WS_a4.Location = New Point(323, yN)
 
                     ' The web dowel rows are shown only for the knee plate with flange and web
-                    ' groups. The choice follows the archived plate type, so it reflects the last
-                    ' completed check.
-                    Select Case ArchivioGiuntoGINOCCHIO.TipoPiastra
-                        Case tipiPiastraGINOCCHIO.ginocchioDistribuzioneH
+                    ' groups (plate type 1). The choice follows the plate radio, so it holds
+                    ' before any check.
+                    Select Case True
+                        Case .rdb_WSpiastraTP1.Checked
 
                             yN += 26
                             .lbl_WSbordo.Visible = True
@@ -2453,7 +2453,7 @@ Module A7_Joint_GiuntoAginocchio
                             .txt_WS_a3t.Location = New Point(236, yN - 6)
                             .lbl_WS_a3a4UNIt.Visible = True
                             .lbl_WS_a3a4UNIt.Location = New Point(288, yN)
-                        Case tipiPiastraGINOCCHIO.ginocchioDistribuzioneO
+                        Case .rdb_WSpiastraTP2.Checked
                     End Select
 
                     yN += 40

@@ -690,7 +690,7 @@ Module A9_Joint_Parete
             Dim dimensColonne() As Int16 = {300, 60, 60, 110}
             scriveSuDGWJoint(scheda.dgw_risultati, out, intestaz, dimensColonne)
             scheda.Tab_ris.SelectedIndex = 2
-            scheda.Tab_graph.SelectedIndex = 2
+            scheda.Tab_graph.SelectedIndex = 0 'la parete non ha schema né vista 3D: dati generali
             UltimoOut = out
             Dim intestaz_sintetica() As String = {"", "", "", ""}
             scriveSuDGWJoint(scheda.dgw_RisSint, Sintesi, intestaz_sintetica, dimensColonne)

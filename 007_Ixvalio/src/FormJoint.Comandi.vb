@@ -72,7 +72,7 @@ Partial Public Class FormJoint
     Private Sub btn_apri_0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_apri_0.Click
         OpenFileDialog1.Filter = "Connessioni|*.vjt"
         If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
-        apriJoint(OpenFileDialog1.FileName)
+        If Not apriJoint(OpenFileDialog1.FileName) Then Exit Sub
         AA_apriJointDaFile(Me, New datiNomiFile With {.nomeFile = IO.Path.GetFileName(OpenFileDialog1.FileName), .nomeCompleto = OpenFileDialog1.FileName})
         Carica = True
         CType(pnl_menu.Controls("rdb_menu" & schede.SelectedIndex), RadioButton).Checked = True
@@ -226,6 +226,8 @@ Partial Public Class FormJoint
     ''' </summary>
     Private Sub Tab_connessioniG_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tab_connessioniG.SelectedIndexChanged
         If inCarica() Then Exit Sub
+        ' Prima del dialogo: sotto Mono la chiusura ridisegna la lista dei tipi, che ricalcola.
+        GIUNTOglobale.geometriaCaricata = Tab_connessioniG.SelectedIndex = 1
         If Tab_connessioniG.SelectedIndex = 1 Then
             If New Grafica_collegamenti().ShowDialog() <> Windows.Forms.DialogResult.OK Then
                 Tab_connessioniG.SelectedIndex = 0
@@ -243,7 +245,6 @@ Partial Public Class FormJoint
                     "Distanza da bordo superiore = " & .dBordoSup & vbCrLf
             End With
         End If
-        GIUNTOglobale.geometriaCaricata = Tab_connessioniG.SelectedIndex = 1
         AzioniControlloEcalcoloGIUNTO(Me, "-")
     End Sub
 

@@ -96,10 +96,11 @@ Partial Public Class FormJoint
     End Sub
 
     ''' <summary>
-    ''' Scheda 2, giunto a momento: legno e acciai di connettori e anima (le caselle hanno già il
-    ''' loro gestore in FormJoint.2.vb).
+    ''' Scheda 2, giunto a momento: legni, acciai di connettori e anima, coefficienti kcrit (le
+    ''' altre caselle hanno già il loro gestore in FormJoint.2.vb).
     ''' </summary>
     Private Sub InputGiunto_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
+        txt_GKcritC.TextChanged, txt_GKcritM.TextChanged, txt_GKcritC1.TextChanged, txt_GKcritM1.TextChanged, cmb_G2Slegno.SelectedIndexChanged, _
         cmb_G1Slegno.SelectedIndexChanged, cmb_G3anima.SelectedIndexChanged, cmb_G5connettori.SelectedIndexChanged
         If sender Is cmb_G5connettori Then TmpGconnettori = setta_classeAcciaio(cmb_G5connettori.Text)
         If sender Is cmb_G3anima Then TmpGanima = setta_classeAcciaio(cmb_G3anima.Text)
@@ -149,7 +150,7 @@ Partial Public Class FormJoint
 
     ''' <summary>
     ''' Scheda 6, giunto di continuità e a ginocchio. Il tipo di piastra cambia anche l'immagine del
-    ''' giunto.
+    ''' giunto e i campi mostrati.
     ''' </summary>
     Private Sub InputGinocchio_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
         txt_WS_Lperni.TextChanged, txt_WS_M.TextChanged, txt_WS_N.TextChanged, txt_WS_T.TextChanged, _
@@ -161,6 +162,7 @@ Partial Public Class FormJoint
         cmb_WS_acciaioLame.SelectedIndexChanged, cmb_WS_acciaioConnettori.SelectedIndexChanged, cmb_WS_noLame.SelectedIndexChanged
         ricalcola(sender, AddressOf AzioniControlloEcalcoloGintoGINOCCHIO)
         If (sender Is rdb_WSpiastraTP1 Or sender Is rdb_WSpiastraTP2) And Not inizializza Then settaImmagineGiuntoGinocchio(Me)
+        If (sender Is rdb_WSpiastraTP1 Or sender Is rdb_WSpiastraTP2) And Not inizializza Then settaLayoutGINOCCHIO(Me, If(TL_GG2.Checked, TipigiuntiGINOCCHIO.GiuntoMomentoGinocchio, TipigiuntiGINOCCHIO.GiuntoMomentoRetto))
     End Sub
 
     ''' <summary>

@@ -981,7 +981,7 @@ Module Gestione_file
         fs.Close()
     End Sub
 
-    Public Sub apriJoint(ByVal nomeFile As String)
+    Public Function apriJoint(ByVal nomeFile As String) As Boolean
         Dim fs As System.IO.FileStream = Nothing
 
         Try
@@ -1029,16 +1029,16 @@ Module Gestione_file
                         IDjoint_ArchivioParete = VNCParete.id
 
                     Case tipoCalcoloJoint.risultati
-                        Exit Sub
+                        Return True
                 End Select
             End With
         Catch
             MessageBox.Show("file non compatibile")
             If fs IsNot Nothing Then fs.Close()
-            Exit Sub
+            Return False
         End Try
-
-    End Sub
+        Return True
+    End Function
 #End Region
     Public Sub AA_apriJointDaFile(ByVal scheda As FormJoint, ByVal Datifile As datiNomiFile)
         Select Case calcoloEseguitoJoint
