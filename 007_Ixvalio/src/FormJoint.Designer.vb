@@ -4771,7 +4771,7 @@ Partial Class FormJoint
         Me.Label410.Location = New System.Drawing.Point(220, 381)
         Me.Label410.Name = "Label410"
         Me.Label410.Size = New System.Drawing.Size(152, 15)
-        Me.Label410.Text = "interasse colonne min [mm]"
+        Me.Label410.Text = "interasse col. min [mm]"
         Me.Label413.Name = "Label413"
         Me.Label413.Visible = False
         Me.txt_P1_sf.Location = New System.Drawing.Point(447, 219)
