@@ -636,6 +636,8 @@ Module A42_Joint_AngolariStandard
                ' Best1 is overwritten on each pass. After the loop it holds the object returned
                ' for side 2, and the report reads both Lato(1) and Lato(2) from it.
                Best1 = ferramentaStandardAngolare.AngolareStandard.A_VerificaSelezione(CType(iLato, RitegniExc.lati), pssrv, indiceConfig)
+               'verifiche con i valori di certificazione del produttore (VerificheMaxStandard, stesse righe di Lato di Best1)
+               ferramentaStandardAngolare.AngolareStandard.VerificaStandard(CType(iLato, RitegniExc.lati), pssrv)
                'memorizza i risultati delle verifiche
                ritegnoVerificaSelezione.ritegno = Best1
                ReDim Preserve ritegnoVerificaSelezione.fatto(2)

@@ -495,6 +495,18 @@ Partial Public Class RitegniExc
                 sel.vettoreFori0pro = .vettoreFori0pro
                 sel.nFori90pro = .nFori90pro
                 sel.vettoreFori90pro = .vettoreFori90pro
+                ' i fori del catalogo vanno sul piano del lato: (X, Z) su xz, (Y, Z) su yz, (X, Y) su xy
+                ReDim sel.Connettore(.NoConnettoriLato - 1)
+                For i As Integer = 0 To .NoConnettoriLato - 1
+                    Select Case .pianoLato
+                        Case piani.xz
+                            sel.Connettore(i).XYforilato = New Point(.XYZforilato(i).X, .XYZforilato(i).Z)
+                        Case piani.yz
+                            sel.Connettore(i).XYforilato = New Point(.XYZforilato(i).Y, .XYZforilato(i).Z)
+                        Case piani.xy
+                            sel.Connettore(i).XYforilato = New Point(.XYZforilato(i).X, .XYZforilato(i).Y)
+                    End Select
+                Next
             End With
             ritegnoSelezionato.Lato(ilato) = sel
 
