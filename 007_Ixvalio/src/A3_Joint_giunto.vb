@@ -334,8 +334,9 @@ Module A3_Joint_giunto
                     SollecitazioniGiunto.geometriaConnessioni.Max_Frk = RitornoConnessioneGiunto.FvarkMin * RitornoConnessioneGiunto.nTagli
                     SollecitazioniGiunto.geometriaConnessioni.Max_Frd = RitornoConnessioneGiunto.FconnRd
                     ' In this pass Max_Frdeff is Max_Frd times geometriaConnessioni.Max_k, and the
-                    ' per-fastener ratio loop is not run.
+                    ' per-fastener ratio loop is not run: the connector ratio is the governing one.
                     SollecitazioniGiunto.geometriaConnessioni.Max_Frdeff = SollecitazioniGiunto.geometriaConnessioni.Max_Frd * SollecitazioniGiunto.geometriaConnessioni.Max_k
+                    SollecitazioniGiunto.verificaConnettori.valore = VerTlExt
 
 
                     SollecitazioniGiunto = calcolaElementiGiunto(RitornoConnessioneGiunto, SollecitazioniGiunto, SollecitazioniGiunto.GsforzoNormale, SollecitazioniGiunto.GMomento, SollecitazioniGiunto.GTaglio)

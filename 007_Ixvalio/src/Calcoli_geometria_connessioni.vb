@@ -907,12 +907,9 @@ Module Calcoli_geometria_connessioni
                         Dim angolo As Single = angoloRiportatoApigrecoMezzi(giunto.geometriaConnessioni.connettore(i).angRisultante)
                         ' The reduced count moves linearly from the row value at 0° to the full
                         ' row count at 90°. Example: n = 4, neff 2.742 and 30° give 2.742 +
-                        ' 1.258·30/90 = 3.161, so Keff = 0.79. This overwrites neffOriz, so
-                        ' definisceCaratteristicheInsiemeConnessione must run again before a new
-                        ' call to restore the row value.
-                        giunto.geometriaConnessioni.connettore(i).neffOriz = giunto.geometriaConnessioni.connettore(i).neffOriz + delta / 90 * (angolo * 180 / Math.PI)
-
-                        giunto.geometriaConnessioni.connettore(i).Keff = giunto.geometriaConnessioni.connettore(i).neffOriz / giunto.geometriaConnessioni.Fila(fila).numeroElementiFila
+                        ' 1.258·30/90 = 3.161, so Keff = 0.79. neffOriz keeps the row value, so
+                        ' every call on the same geometry starts from it.
+                        giunto.geometriaConnessioni.connettore(i).Keff = (giunto.geometriaConnessioni.connettore(i).neffOriz + delta / 90 * (angolo * 180 / Math.PI)) / giunto.geometriaConnessioni.Fila(fila).numeroElementiFila
                         If Math.Round(giunto.geometriaConnessioni.connettore(i).Koriz, 2) > 1 Then MessageBox.Show("Errore di riduzione Neff (salvare e contattare il distributore)", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                 End Select

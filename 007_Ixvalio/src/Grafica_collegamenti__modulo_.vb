@@ -94,7 +94,7 @@ Module Grafica_collegamenti__modulo_
     ''' Returns True only when the value was accepted and the drawing redrawn. Any other var,
     ''' including none, changes nothing but still redraws and returns True.
     ''' </summary>
-    Public Function controllaEaggiorna(scheda As Grafica_collegamenti, testo As String, var As Grafica_collegamenti__modulo_.casella, connettori As Dichiarazioni.GeomConnessioni)
+    Public Function controllaEaggiorna(scheda As Grafica_collegamenti, testo As String, var As Grafica_collegamenti__modulo_.casella, ByRef connettori As Dichiarazioni.GeomConnessioni)
         'funzione per controllare una variazione di geometria di posizionamento nodi connettori
         Dim modifica As Single = TxtToSng(testo)
         'modifico il tutto senza riferimento
