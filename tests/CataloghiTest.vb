@@ -4,12 +4,12 @@ Imports ClosedXML.Excel
 Imports Gestione_Archivi
 
 Public Class CataloghiTest
-    ' The loaders end with a modal MessageBox: a timer on the same thread closes it.
+    ' The loaders end with a modal MessageBox: a timer on the same thread closes it (only modal forms: FormJoints of other tests stay open).
     Private Shared Sub chiudiMessaggi(azione As Action)
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                   f.Close()
+                                   If f.Modal Then f.Close()
                                Next
                            End Sub
         t.Start()
