@@ -161,8 +161,10 @@ Partial Public Class FormJoint
         chk_WS_Ncontatto.CheckedChanged, rdb_WSpiastraTP1.CheckedChanged, rdb_WSpiastraTP2.CheckedChanged, cmb_WS_legno.SelectedIndexChanged, _
         cmb_WS_acciaioLame.SelectedIndexChanged, cmb_WS_acciaioConnettori.SelectedIndexChanged, cmb_WS_noLame.SelectedIndexChanged
         ricalcola(sender, AddressOf AzioniControlloEcalcoloGintoGINOCCHIO)
-        If (sender Is rdb_WSpiastraTP1 Or sender Is rdb_WSpiastraTP2) And Not inizializza Then settaImmagineGiuntoGinocchio(Me)
-        If (sender Is rdb_WSpiastraTP1 Or sender Is rdb_WSpiastraTP2) And Not inizializza Then settaLayoutGINOCCHIO(Me, If(TL_GG2.Checked, TipigiuntiGINOCCHIO.GiuntoMomentoGinocchio, TipigiuntiGINOCCHIO.GiuntoMomentoRetto))
+        If (sender Is rdb_WSpiastraTP1 Or sender Is rdb_WSpiastraTP2) And Not inizializza Then
+            settaImmagineGiuntoGinocchio(Me)
+            settaLayoutGINOCCHIO(Me, If(TL_GG2.Checked, TipigiuntiGINOCCHIO.GiuntoMomentoGinocchio, TipigiuntiGINOCCHIO.GiuntoMomentoRetto))
+        End If
     End Sub
 
     ''' <summary>
