@@ -34,7 +34,7 @@ Public Class FileTests
                                  End Sub)
     End Function
 
-    Private Function caselle(ByVal c As Control) As IEnumerable(Of Control)
+    Friend Shared Function caselle(ByVal c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(caselle(x)))
     End Function
 

@@ -11,7 +11,7 @@ Public Class Foglio0Tests
     ''' FormJoint come la apre il programma, connettore della riga "tipo" della lista (0 chiodi, 4 bulloni),
     ''' legno-legno C24, classe di servizio 1, carico di breve durata, V 3 kN, 2 file × 2 colonne.
     ''' </summary>
-    Private Function scheda0(ByVal tipo As Short) As FormJoint
+    Private Shared Function scheda0(ByVal tipo As Short) As FormJoint
         Dim f As FormJoint = AvvioTest.apriFormJoint()
         Carica = False
         ' come fa il DrawItem della lista alla riga scelta
@@ -31,7 +31,7 @@ Public Class Foglio0Tests
     End Function
 
     ''' <summary>Chiodo liscio d 4 × 60, testa 8, t1 20, t2 60, con preforo.</summary>
-    Private Function chiodatura() As FormJoint
+    Friend Shared Function chiodatura() As FormJoint
         Dim f = scheda0(0)
         f.txt_dChiodo.Text = "4"
         f.txt_lChiodo.Text = "60"
@@ -42,7 +42,7 @@ Public Class Foglio0Tests
         Return f
     End Function
 
-    Private Sub calcola(ByVal f As FormJoint)
+    Friend Shared Sub calcola(ByVal f As FormJoint)
         Controlli.attivaControlloPerCambioTesto = True
         AzioniControlloEcalcoloConnettoriJoint(f, "-")
     End Sub

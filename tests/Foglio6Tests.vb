@@ -67,13 +67,7 @@ Public Class Foglio6Tests
         AddHandler t.Tick, Sub()
                                For Each d As Form In Application.OpenForms.Cast(Of Form).ToList
                                    If d Is f Then Continue For
-                                   Dim tutti As New List(Of Control)
-                                   Dim raccogli As Action(Of Control) = Nothing
-                                   raccogli = Sub(c)
-                                                  tutti.Add(c)
-                                                  For Each c2 As Control In c.Controls : raccogli(c2) : Next
-                                              End Sub
-                                   raccogli(d)
+                                   Dim tutti = FileTests.caselle(d)
                                    Dim apri As Button = tutti.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
                                    If apri IsNot Nothing Then
                                        tutti.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = nome

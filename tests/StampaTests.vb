@@ -10,19 +10,10 @@ Public Class StampaTests
 
     <Fact>
     Public Sub AnteprimaStampataSuDuePagineA4()
-        Dim f As FormJoint = AvvioTest.apriFormJoint()
         ' scheda 0: chiodi lisci 4 × 60 con preforo, 2 file × 2 colonne, taglio 3 kN
-        Carica = False
-        Controlli.attivaControlloPerCambioTesto = True
+        Dim f As FormJoint = Foglio0Tests.chiodatura()
         schedeLavoro.schedaAttiva = Idschede.ConnessioniGeneriche
-        f.selezioneTypeConnettori(0)
-        caricaListaCollagati(f, 0)
-        f.txt_dChiodo.Text = "4" : f.txt_lChiodo.Text = "60" : f.txt_dTestaChiodo.Text = "8"
-        f.cbx_preforoChiodo.Checked = True
-        f.txt_t1.Text = "20" : f.txt_t2.Text = "60"
-        f.txt_NF.Text = "2" : f.txt_DF.Text = "60" : f.txt_NC.Text = "2" : f.txt_DC.Text = "100"
-        f.txt_Taglio.Text = "3"
-        AzioniControlloEcalcoloConnettoriJoint(f, "-")
+        Foglio0Tests.calcola(f)
 
         Dim cartella As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         IO.Directory.CreateDirectory(cartella)
