@@ -15,7 +15,7 @@ Public Class FileTests
     Private Function rispondi(Of T As Form)(ByVal azione As Action(Of T)) As Timer
         Dim tm As New Timer With {.Interval = 300}
         AddHandler tm.Tick, Sub()
-                                Dim d As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Modal)
+                                Dim d As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Modal AndAlso x.Visible)
                                 If d Is Nothing Then Exit Sub
                                 tm.Stop()
                                 azione(d)

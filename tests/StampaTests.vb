@@ -22,13 +22,13 @@ Public Class StampaTests
         Dim tOut As New Timer With {.Interval = 500}, tDlg As New Timer With {.Interval = 500}
         AddHandler tOut.Tick, Sub()
                                   Dim o = Application.OpenForms.OfType(Of Frm_Out).FirstOrDefault()
-                                  If o Is Nothing Then Exit Sub
+                                  If o Is Nothing OrElse Not o.Visible Then Exit Sub
                                   tOut.Stop()
                                   o.Button4.PerformClick()
                                   o.Close()
                               End Sub
         AddHandler tDlg.Tick, Sub()
-                                  Dim d = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.AcceptButton IsNot Nothing AndAlso x.GetType.DeclaringType Is GetType(CommonDialog))
+                                  Dim d = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.AcceptButton IsNot Nothing AndAlso x.GetType.DeclaringType Is GetType(CommonDialog))
                                   If d Is Nothing Then Exit Sub
                                   tDlg.Stop()
                                   d.AcceptButton.PerformClick()
