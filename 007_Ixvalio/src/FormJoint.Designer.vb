@@ -3229,13 +3229,13 @@ Partial Class FormJoint
         Me.rdb_Angolari_DF1.Location = New System.Drawing.Point(3, 3)
         Me.rdb_Angolari_DF1.Name = "rdb_Angolari_DF1"
         Me.rdb_Angolari_DF1.Size = New System.Drawing.Size(103, 17)
-        Me.rdb_Angolari_DF1.Text = "fori lato 1"
+        Me.rdb_Angolari_DF1.Text = "lamelle traverse"
         Me.rdb_Angolari_DF1.AutoSize = True
         Me.rdb_Angolari_DF1.Checked = True
-        Me.rdb_Angolari_DF2.Location = New System.Drawing.Point(112, 3)
+        Me.rdb_Angolari_DF2.Location = New System.Drawing.Point(3, 26)
         Me.rdb_Angolari_DF2.Name = "rdb_Angolari_DF2"
         Me.rdb_Angolari_DF2.Size = New System.Drawing.Size(103, 17)
-        Me.rdb_Angolari_DF2.Text = "fori lato 2"
+        Me.rdb_Angolari_DF2.Text = "lamelle montanti"
         Me.rdb_Angolari_DF2.AutoSize = True
         Me.Label375.Location = New System.Drawing.Point(3, 54)
         Me.Label375.Name = "Label375"
@@ -3294,18 +3294,18 @@ Partial Class FormJoint
         Me.Panel11.Location = New System.Drawing.Point(3, 271)
         Me.Panel11.Name = "Panel11"
         Me.Panel11.Size = New System.Drawing.Size(533, 120)
-        Me.pbx_col2.Location = New System.Drawing.Point(221, 3)
+        Me.pbx_col2.Location = New System.Drawing.Point(347, 3)
         Me.pbx_col2.Name = "pbx_col2"
         Me.pbx_col2.Size = New System.Drawing.Size(120, 90)
-        Me.pbx_col1.Location = New System.Drawing.Point(347, 3)
+        Me.pbx_col1.Location = New System.Drawing.Point(221, 3)
         Me.pbx_col1.Name = "pbx_col1"
         Me.pbx_col1.Size = New System.Drawing.Size(120, 90)
-        Me.lbl_foriLato2.Location = New System.Drawing.Point(473, 3)
+        Me.lbl_foriLato2.Location = New System.Drawing.Point(347, 96)
         Me.lbl_foriLato2.Name = "lbl_foriLato2"
         Me.lbl_foriLato2.Size = New System.Drawing.Size(56, 15)
         Me.Label411.Name = "Label411"
         Me.Label411.Visible = False
-        Me.lbl_foriLato1.Location = New System.Drawing.Point(3, 96)
+        Me.lbl_foriLato1.Location = New System.Drawing.Point(221, 96)
         Me.lbl_foriLato1.Name = "lbl_foriLato1"
         Me.lbl_foriLato1.Size = New System.Drawing.Size(56, 15)
         Me.Label408.Name = "Label408"
@@ -5128,17 +5128,17 @@ Partial Class FormJoint
         Me.lbl_WSlame.Text = "Lame:"
         Me.Panel5.Controls.Add(Me.rdb_WSpiastraTP2)
         Me.Panel5.Controls.Add(Me.rdb_WSpiastraTP1)
-        Me.Panel5.Location = New System.Drawing.Point(3, 554)
+        Me.Panel5.Location = New System.Drawing.Point(3, 26)
         Me.Panel5.Name = "Panel5"
-        Me.Panel5.Size = New System.Drawing.Size(261, 29)
-        Me.rdb_WSpiastraTP2.Location = New System.Drawing.Point(3, 3)
+        Me.Panel5.Size = New System.Drawing.Size(137, 49)
+        Me.rdb_WSpiastraTP2.Location = New System.Drawing.Point(3, 26)
         Me.rdb_WSpiastraTP2.Name = "rdb_WSpiastraTP2"
         Me.rdb_WSpiastraTP2.ImageList = Me.img_tipiPiastra
         Me.rdb_WSpiastraTP2.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
         Me.rdb_WSpiastraTP2.Size = New System.Drawing.Size(124, 17)
         Me.rdb_WSpiastraTP2.Text = "piastra tipo 2"
         Me.rdb_WSpiastraTP2.AutoSize = True
-        Me.rdb_WSpiastraTP1.Location = New System.Drawing.Point(133, 3)
+        Me.rdb_WSpiastraTP1.Location = New System.Drawing.Point(3, 3)
         Me.rdb_WSpiastraTP1.Name = "rdb_WSpiastraTP1"
         Me.rdb_WSpiastraTP1.ImageList = Me.img_tipiPiastra
         Me.rdb_WSpiastraTP1.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
@@ -5232,7 +5232,7 @@ Partial Class FormJoint
         Me.cmb_WS_noLame.Location = New System.Drawing.Point(236, 502)
         Me.cmb_WS_noLame.Name = "cmb_WS_noLame"
         Me.cmb_WS_noLame.Items.AddRange(New Object() {"1", "2", "3", "4"})
-        Me.cmb_WS_noLame.Size = New System.Drawing.Size(110, 21)
+        Me.cmb_WS_noLame.Size = New System.Drawing.Size(80, 21)
         Me.lbl_WS_noxspX.Location = New System.Drawing.Point(323, 508)
         Me.lbl_WS_noxspX.Name = "lbl_WS_noxspX"
         Me.lbl_WS_noxspX.Size = New System.Drawing.Size(136, 15)
