@@ -10,6 +10,9 @@ Public Class AvvioTest
     ''' FormJoint mostrata sul thread del test; il timer risponde OK ad AboutJoint come l'utente.
     ''' </summary>
     Friend Shared Function apriFormJoint() As Ixvalio.FormJoint
+        ' Le FormJoint dei test precedenti si chiudono senza chiedere conferma: lasciate aperte,
+        ' rallentano i test seguenti e, a decine, fanno cadere Mono (libgdiplus, double free).
+        For Each vecchia In Application.OpenForms.OfType(Of Ixvalio.FormJoint).ToList : vecchia.Dispose() : Next
         Dim t As New Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
