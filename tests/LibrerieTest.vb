@@ -36,7 +36,7 @@ Public Class LibrerieTest
         Dim ent As Integer = Array.IndexOf(righe, "ENTITIES")
         Dim corpo = righe.Skip(ent + 1).Take(Array.IndexOf(righe, "ENDSEC", ent) - ent - 1).ToArray
         Assert.Equal({"0", "LINE", "8", "Piastra", "10", "0", "20", "0", "30", "0", "11", "13", "21", "50", "31", "0",
-                      "0", "CIRCLE", "8", "Costruzione", "10", "10", "20", "20", "30", "0", "40", Format(6, "0.0"), "39", "0", "0"}, corpo)
+                      "0", "CIRCLE", "8", "Costruzione", "10", "10", "20", "20", "30", "0", "40", "6.0", "39", "0", "0"}, corpo)
         Assert.Equal("EOF", righe.Last)
     End Sub
 

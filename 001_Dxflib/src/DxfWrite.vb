@@ -55,6 +55,11 @@ Public Class DxfWrite
         Return Degree * Math.PI / 180
     End Function
 
+    Private Function NextHandle() As String
+        index += 1S
+        Return Hex(index)
+    End Function
+
     ''' <summary>
     ''' Returns the HEADER and TABLES sections as fixed text. Nothing here depends on the entities
     ''' added later, so the extents and limits written below do not follow the drawing's contents.
@@ -513,7 +518,7 @@ Public Class DxfWrite
         SZ = Format(Z, "0")
 
         ' Unlike the centre, the radius keeps one decimal place, so 3.24 becomes 3.2.
-        SR = Format(Radius, "0.0")
+        SR = Radius.ToString("0.0", Globalization.CultureInfo.InvariantCulture)
 
         ' Thickness (39) is fixed at 0, so circles are flat.
         dxf_corpoEntita += "CIRCLE" & vbCrLf &
@@ -634,7 +639,7 @@ Public Class DxfWrite
         ' SEQEND, and 70 = 1 closes the outline, so the fourth vertex joins back to the first
         ' without a fifth record.
         dxf_corpoEntita += "POLYLINE" & vbCrLf _
-        & "5" & vbCrLf & "48" & vbCrLf _
+        & "5" & vbCrLf & NextHandle() & vbCrLf _
         & "8" & vbCrLf & iLayer & vbCrLf _
         & "66" & vbCrLf & "1" & vbCrLf _
         & "10" & vbCrLf & "0" & vbCrLf _
@@ -646,7 +651,7 @@ Public Class DxfWrite
         'Note: Line 8 must be added for rectangles in version 2.5 ---
 
         dxf_corpoEntita += "VERTEX" & vbCrLf _
-        & "5" & vbCrLf & "50" & vbCrLf _
+        & "5" & vbCrLf & NextHandle() & vbCrLf _
         & "8" & vbCrLf & "0" & vbCrLf _
         & "10" & vbCrLf & SX1 & vbCrLf _
         & "20" & vbCrLf & SY1 & vbCrLf _
@@ -657,7 +662,7 @@ Public Class DxfWrite
         ' axis-aligned. Z2 goes with the X2 corners and Z1 with the X1 corners. The vertices are
         ' written on layer "0" whatever iLayer is.
         dxf_corpoEntita += "VERTEX" & vbCrLf _
-        & "5" & vbCrLf & "51" & vbCrLf _
+        & "5" & vbCrLf & NextHandle() & vbCrLf _
         & "8" & vbCrLf & "0" & vbCrLf _
         & "10" & vbCrLf & SX2 & vbCrLf _
         & "20" & vbCrLf & SY1 & vbCrLf _
@@ -665,7 +670,7 @@ Public Class DxfWrite
         & "0" & vbCrLf
 
         dxf_corpoEntita += "VERTEX" & vbCrLf _
-        & "5" & vbCrLf & "52" & vbCrLf _
+        & "5" & vbCrLf & NextHandle() & vbCrLf _
         & "8" & vbCrLf & "0" & vbCrLf _
         & "10" & vbCrLf & SX2 & vbCrLf _
         & "20" & vbCrLf & SY2 & vbCrLf _
@@ -673,7 +678,7 @@ Public Class DxfWrite
         & "0" & vbCrLf
 
         dxf_corpoEntita += "VERTEX" & vbCrLf _
-        & "5" & vbCrLf & "53" & vbCrLf _
+        & "5" & vbCrLf & NextHandle() & vbCrLf _
         & "8" & vbCrLf & "0" & vbCrLf _
         & "10" & vbCrLf & SX1 & vbCrLf _
         & "20" & vbCrLf & SY2 & vbCrLf _
