@@ -894,7 +894,7 @@ Public Class ParametriLegno_EN14080_EN14081
                 fmk = 65 : ft0k = 39 : ft90k = 0.6 : fc0k = 35 : fc90k = 11.3 : fvk = 5.0
                 E0mean = 18500.0 : E005 = 15500.0
                 E90mean = 1230 : Gmean = 1160
-                rk = 700 : rm = 900
+                rk = 750 : rm = 900
                 beta_c = 0.1
                 materiale = "Massiccio latifoglia(no pioppo) D65"
                 testo_id = "Massiccio D65"
@@ -970,10 +970,10 @@ Public Class ParametriLegno_EN14080_EN14081
     End Sub
     '-----------------calcola le classi di resistenze in base alla classe legno
     Sub parametri_classeOld(ByVal id As classeOld)
-        ' The classeOld value is stored by number in classe-typed fields, so indice_classe and _GL
-        ' then read as a different member of classe. For example, old C14 = 8 reads as
-        ' classe.GL28h. indice2013 gives the matching classe value.
-        indice_classe = id
+        ' The classeOld value is stored by number in _GL, a classe-typed field, so _GL then reads
+        ' as a different member of classe. For example, old C14 = 8 reads as classe.GL28h.
+        ' indice2013 gives indice_classe the matching classe value.
+        indice_classe = indice2013(CShort(id))
         _GL = id
         ' There is no Case Else here, so an unknown id changes only indice_classe and _GL. None of
         ' these cases set testoSintetico, kcr or kcrNTC2018, and the glued-laminated cases do not
