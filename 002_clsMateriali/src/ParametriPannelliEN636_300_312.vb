@@ -143,12 +143,22 @@ Public Class ParametriPannelliEN636_300_312
             ' The loop follows declaration order, so list index n is tipo_pannello value n. A
             ' member added after fermacell is not listed, and reordering changes which type an
             ' index selects.
+            Dim tipoPrec As tipo_pannello = tipo
+            Dim indicePrec As tipo_pannello = indice_classe
+            Dim materialePrec As String = materiale
+            Dim testoPrec As String = testo_id
+            Dim generalePrec As tipo_GenericoPannello = tipoGenerale
             For indice As tipo_pannello = tipo_pannello.CompensatoTipo1 To tipo_pannello.fermacell
-                ' Each pass overwrites this object's fields, so after the loop it describes
-                ' fermacell rather than the type set before.
+                ' Each pass overwrites this object's fields; the values set before are
+                ' restored after the loop.
                 parametri_classe(indice)
                 .Items.Add(testo_id)
             Next
+            tipo = tipoPrec
+            indice_classe = indicePrec
+            materiale = materialePrec
+            testo_id = testoPrec
+            tipoGenerale = generalePrec
         End With
     End Sub
 
