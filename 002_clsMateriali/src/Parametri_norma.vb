@@ -254,7 +254,7 @@ Imports cls_Materiali.ParametriLegno_EN14080_EN14081
                 fmax_accidentali_sbalzo = 150
                 fmax_lunga_sbalzo = 100
                 fmax_netta_sbalzo = 125
-                fmax_netta_sbalzo = 125
+                fmax_istantanea_sbalzo = 150
                 angoloMaxRastremazione = 10 * Math.PI / 180
                 V0 = 1 / 100
                 kdis = 1.4
@@ -309,7 +309,7 @@ Imports cls_Materiali.ParametriLegno_EN14080_EN14081
                 fmax_accidentali_sbalzo = 150
                 fmax_lunga_sbalzo = 100
                 fmax_netta_sbalzo = 125
-                fmax_netta_sbalzo = 125
+                fmax_istantanea_sbalzo = 150
                 angoloMaxRastremazione = 10 * Math.PI / 180
                 V0 = 1 / 100
                 kdis = 1.4
@@ -376,7 +376,7 @@ Imports cls_Materiali.ParametriLegno_EN14080_EN14081
                 fmax_accidentali_sbalzo = 150
                 fmax_lunga_sbalzo = 100
                 fmax_netta_sbalzo = 125
-                fmax_netta_sbalzo = 125
+                fmax_istantanea_sbalzo = 150
                 angoloMaxRastremazione = 10 * Math.PI / 180
                 V0 = 1 / 100
                 kdis = 1.4
@@ -1207,7 +1207,7 @@ Imports cls_Materiali.ParametriLegno_EN14080_EN14081
                     End Select
                 Case norme.NTC2008, norme.NTC2008eEC5
                     Select Case tipo
-                        Case tipi_azione(1), tipi_azione(2), tipi_azione(3), tipi_azione(4), tipi_azione(5), tipi_azione(6), tipi_azione(7), tipi_azione(8), tipi_azione(13)
+                        Case tipi_azione(1), tipi_azione(2), tipi_azione(3), tipi_azione(4), tipi_azione(5), tipi_azione(6), tipi_azione(7), tipi_azione(8), tipi_azione(12), tipi_azione(13)
                             applica = tipoApplicazioneAzione.GravidazionaleInProiezioneInclinata
                         Case tipi_azione(10), tipi_azione(11)
                             applica = tipoApplicazioneAzione.GravidazionaleInProiezioneOrizzontale
