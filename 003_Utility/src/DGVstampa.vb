@@ -112,12 +112,12 @@
                             stileDato = stile12.Clone
                             stileUnita = stile12.Clone
                         Case 6 'grigio intenso con scritta azzurra
-                            stileCommento = stile13
+                            stileCommento = stile13.Clone
                             stileSimbolo = stile1.Clone
                             stileDato = stile1.Clone
                             stileUnita = stile1.Clone
                         Case 7 'nero con scritta bianca
-                            stileCommento = stileIntestaz
+                            stileCommento = stileIntestaz.Clone
                             stileSimbolo = stile1.Clone
                             stileDato = stile1.Clone
                             stileUnita = stile1.Clone
