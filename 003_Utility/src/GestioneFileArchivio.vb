@@ -46,6 +46,7 @@
         sfd = sfd_
         str_GestioneFile = stringheGestione
         datiFile.archivio = archivio
+        datiFile.tipoCalcolo = CType(archivio.typeCalc, _share.tipoCalcoloZenrotec)
         scegliFileScrittura(datiFile.archivio)
     End Sub
     ''' <summary>
@@ -76,7 +77,7 @@
                 datiFile.esito = False
             End If
         End With
-        If datiFile.esito Then scriveArchivio(datiFile.nomeFile, archivio)
+        If datiFile.esito Then datiFile.esito = scriveArchivio(datiFile.nomeFile, archivio)
     End Sub
     ''' <summary>
     ''' the file and initialize the dialog for loading
@@ -104,7 +105,6 @@
             If controlloEstensione(datiFile.estensione) Then
                 apriArchivio(datiFile.nomeFile)
             Else
-                System.Windows.Forms.MessageBox.Show(str_GestioneFile(3), "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 datiFile.esito = False
             End If
         End If
@@ -113,7 +113,7 @@
     ''' scrittura da file
     ''' </summary>
     Friend Function scriveArchivio(nomeFile As String, archivio As Object) As Boolean
-        Dim str_ As System.IO.FileStream
+        Dim str_ As System.IO.FileStream = Nothing
         Dim bf_ As System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
         Try
             str_ = New System.IO.FileStream(nomeFile, IO.FileMode.Create)
@@ -124,6 +124,8 @@
         Catch ex As Exception
             Stop
             Return False
+        Finally
+            If str_ IsNot Nothing Then str_.Close()
         End Try
 
         Return True
@@ -142,6 +144,7 @@
             dato1 = bf.Deserialize(str)
             str.Close()
         Catch
+            If str IsNot Nothing Then str.Close()
             datiFile.esito = False
             datiFile.archivio = Nothing
             datiFile.tipoCalcolo = _share.tipoCalcoloZenrotec.fine
