@@ -304,8 +304,9 @@ Public Class Edita
         Dim insAdobe As Boolean
         AdobeFolder = ""
 
-        Regs = Registry.LocalMachine.OpenSubKey("Software")
-        Regs = Regs.OpenSubKey("Adobe")
+        SubReg = Registry.LocalMachine.OpenSubKey("Software")
+        Regs = SubReg.OpenSubKey("Adobe")
+        SubReg.Close()
         ' If there is no Adobe key, no message is shown and the PDF goes to the default program.
         If Not Regs Is Nothing Then
             Key = Regs.OpenSubKey("Acrobat Reader")
@@ -324,6 +325,7 @@ Public Class Edita
 
             Else
                 insAdobe = False
+                Regs.Close()
                 MessageBox.Show(errAdobe(lingua))
             End If
         End If
@@ -341,7 +343,7 @@ Public Class Edita
                 Try
                     Dim ver As New Process
                     With ver.StartInfo
-                        .Arguments = PathDocumento
+                        .Arguments = """" & PathDocumento & """"
                         .UseShellExecute = True
                         .WindowStyle = ProcessWindowStyle.Maximized
                         ' With shell execute, AcroRd32.exe is looked for in this folder.
