@@ -115,7 +115,7 @@
                 End If
             Case controllo.minoreDi
                 If val >= valmin Then
-                    errtxt = commenti(7) & " " & commento & " " & commenti(8) & valmin.ToString
+                    errtxt = commenti(7) & " " & commento & " " & commenti(8) & valmin.ToString & cmt
                     esito = False
                 Else
                     esito = True

@@ -368,7 +368,7 @@ Module A41_Joint_vitiTuttoFiletto
             If Not controlla_input_continuo(scheda, controllo.maggiorUgualeZero, tmp.angoloSecondaria, "angolo trave secondaria ", "°", 0, 0) Then esito = False
             tmp.angoloLatSecondaria = TxtToSng(scheda.txt_vitiTFcorrAngoloSec2.Text)
             ' The horizontal angle must stay below 45.
-            If Not controlla_input_continuo(scheda, controllo.minoreDi, tmp.angoloLatSecondaria, "angolo trave-corrente ≥ 45°", "mm", 45, 0) Then esito = False
+            If Not controlla_input_continuo(scheda, controllo.minoreDi, tmp.angoloLatSecondaria, "angolo trave-corrente ≥ 45°", "°", 45, 0) Then esito = False
             ' CShort rounds to the nearest integer, with ties to even, so 2.5 gives 2.
             tmp.Nelementi = CShort(TxtToSng(scheda.txt_vitiTFcorrNPerLato.Text))
             If Not controlla_input_continuo(scheda, controllo.maggioreDiZero, tmp.Nelementi, "numero elementi", "", 0, 0) Then esito = False
