@@ -1328,7 +1328,7 @@ Public Class ParametriLegno_EN14080_EN14081
                 E005 = 15500
                 E90mean = 1230
                 Gmean = 1160
-                rk = 700
+                rk = 750
 
                 rm = 900
 
@@ -1455,7 +1455,7 @@ Public Class ParametriLegno_EN14080_EN14081
     ''' except indice_classe and _GL. indice2013 gives the current class for an old code.
     ''' </summary>
     Public Sub parametri_classeOld(ByVal id As classeOld)
-        indice_classe = id
+        indice_classe = indice2013(CShort(id))
         _GL = id
         Select Case id
             Case classeOld.GL24h
