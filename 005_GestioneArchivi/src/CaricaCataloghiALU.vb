@@ -10,6 +10,7 @@ Public Class CaricaCataloghiALU
     Dim indiceCataloghi As CataloghiALU.ArcIndiceCat
     Dim DirCataloghi As String
     Dim nomeIndice As String = "IndiceALU.Viv"
+    Dim caricamentoOk As Boolean
 
     Sub New(ByVal DirC As String, ByVal volume As String, ByVal nomeFile As String)
         Dim iRD As Short, iCD As Short, iRL As Short
@@ -24,9 +25,10 @@ Public Class CaricaCataloghiALU
         archivio.azienda = Me.cella(iRL, iRD)
         archivio.ImgAzienda = Me.cella(iRL, iCD)
         caricaALU()
+        If Not caricamentoOk Then Exit Sub
         archivio.versione = Today() & TimeOfDay() & volume
         Dim NomeCataloografile As String = archivio.azienda & "_ALU.Vct"
-        salvaCataloghi(NomeCataloografile, NomeCataloografile, archivio.versione)
+        salvaCataloghi(NomeCataloografile, archivio.azienda, archivio.versione)
     End Sub
     Sub New(ByVal DirC As String)
         DirCataloghi = DirC
@@ -240,6 +242,7 @@ Public Class CaricaCataloghiALU
         Next
 
         Wb = Nothing
+        caricamentoOk = True
 
         Catch
         If Err.Number = 13 Then
@@ -266,14 +269,17 @@ Public Class CaricaCataloghiALU
         bf.AssemblyFormat = System.Runtime.Serialization.formatters.FormatterAssemblyStyle.Simple
         fs.Close()
 
-        Dim fsIn As FileStream
         Dim bfI As System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
         Try
-            fsIn = New FileStream(DirCataloghi & nomeIndice, IO.FileMode.Open)
-            bfI = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            indiceCataloghi = bfI.Deserialize(fsIn)
-            fsIn.Close()
+            Using fsIn As New FileStream(DirCataloghi & nomeIndice, IO.FileMode.Open)
+                bfI = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                indiceCataloghi = bfI.Deserialize(fsIn)
+            End Using
+        Catch ex As FileNotFoundException
+
         Catch
+            MessageBox.Show("L'indice dei cataloghi non è leggibile.", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
 
         indiceCataloghi.nCat += 1
@@ -298,14 +304,14 @@ Public Class CaricaCataloghiALU
     Sub cancellaCatalogo(ByVal index As Short)
         Dim fs As FileStream
         Dim bf As System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-        Dim fsIn As FileStream
         Dim bfI As System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
         Try
-            fsIn = New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            bfI = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            indiceCataloghi = bfI.Deserialize(fsIn)
-            fsIn.Close()
+            Using fsIn As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                bfI = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                indiceCataloghi = bfI.Deserialize(fsIn)
+            End Using
         Catch
+            Return
         End Try
         Select Case index
             Case 0
