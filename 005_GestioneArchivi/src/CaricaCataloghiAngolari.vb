@@ -9,6 +9,7 @@ Public Class CaricaCataloghiAngolari
     Dim indiceCataloghi As ArcIndiceCat
     Dim DirCataloghi As String
     Dim nomeIndice As String = "IndiceAngolari.Viv"
+    Dim caricamentoFallito As Boolean
 
     Public Sub New(ByVal DirC As String, ByVal volume As String, ByVal nomeFile As String)
         DirCataloghi = DirC
@@ -24,10 +25,11 @@ Public Class CaricaCataloghiAngolari
         archivio.azienda = cella(row_Azienda, col_Azienda)
         archivio.ImgAzienda = cella(row_Azienda, col_percorsoImg)
         caricaAngolari()
+        If caricamentoFallito Then Return
 
         archivio.versione = Today & TimeOfDay() & volume
         Dim nomeArchivio As String = archivio.azienda & "_Angolari.Vct"
-        salvaCataloghi(nomeArchivio, nomeArchivio, archivio.versione)
+        salvaCataloghi(nomeArchivio, archivio.azienda, archivio.versione)
     End Sub
 
     Public Sub New(ByVal DirC As String)
@@ -211,6 +213,7 @@ Public Class CaricaCataloghiAngolari
             Next
             Wb = Nothing
         Catch
+            caricamentoFallito = True
             If Err.Number = 13 Then
                 MessageBox.Show("L'archivio viti non è caricabile. Un dato è inderito nel formato errato (cartella " & nome & ": riga = " & j.ToString & " colonna = " & inizioincremento.ToString & ")", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
@@ -227,11 +230,16 @@ Public Class CaricaCataloghiAngolari
         fs.Close()
 
         Try
-            Dim fsindice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim bfIndice As New BinaryFormatter
-            indiceCataloghi = CType(bfIndice.Deserialize(fsindice), ArcIndiceCat)
-            fsindice.Close()
+            Using fsindice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim bfIndice As New BinaryFormatter
+                indiceCataloghi = CType(bfIndice.Deserialize(fsindice), ArcIndiceCat)
+                fsindice.Close()
+            End Using
+        Catch ex As FileNotFoundException
+
         Catch
+            MessageBox.Show("L'indice dei cataloghi non è leggibile.", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
 
 
@@ -252,11 +260,13 @@ Public Class CaricaCataloghiAngolari
 
     Public Sub cancellaCatalogo(index As Short)
         Try
-            Dim fsindice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim bfIndice As New BinaryFormatter
-            indiceCataloghi = CType(bfIndice.Deserialize(fsindice), ArcIndiceCat)
-            fsindice.Close()
+            Using fsindice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim bfIndice As New BinaryFormatter
+                indiceCataloghi = CType(bfIndice.Deserialize(fsindice), ArcIndiceCat)
+                fsindice.Close()
+            End Using
         Catch
+            Return
         End Try
         Select Case index
             Case 0
