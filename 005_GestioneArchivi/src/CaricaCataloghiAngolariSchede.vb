@@ -8,6 +8,7 @@ Public Class CaricaCataloghiAngolariSchede
     Private indiceCataloghi As CataloghiAngolariSchede.ArcIndiceCat
     Private DirCataloghi As String
     Private nomeIndice As String = "IndiceAngolariSchede.Viv"
+    Private caricamentoOk As Boolean
 
     Sub New(DirC As String, volume As String, nomeFile As String)
         'apre il wb. Estra i dati generali
@@ -26,9 +27,10 @@ Public Class CaricaCataloghiAngolariSchede
         archivio.ImgAzienda = Me.cella(ColonnaDatiGenerlai, rigaAziende)
 
         caricaAngolari()
+        If Not caricamentoOk Then Exit Sub
         archivio.versione = Today & TimeOfDay() & volume
         Dim nomeCatalogo As String = archivio.azienda & "_AngolariScheda.Vct"
-        salvaCataloghi(nomeCatalogo, nomeCatalogo, archivio.versione)
+        salvaCataloghi(nomeCatalogo, archivio.azienda, archivio.versione)
     End Sub
     Sub New(DirC As String)
         'per la lettura degli indicii
@@ -89,6 +91,7 @@ Public Class CaricaCataloghiAngolariSchede
         Dim responso As responso
 
 
+        caricamentoOk = False
         Try
             'caricameno angolri
             For i = 0 To archivio.nProdotti - 1
@@ -121,11 +124,13 @@ Public Class CaricaCataloghiAngolariSchede
                             Exit Sub
                         End If
                     Case Else
-                        Stop
+                        MessageBox.Show("Tipo di ancoraggio non riconosciuto (cartella " & nomeCorrente & ")", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Exit Sub
                 End Select
                 
             Next
             Wb = Nothing
+            caricamentoOk = True
         Catch
             MessageBox.Show("Problema lettura iniziale", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -413,12 +418,16 @@ Public Class CaricaCataloghiAngolariSchede
         ''carica archivio
 
         Try
-            Dim strmFile1 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim binaryFmt1 As New BinaryFormatter
-            indiceCataloghi = binaryFmt1.Deserialize(strmFile1)
-            strmFile1.Close()
-        Catch
+            Using strmFile1 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim binaryFmt1 As New BinaryFormatter
+                indiceCataloghi = binaryFmt1.Deserialize(strmFile1)
+                strmFile1.Close()
+            End Using
+        Catch ex As FileNotFoundException
             'new file
+        Catch
+            MessageBox.Show("L'indice dei cataloghi non è leggibile.", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
 
 
@@ -446,11 +455,12 @@ Public Class CaricaCataloghiAngolariSchede
     Sub cancellaCatalogo(index As Short)
 
         Try
-            Dim strmFile1 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim binaryFmt1 As New BinaryFormatter
-            indiceCataloghi = binaryFmt1.Deserialize(strmFile1)
-            strmFile1.Close()
+            Using strmFile1 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim binaryFmt1 As New BinaryFormatter
+                indiceCataloghi = binaryFmt1.Deserialize(strmFile1)
+            End Using
         Catch
+            Return
             'new file
         End Try
 
