@@ -27,10 +27,11 @@ Public Class CaricaCataloghiChiodi
         archivio.ImgAzienda = cella(lingua, col)
 
         caricaChiodi()
+        If Wb IsNot Nothing Then Exit Sub
         archivio.versione = CStr(Today) + CStr(TimeOfDay) + volume
         Dim nomeCatalogo As String = archivio.azienda + "_Chiodi.Vct"
 
-        salvaCataloghi(nomeCatalogo, nomeCatalogo, archivio.versione)
+        salvaCataloghi(nomeCatalogo, archivio.azienda, archivio.versione)
     End Sub
 
     Sub New(ByVal DirC As String)
@@ -164,12 +165,15 @@ Public Class CaricaCataloghiChiodi
         FS1.Close()
 
         Try
-            Dim FS2 As New FileStream(DirCataloghi + nomeIndice, FileMode.Open)
-            Dim BF2 As New BinaryFormatter
-            indiceCataloghi = BF2.Deserialize(FS2)
-            FS2.Close()
-        Catch
+            Using FS2 As New FileStream(DirCataloghi + nomeIndice, FileMode.Open)
+                Dim BF2 As New BinaryFormatter
+                indiceCataloghi = BF2.Deserialize(FS2)
+            End Using
+        Catch ex As FileNotFoundException
 
+        Catch
+            MessageBox.Show("L'indice dei cataloghi non è leggibile.", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
 
         indiceCataloghi.nCat += 1
@@ -190,11 +194,12 @@ Public Class CaricaCataloghiChiodi
     End Sub
     Sub cancellaCatalogo(ByVal index As Short)
         Try
-            Dim FS2 As New FileStream(DirCataloghi + nomeIndice, FileMode.Open)
-            Dim BF2 As New BinaryFormatter
-            indiceCataloghi = BF2.Deserialize(FS2)
-            FS2.Close()
+            Using FS2 As New FileStream(DirCataloghi + nomeIndice, FileMode.Open)
+                Dim BF2 As New BinaryFormatter
+                indiceCataloghi = BF2.Deserialize(FS2)
+            End Using
         Catch
+            Return
 
         End Try
         Select Case index
