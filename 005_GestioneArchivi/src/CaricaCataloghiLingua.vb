@@ -18,6 +18,7 @@ Public Class CaricaCataloghiLingua
     Dim NomeShell() As String
     Dim DirCataloghi As String
     Dim indiceLingue As StrutturaCatalogoLingua
+    Dim schedaMancante As Boolean
     Public Sub New(ByVal DirC As String, ByVal volume As String, ByVal nomeFile As String)
         'Crea catalogo
         DirCataloghi = DirC
@@ -71,6 +72,7 @@ Public Class CaricaCataloghiLingua
         ReDim archivio(Nlingue - 1)
         'carico le stringhe nell'archivio delle stringhe per lingua----------------------
         Call caricaCataloghiLingua() 'carico in archivio tutte le stringhe
+        If schedaMancante Then Exit Sub
         ' The version is today's date and the time of day joined as text.
         indice.versione = Today & TimeOfDay
         Call salvaCataloghi(indice.versione)
@@ -121,6 +123,7 @@ Public Class CaricaCataloghiLingua
         ReDim archivio(Nlingue - 1)
         'carico le stringhe nell'archivio delle stringhe per lingua----------------------
         caricaCataloghiLingua()
+        If schedaMancante Then Exit Sub
         SommaCataloghi()
     End Sub
     Public Function caricaIndice(ByVal DirC As String) As Boolean
@@ -128,11 +131,12 @@ Public Class CaricaCataloghiLingua
         DirCataloghi = DirC
         Try
             'carico l'indice---------
-            Dim inStr As New FileStream(DirCataloghi & nomeFileIndice, FileMode.Open)
+            Using inStr As New FileStream(DirCataloghi & nomeFileIndice, FileMode.Open)
             Dim formatter = New BinaryFormatter
 
             Me.indiceLingue = CType(formatter.Deserialize(inStr), StrutturaCatalogoLingua)
             inStr.Close()
+            End Using
             Return True
         Catch
             MessageBox.Show("L'indice non esiste")
@@ -142,11 +146,16 @@ Public Class CaricaCataloghiLingua
     End Function
     Public Sub caricaCataloghiLingua()
         Dim colIniStringhe As Int16 = 3
+        schedaMancante = False
         For ilib As Integer = 0 To NModuli - 1
             Dim moduloX As String = ""
 
             ' The module's strings are read from the sheet named in the index.
             Me.settaScheda(NomeShell(ilib))
+            If CStr(NomeScheda) <> NomeShell(ilib) Then
+                schedaMancante = True
+                Exit Sub
+            End If
             For il As Integer = 0 To Nlingue - 1
                 ' Each module index grows every language's module array by one slot, keeping the
                 ' modules already read.
@@ -188,7 +197,7 @@ Public Class CaricaCataloghiLingua
             Dim testa As String = stringa.Substring(0, ir)
             ' The "|" and the character right after it are replaced by a line break, e.g. "Apri|
             ' file" becomes "Apri", CrLf, "file". A "|" in first position is left as it is.
-            Dim coda As String = stringa.Substring(ir + 2, stringa.Length - ir - 2)
+            Dim coda As String = If(ir + 2 <= stringa.Length, stringa.Substring(ir + 2, stringa.Length - ir - 2), "")
             Return testa + vbCrLf + coda
         Else
             Return stringa
@@ -243,10 +252,11 @@ Public Class CaricaCataloghiLingua
     Public Sub caricaArchivioLingua(ByVal indiceLinguaCorrente As Int16)
         ' File names come from the index loaded by caricaIndice, and the result goes into
         ' TmpArchivioLingua.
-        Dim StreamF As New FileStream(DirCataloghi & indiceLingue.fileLingua(indiceLinguaCorrente), FileMode.Open)
+        Using StreamF As New FileStream(DirCataloghi & indiceLingue.fileLingua(indiceLinguaCorrente), FileMode.Open)
         Dim formatter = New BinaryFormatter
         Me.TmpArchivioLingua = CType(formatter.Deserialize(StreamF), StringheLingua)
         StreamF.Close()
+        End Using
     End Sub
 
 #Region "Impostazioni"
