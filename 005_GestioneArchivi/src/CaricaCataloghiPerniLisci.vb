@@ -11,6 +11,7 @@ Public Class CaricaCataloghiPerniLisci
     Private indiceCataloghi As ArcIndiceCat
     Private DirCataloghi As String
     Private nomeIndice As String = "IndicePerniLisci.Viv"
+    Private perniCaricati As Boolean
 
     Public Sub New(ByVal DirC As String, ByVal volume As String, ByVal nomeFile As String)
 
@@ -25,10 +26,11 @@ Public Class CaricaCataloghiPerniLisci
         archivio.azienda = CStr(cella(cCellaAzienda, RCella))
         archivio.ImgAzienda = CStr(cella(cCellaAzienda, CCella))
         Call caricaPerni()
+        If Not perniCaricati Then Exit Sub
         archivio.versione = CStr(Today) & CStr(TimeOfDay) & volume
         Dim nomeCatalogo As String
         nomeCatalogo = archivio.azienda & "_PerniLisci.Vct"
-        Call salvaCataloghi(nomeCatalogo, nomeCatalogo, archivio.versione)
+        Call salvaCataloghi(nomeCatalogo, archivio.azienda, archivio.versione)
 
     End Sub
     Public Sub New(ByVal DirC As String)
@@ -122,6 +124,7 @@ Public Class CaricaCataloghiPerniLisci
                 End With
             Next
             Wb = Nothing
+            perniCaricati = True
         Catch
             If Err.Number = 13 Then MessageBox.Show("L'archivio viti non è caricabile. Un dato è inderito nel formato errato (cartella " & ErrScheda & ": riga = " & rTabella.ToString & " colonna = " & err_c.ToString & ")", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error) Else MessageBox.Show("L'archivio viti non è caricabile. (problema in " & ErrScheda & ": riga = " & rTabella.ToString & "colonna = " & err_c.ToString & ")", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -133,17 +136,20 @@ Public Class CaricaCataloghiPerniLisci
         formatter.AssemblyFormat = System.Runtime.Serialization.Formatters.FormatterAssemblyStyle.Simple
         stream.Close()
 
-        Dim stream2 As FileStream
         Dim formatter2 As BinaryFormatter
         Dim stream3 As FileStream
         Dim formatter3 As BinaryFormatter
 
         Try
-            stream2 = New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            formatter2 = New BinaryFormatter
-            indiceCataloghi = CType(formatter2.Deserialize(stream2), ArcIndiceCat)
-            stream2.Close()
+            Using stream2 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                formatter2 = New BinaryFormatter
+                indiceCataloghi = CType(formatter2.Deserialize(stream2), ArcIndiceCat)
+            End Using
+        Catch ex As FileNotFoundException
+
         Catch
+            MessageBox.Show("L'indice dei cataloghi non è leggibile.", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
 
         indiceCataloghi.nCat += 1S
@@ -165,15 +171,15 @@ Public Class CaricaCataloghiPerniLisci
     Public Sub cancellaCatalogo(ByVal index As Short)
         Dim stream As FileStream
         Dim formatter As BinaryFormatter
-        Dim stream2 As FileStream
         Dim formatter2 As BinaryFormatter
 
         Try
-            stream2 = New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            formatter2 = New BinaryFormatter
-            indiceCataloghi = CType(formatter2.Deserialize(stream2), ArcIndiceCat)
-            stream2.Close()
+            Using stream2 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                formatter2 = New BinaryFormatter
+                indiceCataloghi = CType(formatter2.Deserialize(stream2), ArcIndiceCat)
+            End Using
         Catch
+            Return
         End Try
         Select Case index
             Case 0S
