@@ -27,6 +27,7 @@ Public Class CaricaCataloghiViti
         archivio.ImgAzienda = cella(rigaL, colL)
         'carica viti
         caricaViti()
+        If Wb IsNot Nothing Then Exit Sub 'caricamento non riuscito
         archivio.versione = Today & TimeOfDay & volume
         Dim NomeFileCatalogo As String = archivio.azienda & "_viti.Vct"
         salvaCataloghi(NomeFileCatalogo, archivio.azienda, archivio.versione)
@@ -181,11 +182,15 @@ Public Class CaricaCataloghiViti
         binF.AssemblyFormat = Runtime.Serialization.Formatters.FormatterAssemblyStyle.Simple
         file.Close()
         Try
-            Dim fileIndice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim binFIndice As New BinaryFormatter
-            indiceCataloghi = DirectCast(binFIndice.Deserialize(fileIndice), ArcIndiceCat)
-            fileIndice.Close()
+            Using fileIndice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim binFIndice As New BinaryFormatter
+                indiceCataloghi = DirectCast(binFIndice.Deserialize(fileIndice), ArcIndiceCat)
+            End Using
+        Catch ex As FileNotFoundException
+
         Catch
+            MessageBox.Show("L'indice dei cataloghi non è leggibile.", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
 
         End Try
         indiceCataloghi.nCat += 1
@@ -206,11 +211,12 @@ Public Class CaricaCataloghiViti
     Sub cancellaCatalogo(ByVal index As Short)
         'leggo l'indice
         Try
-            Dim fileIndice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim binFIndice As New BinaryFormatter
-            indiceCataloghi = DirectCast(binFIndice.Deserialize(fileIndice), ArcIndiceCat)
-            fileIndice.Close()
+            Using fileIndice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim binFIndice As New BinaryFormatter
+                indiceCataloghi = DirectCast(binFIndice.Deserialize(fileIndice), ArcIndiceCat)
+            End Using
         Catch
+            Return
 
         End Try
         Select Case index
