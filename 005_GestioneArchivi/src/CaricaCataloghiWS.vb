@@ -12,6 +12,7 @@ Public Class CaricaCataloghiWS
     Dim indiceCataloghi As ArcIndiceCat
     Dim DirCataloghi As String
     Dim nomeIndice As String = "IndiceWS.Viv"
+    Dim caricato As Boolean
 
 
     ''' <summary>
@@ -40,9 +41,10 @@ Public Class CaricaCataloghiWS
         archivio.azienda = cella(rTitolo, cAzienda)
         archivio.ImgAzienda = cella(rTitolo, cImmagineAzienda)
         caricaWS()
+        If Not caricato Then Exit Sub
         archivio.versione = Today() & TimeOfDay() & volume
         Dim nomeCatalogo As String = archivio.azienda & "_WS.Vct"
-        salvaCataloghi(nomeCatalogo, nomeCatalogo, archivio.versione)
+        salvaCataloghi(nomeCatalogo, archivio.azienda, archivio.versione)
     End Sub
 
 
@@ -182,6 +184,7 @@ Public Class CaricaCataloghiWS
             Next
 
             Wb = Nothing
+            caricato = True
         Catch ex As Exception
 
 
@@ -214,11 +217,15 @@ Public Class CaricaCataloghiWS
 
         ' Carica Indice Cataloghi --------------------------------------------------------
         Try
-            Dim fs2 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+            Using fs2 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
             Dim formatter2 As New BinaryFormatter
             indiceCataloghi = CType(formatter2.Deserialize(fs2), ArcIndiceCat)
-            fs2.Close()
+            End Using
+        Catch ex As FileNotFoundException
+
         Catch
+            MessageBox.Show("L'indice dei cataloghi non è leggibile.", "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
 
         ' scrivo il file indice --------------------------------------------------------
@@ -249,11 +256,12 @@ Public Class CaricaCataloghiWS
 
         ' Carica Indice Cataloghi --------------------------------------------------------
         Try
-            Dim fs2 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+            Using fs2 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
             Dim formatter2 As New BinaryFormatter
             indiceCataloghi = CType(formatter2.Deserialize(fs2), ArcIndiceCat)
-            fs2.Close()
+            End Using
         Catch
+            Return
         End Try
 
         ' scrivo il file indice --------------------------------------------------------
