@@ -56,10 +56,11 @@ Imports System.Runtime.Serialization.Formatters.Binary
         Try
             nomeFileCatalogo = "ListoniEcoibenti_" & lingua.ToString & ".vrb"
             nomeCatalogo = dirCat & nomeFileCatalogo
-            Dim f As New FileStream(nomeCatalogo, FileMode.Open)
+            Using f As New FileStream(nomeCatalogo, FileMode.Open)
             Dim formatter As New BinaryFormatter
             archivi = CType(formatter.Deserialize(f), datiArchivi)
             f.Close()
+            End Using
             erroreCaricamento = False
         Catch
             erroreCaricamento = True
