@@ -11,10 +11,15 @@ Public Class CataloghiALU
             Return indexCatalogoCorrente_
         End Get
         Set(value As Single)
+            Dim indicePrecedente = indexCatalogoCorrente_
             indexCatalogoCorrente_ = value
             'carica i cataloghi dal file dell'azienda selezionato
             Dim nomeFileCatalogo = IndiceCataloghi.NomiFileCat(indexCatalogoCorrente_)
             caricaCataloghi(nomeFileCatalogo)
+            If Not catalogoCaricato_ Then
+                indexCatalogoCorrente_ = indicePrecedente
+                Exit Property
+            End If
             With ALUCorrente
                 .azienda = ArchivioCatalogi.azienda
                 .versione = ArchivioCatalogi.versione
@@ -203,6 +208,7 @@ Public Class CataloghiALU
 
 
     Private DirCataloghi As String
+    <NonSerialized()> Private catalogoCaricato_ As Boolean
     Public nomeIndice As String = "IndiceALU.Viv"
     Sub New(ByVal DirC As String)
         DirCataloghi = DirC
@@ -220,20 +226,22 @@ Public Class CataloghiALU
     Sub caricaIndice()
 
         Try
-            Dim reader As New System.IO.FileStream(DirCataloghi & nomeIndice, System.IO.FileMode.Open)
-            Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            Me.IndiceCataloghi = DirectCast(formatter.Deserialize(reader), ArcIndiceCat)
-            reader.Close()
+            Using reader As New System.IO.FileStream(DirCataloghi & nomeIndice, System.IO.FileMode.Open)
+                Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                Me.IndiceCataloghi = DirectCast(formatter.Deserialize(reader), ArcIndiceCat)
+            End Using
         Catch
         End Try
 
     End Sub
     Sub caricaCataloghi(ByVal nomeFileCatalogo As String)
+        catalogoCaricato_ = False
         Try
-            Dim reader As New System.IO.FileStream(DirCataloghi & nomeFileCatalogo, System.IO.FileMode.Open)
-            Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            Me.ArchivioCatalogi = DirectCast(formatter.Deserialize(reader), ArcCat)
-            reader.Close()
+            Using reader As New System.IO.FileStream(DirCataloghi & nomeFileCatalogo, System.IO.FileMode.Open)
+                Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                Me.ArchivioCatalogi = DirectCast(formatter.Deserialize(reader), ArcCat)
+            End Using
+            catalogoCaricato_ = True
         Catch ex As Exception
             MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
