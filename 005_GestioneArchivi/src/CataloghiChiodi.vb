@@ -28,11 +28,14 @@ Public Class CataloghiChiodi
 
     Sub caricaIndice()
         Try
-            Dim FsS As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim bf As New BinaryFormatter
-            IndiceCataloghi = CType(bf.Deserialize(FsS), ArcIndiceCat)
-            FsS.Close()
+            Using FsS As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim bf As New BinaryFormatter
+                IndiceCataloghi = CType(bf.Deserialize(FsS), ArcIndiceCat)
+                FsS.Close()
+            End Using
+        Catch ex As FileNotFoundException
         Catch
+            MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -86,10 +89,11 @@ Public Class CataloghiChiodi
 
     Sub caricaCataloghi(nomeFileCatalogo As String)
         Try
-            Dim FsS As New FileStream(DirCataloghi & nomeFileCatalogo, FileMode.Open)
-            Dim bf As New BinaryFormatter
-            ArchivioCatalogi = CType(bf.Deserialize(FsS), ArcCat)
-            FsS.Close()
+            Using FsS As New FileStream(DirCataloghi & nomeFileCatalogo, FileMode.Open)
+                Dim bf As New BinaryFormatter
+                ArchivioCatalogi = CType(bf.Deserialize(FsS), ArcCat)
+                FsS.Close()
+            End Using
         Catch
             MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
