@@ -26,10 +26,10 @@ Public Class CataloghiViti
 
     Sub caricaIndice()
         Try
-            Dim FsS As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim bf As New BinaryFormatter
-            IndiceCataloghi = CType(bf.Deserialize(FsS), ArcIndiceCat)
-            FsS.Close()
+            Using FsS As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim bf As New BinaryFormatter
+                IndiceCataloghi = CType(bf.Deserialize(FsS), ArcIndiceCat)
+            End Using
         Catch
         End Try
     End Sub
@@ -88,8 +88,8 @@ Public Class CataloghiViti
         Dim i As Short
         Dim ind As Short = -1
 
-        For i = 0 To ArchivioCatalogi.catalogo(IndexCatalogoCorrente_).nViti - 1
-            If ArchivioCatalogi.catalogo(IndexCatalogoCorrente_).vite(i).denominazione = nome Then ind = i
+        For i = 0 To ArchivioCatalogi.catalogo(IndexTipoViteCorrente_).nViti - 1
+            If ArchivioCatalogi.catalogo(IndexTipoViteCorrente_).vite(i).denominazione = nome Then ind = i
         Next
         Return ind
     End Function
@@ -171,6 +171,7 @@ Public Class CataloghiViti
             If IndexViteCorrente_ = -1 Then
                 IndexTipoViteCorrente_ = 0
                 MessageBox.Show("Nel catalogo non esiste la vite cercata")
+                Exit Property
             End If
             viteCorrente.SiglaTipo = ArchivioCatalogi.catalogo(IndexTipoViteCorrente_).SiglaTipo
             viteCorrente.ImgMarchio = ArchivioCatalogi.catalogo(IndexTipoViteCorrente_).ImgMarchio
@@ -213,10 +214,10 @@ Public Class CataloghiViti
 
     Sub caricaCataloghi(nomeFileCatalogo As String)
         Try
-            Dim FsS As New FileStream(DirCataloghi & nomeFileCatalogo, FileMode.Open)
-            Dim bf As New BinaryFormatter
-            ArchivioCatalogi = CType(bf.Deserialize(FsS), ArcCat)
-            FsS.Close()
+            Using FsS As New FileStream(DirCataloghi & nomeFileCatalogo, FileMode.Open)
+                Dim bf As New BinaryFormatter
+                ArchivioCatalogi = CType(bf.Deserialize(FsS), ArcCat)
+            End Using
         Catch
             MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
