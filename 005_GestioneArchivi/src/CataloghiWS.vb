@@ -66,6 +66,7 @@
     Private indexWSCorrente_ As Short
     Public WScorrente As DatiWSCorrente
     Private DirCataloghi As String
+    <NonSerialized()> Private catalogoCaricato_ As Boolean
     Private nomeIndice As String = "IndiceWS.Viv"
     Sub New(ByVal DirC As String)
         DirCataloghi = DirC
@@ -77,19 +78,23 @@
     End Sub
     Public Sub caricaIndice()
         Try
-            Dim scambio As New System.IO.FileStream(DirCataloghi + nomeIndice, IO.FileMode.Open)
+            Using scambio As New System.IO.FileStream(DirCataloghi + nomeIndice, IO.FileMode.Open)
             Dim valoreFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             Me.IndiceCataloghi = valoreFormatter.Deserialize(scambio)
-            scambio.Close()
+            End Using
+        Catch ex As IO.FileNotFoundException
         Catch
+            MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Public Sub caricaCataloghi(ByVal nomeFileCatalogo As String)
+        catalogoCaricato_ = False
         Try
-            Dim scambio As New System.IO.FileStream(DirCataloghi + nomeFileCatalogo, IO.FileMode.Open)
+            Using scambio As New System.IO.FileStream(DirCataloghi + nomeFileCatalogo, IO.FileMode.Open)
             Dim valoreFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             Me.ArchivioCatalogi = valoreFormatter.Deserialize(scambio)
-            scambio.Close()
+            End Using
+            catalogoCaricato_ = True
         Catch
             MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -99,9 +104,14 @@
             Return indexCatalogoCorrente_
         End Get
         Set(value As Single)
+            Dim indicePrecedente = indexCatalogoCorrente_
             indexCatalogoCorrente_ = CShort(value)
             Dim nomeFileCat As String = IndiceCataloghi.NomiFileCat(indexCatalogoCorrente_)
             caricaCataloghi(nomeFileCat)
+            If Not catalogoCaricato_ Then
+                indexCatalogoCorrente_ = indicePrecedente
+                Exit Property
+            End If
             With WScorrente
                 .azienda = ArchivioCatalogi.azienda
                 .versione = ArchivioCatalogi.versione
@@ -119,7 +129,7 @@
                 .azienda = ArchivioCatalogi.azienda
                 .ImgAzienda = ArchivioCatalogi.ImgAzienda
                 .versione = ArchivioCatalogi.versione
-                .WS = ArchivioCatalogi.catalogo(indexTipoWSCorrente_).PerniAutoforanti(indexTipoWSCorrente_)
+                .WS = ArchivioCatalogi.catalogo(indexTipoWSCorrente_).PerniAutoforanti(indexWSCorrente_)
             End With
         End Set
     End Property
@@ -129,6 +139,7 @@
             For i = 0 To .nPerniAutoforanti - 1
                 If desc = .PerniAutoforanti(i).denominazione Then indice = i
             Next
+            If indice = -1 Then Exit Sub
             indexWSCorrente_ = indice
             With WScorrente
                 .azienda = ArchivioCatalogi.azienda
