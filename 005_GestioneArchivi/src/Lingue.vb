@@ -46,15 +46,15 @@ Public Class ParametriLingua
     Public Sub caricaIndice()
         Try
 
-            Dim scambio As New System.IO.FileStream(DirCataloghi + nomeFileIndice, IO.FileMode.Open)
+            Using scambio As New System.IO.FileStream(DirCataloghi + nomeFileIndice, IO.FileMode.Open)
             Dim valoreFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             Me.indiceLingue = valoreFormatter.Deserialize(scambio)
-            scambio.Close()
+            End Using
         Catch
             With Me.indiceLingue
                 .noLingue = 1
                 ReDim .fileLingua(0)
-                .fileLingua(0) = DirCataloghi + "spcIt.lng"
+                .fileLingua(0) = "spcIt.lng"
                 ReDim .lingua(0)
                 .lingua(0) = lingue.italiano
                 ReDim .Strlingue(0)
@@ -70,10 +70,10 @@ Public Class ParametriLingua
             indiceLinguaCorrente = trovaIndice(linguaCorrente)
             Dim nomeFileLingua As String = indiceLingue.fileLingua(indiceLinguaCorrente)
 
-            Dim scambio As New System.IO.FileStream(DirCataloghi + nomeFileLingua, IO.FileMode.Open)
+            Using scambio As New System.IO.FileStream(DirCataloghi + nomeFileLingua, IO.FileMode.Open)
             Dim valoreFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             Me.archivioLinguaCorrente = valoreFormatter.Deserialize(scambio)
-            scambio.Close()
+            End Using
         End Set
     End Property
 
