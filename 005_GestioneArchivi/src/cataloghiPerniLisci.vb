@@ -13,6 +13,7 @@ Public Class cataloghiPerniLisci
     Private indexPernoCorrente_ As Short
     Public PernoLiscioCorrente As DatiPernoCorrente
     Private DirCataloghi As String
+    <NonSerialized()> Private catalogoCaricato_ As Boolean
     Private nomeIndice As String = "IndicePerniLisci.Viv"
  
     Sub New(DirC As String)
@@ -26,20 +27,24 @@ Public Class cataloghiPerniLisci
 
     Sub caricaIndice()
         Try
-            Dim FsS As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim bf As New BinaryFormatter
-            IndiceCataloghi = CType(bf.Deserialize(FsS), ArcIndiceCat)
-            FsS.Close()
+            Using FsS As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim bf As New BinaryFormatter
+                IndiceCataloghi = CType(bf.Deserialize(FsS), ArcIndiceCat)
+            End Using
+        Catch ex As FileNotFoundException
         Catch
+            MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
     Sub caricaCataloghi(nomeFileCatalogo As String)
+        catalogoCaricato_ = False
         Try
-            Dim FsS As New FileStream(DirCataloghi & nomeFileCatalogo, FileMode.Open)
-            Dim bf As New BinaryFormatter
-            ArchivioCatalogi = CType(bf.Deserialize(FsS), ArcCat)
-            FsS.Close()
+            Using FsS As New FileStream(DirCataloghi & nomeFileCatalogo, FileMode.Open)
+                Dim bf As New BinaryFormatter
+                ArchivioCatalogi = CType(bf.Deserialize(FsS), ArcCat)
+            End Using
+            catalogoCaricato_ = True
         Catch
             MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -50,10 +55,15 @@ Public Class cataloghiPerniLisci
             indexCatalogoCorrente = indexCatalogoCorrente_
         End Get
         Set(value As Single)
+            Dim indicePrecedente = indexCatalogoCorrente_
             indexCatalogoCorrente_ = value
             Dim nomefile As String
             nomefile = IndiceCataloghi.NomiFileCat(indexCatalogoCorrente_)
             caricaCataloghi(nomeFile)
+            If Not catalogoCaricato_ Then
+                indexCatalogoCorrente_ = indicePrecedente
+                Exit Property
+            End If
             With PernoLiscioCorrente
                 .azienda = ArchivioCatalogi.azienda
                 .versione = ArchivioCatalogi.versione
@@ -85,6 +95,7 @@ Public Class cataloghiPerniLisci
                 End If
             Next
         End With
+        If indice = -1 Then Exit Sub
         indexPernoCorrente_ = indice
         With PernoLiscioCorrente
             .azienda = ArchivioCatalogi.azienda '  nome catalogo
