@@ -78,13 +78,14 @@ Public Class Foglio2Tests
         Assert.Equal(2.31, aMano, 2)
 
         ' il file del telaio (come lo legge EsportaDati), in N e Nmm: SLU1 (governante) fra due SLU2,
-        ' così né la prima né l'ultima combinazione governa; breve durata (4), classe di servizio 1 (0)
+        ' così né la prima né l'ultima combinazione governa; breve durata (4), l'ultima SLU2 lunga (2),
+        ' classe di servizio 1 (0)
         Dim dati As New EsportaDati.ClsEsporta.DatiCompletiNodo With {.NomeElemento = "trave", .nodo = 1, .base = 160, .altezza = 400,
             .NumElementi = 1, .NumeroAste = 1, .classeServizio = 0, .NumeroCombinazioni = 3}
         ReDim dati.SollecitazioniCombinazioni(3)
         For Each c In {({1, 0, 5000, 3000000}), ({2, -10000, 8000, 6000000}), ({3, 0, 5000, 3000000})}
             With dati.SollecitazioniCombinazioni(c(0))
-                .combinazione = c(0) : .caricoDominante = 4 : .descrizioneCombinazione = If(c(0) = 2, "SLU1", "SLU2")
+                .combinazione = c(0) : .caricoDominante = If(c(0) = 3, 2, 4) : .descrizioneCombinazione = If(c(0) = 2, "SLU1", "SLU2")
                 .SollNodo.SfNormale = c(1) : .SollNodo.Taglio = c(2) : .SollNodo.Momento = c(3)
             End With
         Next
@@ -112,6 +113,9 @@ Public Class Foglio2Tests
         Assert.True(GIUNTOglobale.usaSollecitazioniEsterne)
         Assert.Equal(2, GIUNTOglobale.SollecitazioniEsterneDaVerificare.combMaxLegno)
         Assert.Equal(aMano, GIUNTOglobale.verificaConnettori.valore, 3)
+        ' kmod e classe di carico della combinazione che governa (breve), non dell'ultima (lunga, 0,7)
+        Assert.Equal(0.9, GIUNTOglobale.kmod, 3)
+        Assert.Equal(CInt(ModCalc.classeCar.breve), CInt(GIUNTOglobale.generali.classeCarico))
     End Sub
 
     <Fact>

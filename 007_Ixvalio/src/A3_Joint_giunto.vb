@@ -57,7 +57,7 @@ Module A3_Joint_giunto
     ''' Computes forces and resistances for the current joint, fills DGW_speciali_1, copies every
     ''' result into GIUNTOglobale and builds the report rows in Out and the summary rows in OutSint.
     ''' It returns False when a calculation step reports an error. Any exception is caught:
-    ''' calcoloEseguitoJoint is reset to none, and the function still returns True.
+    ''' calcoloEseguitoJoint is reset to none, and the function returns False.
     ''' </summary>
     Public Function CalcolaGiunto(ByVal scheda As FormJoint) As Boolean
 
@@ -302,7 +302,11 @@ Module A3_Joint_giunto
                     ' combination.
                     GIUNTOglobale.SollecitazioniEsterneDaVerificare.combMaxLegno = combTlgno
                     GIUNTOglobale.SollecitazioniEsterneDaVerificare.combMaxAcciaio = combTAcc
-                    SollecitazioniGiunto.generali.classeCarico = GIUNTOglobale.SollecitazioniEsterneDaVerificare.SollecitazioniCombinazioni(combTlgno).caricoDominante
+                    SollecitazioniGiunto.generali.classeCarico = GIUNTOglobale.SollecitazioniEsterneDaVerificare.SollecitazioniCombinazioni(combTlgno).caricoDominante - 1
+                    coeffNormaGiunto = HBS_e_viti.definisce_yM_Kmod(SollecitazioniGiunto.generali.classeServizio, SollecitazioniGiunto.generali.classeCarico, minimo(SollecitazioniGiunto.GLegno1.CL, SollecitazioniGiunto.GLegno2.CL), ParametriPannelliEN636_300_312.tipo_pannello.CompensatoTipo1)
+                    SollecitazioniGiunto.kmod = coeffNormaGiunto.kmodLegno
+                    SollecitazioniGiunto.yMacciaioColl = coeffNormaGiunto.yM2acciaio
+                    SollecitazioniGiunto.yMlegnoColl = coeffNormaGiunto.yMlegnoColl
                     SollecitazioniGiunto.GsforzoNormale = GIUNTOglobale.SollecitazioniEsterneDaVerificare.SollecitazioniCombinazioni(combTlgno).SollNodo.SfNormale
                     SollecitazioniGiunto.GMomento = Math.Abs(GIUNTOglobale.SollecitazioniEsterneDaVerificare.SollecitazioniCombinazioni(combTlgno).SollNodo.Momento)
                     SollecitazioniGiunto.GTaglio = Math.Abs(GIUNTOglobale.SollecitazioniEsterneDaVerificare.SollecitazioniCombinazioni(combTlgno).SollNodo.Taglio)
@@ -358,7 +362,7 @@ Module A3_Joint_giunto
                     ' those of combTlgno.
                     sollecitazioniGiuntoAcciaio = calcolaElementiGiunto(RitornoConnessioneGiunto, SollecitazioniGiunto, SollecitazioniGiunto.GsforzoNormaleA, SollecitazioniGiunto.GMomentoA, SollecitazioniGiunto.GTaglioA)
                     If sollecitazioniGiuntoAcciaio.ret = False Then
-                        controlla_input(scheda, controllo.sempreFalse, 0, SollecitazioniGiunto.stringaErrore, 0, 0)
+                        controlla_input(scheda, controllo.sempreFalse, 0, sollecitazioniGiuntoAcciaio.stringaErrore, 0, 0)
                         Return False
                     Else
                         SollecitazioniGiunto.Wp = sollecitazioniGiuntoAcciaio.Wp
@@ -740,6 +744,7 @@ Module A3_Joint_giunto
             scheda.btn_esportaDXF_1.Enabled = True
         Catch
             calcoloEseguitoJoint = tipoCalcoloJoint.none
+            Return False
         End Try
         Return True
 

@@ -475,9 +475,8 @@ Module A5_Joint_giuntoAcorona
     End Function
     ''' <summary>
     ''' Builds the connector forces, checks the post and rafter connectors and the two net sections,
-    ''' and fills both result tables. It returns False only through its early Exit Function paths.
-    ''' Any exception inside the Try clears calcoloEseguitoJoint, and the function still reaches
-    ''' Return True.
+    ''' and fills both result tables. It returns False through its early Exit Function paths.
+    ''' Any exception inside the Try clears calcoloEseguitoJoint, and the function returns False.
     ''' </summary>
     Public Function CalcolaGiuntiCorona(scheda As FormJoint) As Boolean
 
@@ -1106,6 +1105,7 @@ Module A5_Joint_giuntoAcorona
         Catch
 
             calcoloEseguitoJoint = tipoCalcoloJoint.none
+            Return False
 
         End Try
 
