@@ -408,7 +408,7 @@ Module A41_Joint_vitiTuttoFiletto
                 '---------------------------------------
                 If Not controlla_input_continuo(scheda, controllo.minoreUgualeDi, tmp.vite.Lvite, "lunghezza vite ", "mm", tmp.LviteMax, 0) Then esito = False
                 '--------
-                If tmp.LegnoPrincipale.rk > 500 Or tmp.LegnoSecondaria.rk > 500 Then
+                If (tmp.LegnoPrincipale.rk > 500 Or tmp.LegnoSecondaria.rk > 500) And Not scheda.chk_vitiTFcorrPreforo.Checked Then
                     If Not controlla_input_continuo(scheda, controllo.sempreFalse, 0, "- preforatura obbligatoria per massa volumetrica>500 Kg/mc", "", 0, 0) Then esito = False
                 End If
                 ' Predrilling is read only for shanks above 6 mm. For thinner screws preforo stays
@@ -420,6 +420,7 @@ Module A41_Joint_vitiTuttoFiletto
             End If
         Catch
             MessageBox.Show("Errore")
+            esito = False
             attivaControlloPerCambioTesto = True
         End Try
         '********grafica************
@@ -639,7 +640,7 @@ Module A41_Joint_vitiTuttoFiletto
                     ReDim tmpFerramenta.xs(1)
                     Select Case tmpFerramenta.configViti
 
-                        Case tipoAncoraggioTF.incrociate
+                        Case tipoAncoraggioTF.incrociate, tipoAncoraggioTF.incrociateCentrate
 
                             tmpFerramenta.xp(0) = -tmpFerramenta.bs / 2 + tmpFerramenta.a2CG
                             tmpFerramenta.xs(0) = tmpFerramenta.bs / 2 - tmpFerramenta.a2CG
@@ -681,7 +682,7 @@ Module A41_Joint_vitiTuttoFiletto
                                 tmpFerramenta.commentoControllo = "- base trave secondaria insufficiente per 2 file di connettori, (min. = " & Format(2 * tmpFerramenta.a2CG + tmpFerramenta.a2, "0") & " mm)"
                             End If
                             If tmpFerramenta.configLatViti = tipoLatAncoraggioTF.LontaneDalBordo Then
-                                Dim dif As Single = Math.Abs(tmpFerramenta.xp(1) - tmpFerramenta.xp(0)) - (tmpFerramenta.a2 - tmpFerramenta.a2i)
+                                Dim dif As Single = Math.Abs(tmpFerramenta.xp(1) - tmpFerramenta.xp(0)) - tmpFerramenta.a2
                                 If dif > 2 Then
                                     tmpFerramenta.xp(0) = avvicinaAlCentro(tmpFerramenta.xp(0), dif / 2)
                                     tmpFerramenta.xp(1) = avvicinaAlCentro(tmpFerramenta.xp(1), dif / 2)
@@ -783,8 +784,8 @@ Module A41_Joint_vitiTuttoFiletto
     ''' <summary>
     ''' Rebuilds the full joint from the module record and the form. It then computes geometry, the
     ''' four withdrawal resistances, buckling, the axial force and the secondary shear check, writes
-    ''' the report and summary grids, and stores the record. The return value is True on every path,
-    ''' including the Catch. A failed run shows only as calcoloEseguitoJoint = none.
+    ''' the report and summary grids, and stores the record. A failed run returns False and sets
+    ''' calcoloEseguitoJoint = none.
     ''' </summary>
     Public Function calcolaGiuntoTUTTOFILETTO_correnteTrave(ByVal scheda As FormJoint) As Boolean
         '----------------------
@@ -862,7 +863,12 @@ Module A41_Joint_vitiTuttoFiletto
                 '-------------------
                 tmpGiunto = CType(calcolaGeometriePenetrazioni_TUTTOFILETTO_correnteTrave(tmpGiunto), dati_GiuntiTUTTOFILETTOcorrenti)
                 '---------------------------
-                tmpGiunto = CalcolaVitiTUTTOFILETTO(scheda, tmpGiunto, tmpNorma, stringaRitornoVerSint, stringaRitornoRisSint)
+                Dim tmpViti As dati_GiuntiTUTTOFILETTOcorrenti = CalcolaVitiTUTTOFILETTO(scheda, tmpGiunto, tmpNorma, stringaRitornoVerSint, stringaRitornoRisSint)
+                If tmpViti.tipoAncoraggio <> TipiTuttoFiletto.correnteTrave Then
+                    calcoloEseguitoJoint = tipoCalcoloJoint.none
+                    Return False
+                End If
+                tmpGiunto = tmpViti
                 Dim ruotato As Boolean = False
                 ' Axial force per screw group. Crossed takes F·cos45, tension takes F/cos45, and
                 ' the multi layout shares F/cos45 between two stacked screws. Example F = 20 kN:
@@ -929,7 +935,7 @@ Module A41_Joint_vitiTuttoFiletto
                 ' Rectangular-section peak shear over the restrained height. Example 20000 N, bs
                 ' 120, hvincolata 144.9: 1.73 N/mm².
                 .tau = 1.5 * .FTaglio / (.bs * hvincolata)
-                .fvd = .LegnoPrincipale.fvk * .kmod / tmpNorma.yMlegnoMat
+                .fvd = .LegnoSecondaria.fvk * .kmod / tmpNorma.yMlegnoMat
                 ' Two ratios are reported: one with the kv reduction and one on the restrained
                 ' height alone.
                 .verificaTauSR.valore = .tau / (.kv * .fvd)
@@ -1077,6 +1083,7 @@ Module A41_Joint_vitiTuttoFiletto
             scheda.btn_esportaDXF_1.Enabled = True
         Catch
             calcoloEseguitoJoint = tipoCalcoloJoint.none
+            Return False
         End Try
         Return True
     End Function
