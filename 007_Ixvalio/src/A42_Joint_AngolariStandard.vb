@@ -327,10 +327,10 @@ Module A42_Joint_AngolariStandard
                        ' exact, so a row must have identical Y values.
                        If fy = fy_k Then
                            NumForiX_Addallineato += 1S
-                           If NumForiX_Addallineato > fori.NumeroMaxForiTrasversale Then fori.NumeroMaxForiTrasversale = NumForiX_Addallineato
                        End If
                    End If
                Next
+               If NumForiX_Addallineato > fori.NumeroMaxForiTrasversale Then fori.NumeroMaxForiTrasversale = NumForiX_Addallineato
 
            Next
        End With
@@ -920,7 +920,7 @@ Module A42_Joint_AngolariStandard
                                    compila(ccP, "Sezione trasversale netta angolare ", "Anet", Format(Best1.Lato(iLato).AreaNettaAcciaio, "0"), , , "mmq")
                                    'scrive e stampa a schermo le verifiche dell'angolare
                                    compila(ccP, "", , , 2)
-                                   compila(ccP, "Resistenza di design a trazione ", "Rtd", Format(Best1.Lato(iLato).AreaNettaAcciaio * 0.1, "0"), , , "daN")
+                                   compila(ccP, "Resistenza di design a trazione ", "Rtd", Format(Best1.Lato(iLato).resistenzaAcciaio * 0.1, "0"), , , "daN")
                                    If Best1.Lato(iLato).VerificaAcciaioAngolare <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
                                    compila(ccP, "Verifica acciaio angolare", "ver", Format(Best1.Lato(iLato).VerificaAcciaioAngolare, "0.00"), anMaxSTD)
                                    compila(ccc, "Verifica acciaio angolare", "ver", Format(Best1.Lato(iLato).VerificaAcciaioAngolare, "0.00"), anMaxSTD)
@@ -968,9 +968,10 @@ Module A42_Joint_AngolariStandard
            MessageBox.Show("Errore di calcolo")
            calcoloEseguitoJoint = tipoCalcoloJoint.none
            rigeneraDisegnoAngolare = False
+           Return False
        End Try
 
-       ' Also reached after the Catch. A failed calculation shows only through
+       ' Not reached after the Catch, which returns False and also sets
        ' calcoloEseguitoJoint = none and rigeneraDisegnoAngolare = False.
        Return True
    End Function
@@ -1234,7 +1235,7 @@ Module A42_Joint_AngolariStandard
        Next
 
        'CREA LA LISTA DI FORI ATTIVABILI SU CUI TESTARE LE CONFIGURAZIONI
-       creaListaForiAttivabili(fori, indice, iSOLAAbile)
+       creaListaForiAttivabili(fori, indice, CShort(Array.IndexOf(indice, listaFori(iSOLAAbile).VettoreIndiciAttivi(0))))
        'CARICA NELLA STRUTTURA LA LISTA DI FORI MAGGIORE
        fori.VettoreIndiciAttivi = listaFori(iSOLAAbile).VettoreIndiciAttivi
        ' The holes kept are those of the winning seed in listaFori, not the list built inside
