@@ -100,6 +100,10 @@ Public Class FogliTests
             Assert.Equal(55000, .Jp.JP, 0)
             Assert.Equal(10000000.0 * Math.Sqrt(12500) / 55000, .connettore.Max(Function(c) c.ForzaDaM), 0)
         End With
+        ' Tx sulla quota di Ap delle pareti in proporzione a bt: Ap·80/280·fyk/(√3·γM)
+        With ArchivioPiedePilastro
+            Assert.Equal(5000 * Math.Sqrt(3) * .yMacciaio * 280 / (.Ap * 80 * .FEstaffa.fyk), .verTstaffa.valore, 3)
+        End With
     End Sub
 
     <Fact>

@@ -145,8 +145,8 @@ Module A6_Joint_PiedePilastro
         If attivaControlloPerCambioTesto = True Then
             controllo = controllaPiedePilastro(scheda)
             If controllo = True Then
-                ' CalcolaPilastroPiede returns False only on its early exits. An exception caught
-                ' inside it still returns True.
+                ' CalcolaPilastroPiede returns False on its early exits and when an exception is
+                ' caught inside it.
                 calcolo = CalcolaPilastroPiede(scheda)
                 If calcolo = True Then
                     AzioniAllerteERisultatiSintesi(scheda, tipoAlerta.nessunErrore, tipoWshow.nessunaAzione)
@@ -160,8 +160,7 @@ Module A6_Joint_PiedePilastro
     End Sub
     ''' <summary>
     ''' Each failing check sets the result to False but checking goes on, so every message is
-    ''' collected in lbx_allerta. An exception is swallowed, and the value reached so far is
-    ''' returned.
+    ''' collected in lbx_allerta. An exception is swallowed, and False is returned.
     ''' </summary>
     Public Function controllaPiedePilastro(ByVal scheda As FormJoint) As Boolean
         ' The flag stays off while the form is read, so a call to
@@ -351,6 +350,7 @@ Module A6_Joint_PiedePilastro
             lanciaGrafica3D(scheda.VPL_1, scheda.VPprint, scheda.monitor3D.VP3D, ArchivioPiedePilastro, tipoCalcoloJoint.PiedePilastro)
             attivaControlloPerCambioTesto = True
         Catch
+            controllaPiedePilastro = False
             attivaControlloPerCambioTesto = True
         End Try
     End Function
@@ -430,7 +430,7 @@ Module A6_Joint_PiedePilastro
                         .geometriaConnessioni.Max_Frd = .geometriaConnessioni.connettore(i).Rd
                         .geometriaConnessioni.Max_Frdeff = .geometriaConnessioni.connettore(i).Rdeff
                         Dim indebull As Short = tornaIndiceBullone(i)
-                        .geometriaConnessioni.Max_distC = .geometriaConnessioni.bulloni(tornaIndiceBullone(indebull)).distDaG
+                        .geometriaConnessioni.Max_distC = .geometriaConnessioni.bulloni(indebull).distDaG
                     End If
 
                 Next
@@ -456,9 +456,9 @@ Module A6_Joint_PiedePilastro
                 .verificaSchiacciamentoRondella.valore = 0
 
 
-                ' This loop runs to the user's nBulloni, not to
-                ' geometriaConnessioni.numeroBulloni.
-                For i = 0 To .nBulloni - 1
+                ' This loop runs to the bolts actually laid out,
+                ' geometriaConnessioni.numeroBulloni, not to the user's nBulloni.
+                For i = 0 To .geometriaConnessioni.numeroBulloni - 1
                     ' The bolt's axial force is checked against the washer capacity on both
                     ' effective sides (LatiEfficaci = 2). The ratio is also written on the parent
                     ' connector.
@@ -654,16 +654,17 @@ Module A6_Joint_PiedePilastro
             End With
         Catch
             calcoloEseguitoJoint = tipoCalcoloJoint.PiedePilastro
+            Return False
         End Try
         Return True
     End Function
 
     ''' <summary>
     ''' Returns the index of the last bolt derived from the given connector. With no match the
-    ''' result is 0. The loop uses the user's nBulloni.
+    ''' result is 0. The loop runs over the bolts laid out, geometriaConnessioni.numeroBulloni.
     ''' </summary>
     Public Function tornaIndiceBullone(ByVal indexElemento As Int16) As Int16
-        For i = 0 To ArchivioPiedePilastro.nBulloni - 1
+        For i = 0 To ArchivioPiedePilastro.geometriaConnessioni.numeroBulloni - 1
             If ArchivioPiedePilastro.geometriaConnessioni.bulloni(i).NumeroDaCuiDeriva = indexElemento Then
                 tornaIndiceBullone = i
             End If
@@ -969,7 +970,7 @@ As Ixvalio.A6_Joint_PiedePilastro.dati_PiedePilastro
                 Dim Txeff As Single = altezzaPianoH * giunto.FEstaffa.fyk / (Math.Sqrt(3) * giunto.yMacciaio)
                 ' The two shear directions add linearly, each divided by the resistance of its own
                 ' wall share.
-                giunto.verTstaffa.valore = giunto.TaglioX / Tyeff + giunto.TaglioY / Txeff
+                giunto.verTstaffa.valore = giunto.TaglioX / Txeff + giunto.TaglioY / Tyeff
 
                 ' ρ reduces the steel strength when the combined shear passes half of fyk/√3, a
                 ' ratio taken without γM. A ratio of 0.6 gives ρ = (2·0.6 − 1)² = 0.04. At a ratio
@@ -1304,7 +1305,7 @@ As Ixvalio.A6_Joint_PiedePilastro.dati_PiedePilastro
                         If numeroFileOccupateARRotondate > numeroFileOccupate Then
                             sequenze(numeroFileOccupate) = sequenzePieno.sequenze(tornaSequenza(.nBulloni - numeroFileOccupate * .ncol, sequenzePieno))
                         End If
-                        Dim fileSuperiorePerno As Short = .nfil - numeroFileOccupateARRotondate - 1
+                        Dim fileSuperiorePerno As Short = .nfil - numeroFileOccupateARRotondate
                         Dim contaPerni As Short = -1
 
                         ' The rows filled from the top are repeated in reverse order from the last
@@ -1314,7 +1315,7 @@ As Ixvalio.A6_Joint_PiedePilastro.dati_PiedePilastro
                             contaPerni += 1
                             sequenze(i) = sequenze(contaPerni)
                         Next
-                        For i = numeroFileOccupateARRotondate + 1 To fileSuperiorePerno - 1
+                        For i = numeroFileOccupateARRotondate To fileSuperiorePerno - 1
                             sequenze(i) = colonnaCentrale
                         Next
                     End If
@@ -1397,6 +1398,7 @@ As Ixvalio.A6_Joint_PiedePilastro.dati_PiedePilastro
             buffer.Dy = 0
             buffer.Htrave = .htrave
             g = graficaConnessioniGlobali(g, pbx.Width, pbx.Height, rapComponibile, buffer, False, 0, 0, 0, 0, .geometriaConnessioni)
+            g.Dispose()
 
             .imgConnettore = pbx
 
