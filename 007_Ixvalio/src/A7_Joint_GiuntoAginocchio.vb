@@ -527,7 +527,7 @@ Module A7_Joint_GiuntoAginocchio
                         For p8 As Single = 0 To ArchInputG.na1t - 1
                             indiceC += 1 'identifica indice connettore
                             Dim xPunTesta As Single = ArchInputG.a3t * Math.Cos(angRad) + ArchInputG.a1t * Math.Cos(angRad) * p8
-                            Dim yPunLoc As Single = baseTesta - ArchInputG.a1m * Math.Sin(angRad) * p8
+                            Dim yPunLoc As Single = baseTesta - ArchInputG.a1t * Math.Sin(angRad) * p8
                             Dim yPunGlob As Single = yPunGlobTest + yPunLoc
                             ArchInputG.geometriaConnettoriDX.XY(indiceC) = New devDept.Geometry.Point2D(xPunTesta, yPunGlob)
                         Next
@@ -630,7 +630,8 @@ Module A7_Joint_GiuntoAginocchio
 
         Catch
             ' Any exception leaves ArchInputG partly filled. Execution still continues to the
-            ' drawing and the archive save, but controlloOK keeps whatever value it had reached.
+            ' drawing and the archive save, but controlloOK is set to False.
+            controlloOK = False
             attivaControlloPerCambioTesto = True
         End Try
         ' Re-enables checks triggered by text changes. This must run on every path, otherwise
@@ -1167,8 +1168,8 @@ Module A7_Joint_GiuntoAginocchio
                     InputG.sforzoNormale = ArchInputG.Ntot
                     InputG.taglio = ArchInputG.Taglio
                     ' The moment on the dowel group is M plus the shear times this lever arm.
-                    ' Example: a3m=100, a1m=60, na1m=3 gives (100+90)*2 = 380 mm.
-                    Dim braccioNpoT As Single = (ArchInputG.a3m + ArchInputG.a1m * ArchInputG.na1m / 2) * 2
+                    ' Example: a3m=100, a1m=60, na1m=3 gives (100+60)*2 = 320 mm.
+                    Dim braccioNpoT As Single = (ArchInputG.a3m + ArchInputG.a1m * (ArchInputG.na1m - 1) / 2) * 2
                     InputG.momento = ArchInputG.Momento _
                                                         + InputG.taglio * braccioNpoT
 
@@ -1456,10 +1457,11 @@ Module A7_Joint_GiuntoAginocchio
             scheda.btn_esportaDXF_1.Enabled = True
         Catch
             calcoloEseguitoJoint = Dichiarazioni.tipoCalcoloJoint.none
+            calcoloOK = False
         End Try
-        ' Always returns True, even when the Catch ran. A failure shows only through
-        ' calcoloEseguitoJoint being set to none.
-        Return True
+        ' Returns False when the Catch ran, and calcoloEseguitoJoint is then set to
+        ' none.
+        Return calcoloOK
 
 
     End Function
