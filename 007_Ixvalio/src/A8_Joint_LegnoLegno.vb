@@ -449,6 +449,7 @@ Module A8_Joint_LegnoLegno
 
         Catch ex As Exception
             attivaControlloPerCambioTesto = True
+            check = False
         End Try
 
         ' The flag is restored on every path, including after the Catch.
@@ -480,7 +481,7 @@ Module A8_Joint_LegnoLegno
         Try
 
             ' This marks the result as wood-to-wood before the calculation starts. The Catch
-            ' resets it to none, and that is the only sign of a failed calculation.
+            ' resets it to none and makes the function return False.
             Dichiarazioni.calcoloEseguitoJoint = tipoCalcoloJoint.LegnoLegno
             '=====================================================OUTPUT
             Dim Uscita() As strutturaStringa = Nothing
@@ -604,7 +605,7 @@ Module A8_Joint_LegnoLegno
                             Select Case Int(i)
                                 Case Int(.angoloCoda * 57.29578F)
                                     fcd1Sec = cmp
-                                Case 90
+                                Case Else
                                     fcd2Sec = cmp
                             End Select
 
@@ -648,12 +649,12 @@ Module A8_Joint_LegnoLegno
                             Dim r3 As Single = i * 0.017453292F
                             'kc90
                             cmpPrin = .legno_principale.fc0k * (.legno_principale.fc90k * kc90p) / (.legno_principale.fc0k * Math.Sin(r3) ^ 2 + .legno_principale.fc90k * kc90p * Math.Cos(r3) ^ 2)
-                            cmpPrin = cmpPrin * .kmodSec / .yMlegnoMatSec
+                            cmpPrin = cmpPrin * .kmodPrinc / .yMlegnoMatPrinc
 
                             Select Case Int(i)
                                 Case Int(.angoloCoda * 57.29578F)
                                     fcd1 = cmpPrin
-                                Case 90
+                                Case Else
                                     fcd2 = cmpPrin
                             End Select
 
@@ -749,7 +750,7 @@ Module A8_Joint_LegnoLegno
                                     Dim r3 As Single = i * 0.017453292F
                                     'kc90
                                     cmpPrin = .legno_principale.fc0k * (.legno_principale.fc90k * kc90p) / (.legno_principale.fc0k * Math.Sin(r3) ^ 2 + .legno_principale.fc90k * kc90p * Math.Cos(r3) ^ 2)
-                                    cmpPrin = cmpPrin * .kmodSec / .yMlegnoMatSec
+                                    cmpPrin = cmpPrin * .kmodPrinc / .yMlegnoMatPrinc
 
                                     Select Case Int(i)
                                         Case Int(.angoloCoda * 57.29578F)
@@ -804,7 +805,7 @@ Module A8_Joint_LegnoLegno
                                 Dim wPRIN As Single = 1.570796326
                                 'kc90
                                 cmpPrin = .legno_principale.fc0k * (.legno_principale.fc90k * kc90p) / (.legno_principale.fc0k * Math.Sin(wPRIN) ^ 2 + .legno_principale.fc90k * kc90p * Math.Cos(wPRIN) ^ 2)
-                                cmpPrin = cmpPrin * .kmodSec / .yMlegnoMatSec
+                                cmpPrin = cmpPrin * .kmodPrinc / .yMlegnoMatPrinc
 
                                 '----------------collasso compressione
                                 Rd = cmpPrin * areaRad
@@ -1223,10 +1224,11 @@ Module A8_Joint_LegnoLegno
             ModCalc.UltimoOutSint = UscitaSintesi
         Catch ex As Exception
             Dichiarazioni.calcoloEseguitoJoint = tipoCalcoloJoint.none
+            Return False
         End Try
 
-        ' The function returns True on every path. A caller learns of an exception only through
-        ' calcoloEseguitoJoint.
+        ' The function returns True when no exception occurs. After an exception it returns False
+        ' and calcoloEseguitoJoint is reset.
         Return True
 
     End Function
