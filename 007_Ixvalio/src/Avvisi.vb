@@ -54,7 +54,7 @@ Public Class Avvisi
             If selCal = tipoCalcoloLista.VerificaSelezione Then time = 500
             If selCal = tipoCalcoloLista.VerificaTutteEtrovaLaMigliore Then time = 300
             dr = MessageBox.Show("No. combinazioni superiore a 1000, lelaborazione potrebbe richiedere alcuni minuti. " _
-                                 & "(stima : " & (noComb / time).ToString & " sec)", Me.Text, MessageBoxButtons.YesNo)
+                                 & If(time > 0, "(stima : " & (noComb / time).ToString & " sec)", ""), Me.Text, MessageBoxButtons.YesNo)
             If dr = Windows.Forms.DialogResult.No Then
                 ' Abort, not Cancel, tells the caller the calculation was declined.
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
