@@ -547,6 +547,9 @@ Friend Module CalcolaTravi
                 trave.Nodi_vincolati(n).nodo = .Nodi_vincolati(n).nodo
                 trave.Nodi_vincolati(n).vincolo = .Nodi_vincolati(n).vincolo
 
+                cond.Nodi_vincolati(n).nodo = .Nodi_vincolati(n).nodo
+                cond.Nodi_vincolati(n).vincolo = .Nodi_vincolati(n).vincolo
+
                 cond.Nodi_vincolati(n).Rx = .Nodi_vincolati(n).Rx
                 cond.Nodi_vincolati(n).Ry = .Nodi_vincolati(n).Ry
                 cond.Nodi_vincolati(n).Momento = .Nodi_vincolati(n).Momento
@@ -768,20 +771,22 @@ Friend Module CalcolaTravi
         PassaCondizione.ValoriMax.sx_max.max_negativo = 1 * 10 ^ 20
         PassaCondizione.ValoriMax.sy_max.max_positivo = -1 * 10 ^ 20
         PassaCondizione.ValoriMax.sy_max.max_negativo = 1 * 10 ^ 20
+        PassaCondizione.ValoriMax.rmax.max_positivo = -1 * 10 ^ 20
+        PassaCondizione.ValoriMax.rmax.max_negativo = 1 * 10 ^ 20
 
         Dim PuntoIni As Short
         Dim PuntoFin As Short
         Dim fmo As Single
         C = 1
         For i = 1 To PassaCondizione.N_nodi
-            PuntoIni = trave.campata(trave.nodi(i).campata).PuntoIni
-            PuntoFin = trave.campata(trave.nodi(i).campata).PuntoFin
-            fmo = SpostamentoRelativo(PassaCondizione, i, PuntoIni, PuntoFin, trave)
-
             ' A boundary node is counted in the span it ends.
             If i > trave.campata(C).PuntoFin Then
                 C += 1
             End If
+
+            PuntoIni = trave.campata(C).PuntoIni
+            PuntoFin = trave.campata(C).PuntoFin
+            fmo = SpostamentoRelativo(PassaCondizione, i, PuntoIni, PuntoFin, trave)
 
             With PassaCondizione
 
@@ -1124,12 +1129,14 @@ Friend Module CalcolaTravi
 
         ElseIf dati_.N_SL = 0 Then
 
+            mf.punto = dati_.punto
             mf.Sigma_mzd = Math.Abs(dati_.Mz) / dati_.sez.Wz
             mf.Sigma_myd = Math.Abs(dati_.My) / dati_.sez.Wy
 
             mf.verifica_pf(1).valore = Math.Abs(mf.Sigma_myd / ResDesign.fmyd) + Math.Abs(parNorma.km * (mf.Sigma_mzd / ResDesign.fmzd))
             mf.verifica_pf(2).valore = Math.Abs(parNorma.km * (mf.Sigma_myd / ResDesign.fmyd)) + Math.Abs(mf.Sigma_mzd / ResDesign.fmzd)
         Else
+            mf.punto = dati_.punto
             mf.Sigma_t0d = Math.Abs(dati_.N_SL) / dati_.sez.Area
             mf.Sigma_mzd = Math.Abs(dati_.Mz) / dati_.sez.Wz
             mf.Sigma_myd = Math.Abs(dati_.My) / dati_.sez.Wy
@@ -1166,12 +1173,12 @@ Friend Module CalcolaTravi
         'determinoi parametri per la sezione costante
         'calcolo la variabile normalizzante
         'parametro impresso
-        verifica_.k_y = 0.5 * (1 + legno.beta_c * (verifica_.Lamda_rel_y - 0.5) + verifica_.Lamda_rel_y ^ 2)
-        ' Example: Lamda_rel = 1.0 and beta_c = 0.1 give k = 1.025, sqrt(1.050625 - 1) = 0.225,
-        ' k_c = 1 / 1.25 = 0.8.
+        verifica_.k_y = 0.5 * (1 + legno.beta_c * (verifica_.Lamda_rel_y - 0.3) + verifica_.Lamda_rel_y ^ 2)
+        ' Example: Lamda_rel = 1.0 and beta_c = 0.1 give k = 1.035, sqrt(1.071225 - 1) ≈ 0.267,
+        ' k_c = 1 / 1.302 ≈ 0.768.
         verifica_.k_cy = 1 / (verifica_.k_y + Math.Sqrt(verifica_.k_y ^ 2 - verifica_.Lamda_rel_y ^ 2))
 
-        verifica_.k_z = 0.5 * (1 + legno.beta_c * (verifica_.Lamda_rel_z - 0.5) + verifica_.Lamda_rel_z ^ 2)
+        verifica_.k_z = 0.5 * (1 + legno.beta_c * (verifica_.Lamda_rel_z - 0.3) + verifica_.Lamda_rel_z ^ 2)
         verifica_.k_cz = 1 / (verifica_.k_z + Math.Sqrt(verifica_.k_z ^ 2 - verifica_.Lamda_rel_z ^ 2))
 
         ' The smaller factor governs, and both combined checks with compression use it.
