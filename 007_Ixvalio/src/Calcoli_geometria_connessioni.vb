@@ -40,7 +40,7 @@ Module Calcoli_geometria_connessioni
                 ' The slot count is length / spacing, for example 2500 / 50 = 50. Slot 0 is kept
                 ' for the sentinel.
                 ReDim buffer_.xNodiGriglia(CInt(larghezzaFile))
-                ReDim buffer_.yNodiGriglia(CInt(larghezzaColonne))
+                ReDim buffer_.yNodiGriglia(CInt(larghezzaColonne) + 1)
                 Dim cont As Single = 0
                 Dim cont2 As Single = 0
                 ' Index 0 points far outside the drawing, so an index of 0 leaves the highlight
@@ -120,6 +120,7 @@ Module Calcoli_geometria_connessioni
             pb.DrawLine(Penna2, connettori.G.X, connettori.G.Y, connettori.G.X + l1, connettori.G.Y)
             pb.DrawLine(Penna2, connettori.G.X, connettori.G.Y, connettori.G.X, connettori.G.Y - l1)
             pb.DrawLine(Penna2, connettori.G.X, connettori.G.Y, connettori.G.X, connettori.G.Y + l1)
+            Penna.Dispose() : Penna1.Dispose() : penna1Grigia.Dispose() : Penna2.Dispose() : caratterePiccolo.Dispose()
 
             Return pb
 
@@ -145,6 +146,8 @@ Module Calcoli_geometria_connessioni
         pb.DrawLine(Penna2, x, y, x - 0.7F * d, y)
         pb.DrawLine(Penna2, x, y, x, y + 0.7F * d)
         pb.DrawLine(Penna2, x, y, x, y - 0.7F * d)
+        Penna1.Dispose()
+        Penna2.Dispose()
     End Sub
 
     ''' <summary>
@@ -365,7 +368,7 @@ Module Calcoli_geometria_connessioni
         ' reported before any geometry is built.
         If connettori.d = 0 Then
             MessageBox.Show("diametro non definito", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Stop
+            Return connettori
         End If
 
 
@@ -1083,7 +1086,7 @@ Module Calcoli_geometria_connessioni
 
         ' The 200 affects only the edge distances. The centroid, the polar moment and the angles
         ' depend on positions alone.
-        nuovoGruppo = definisceCaratteristicheInsiemeConnessione(nuovoGruppo, 200) 'calcola sollecitazioni sull'insieme di sottogruppo
+        If Nelementi > 0 Then nuovoGruppo = definisceCaratteristicheInsiemeConnessione(nuovoGruppo, 200) 'calcola sollecitazioni sull'insieme di sottogruppo
 
         For i = 1 To nuovoGruppo.numero
             nuovoGruppo.connettore(i).ForzaDaM = (Momento * nuovoGruppo.connettore(i).distDaG) / nuovoGruppo.Jp.JP 'NB i valori di momento sono con segno
