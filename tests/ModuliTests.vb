@@ -13,6 +13,15 @@ Public Class ModuliTests
     End Function
 
     <Fact>
+    Public Sub PiastraForataJy()
+        ' piastra 10 × 400, fori d 18 a interasse 60 centrati sull'asse: Jy = s·h³/12 − Σ(s·d³/12 + s·d·y²)
+        Dim netto = Function(y() As Double) 10 * 400 ^ 3 / 12 - y.Sum(Function(v) 10 * 18 ^ 3 / 12 + 10 * 18 * v ^ 2)
+        Assert.InRange(Calcolo_caratteristiche.calcolaModuliDepuratiDaForiGenerico(10, 400, 1, 3, 60, 18, 0).Jy, netto({0, 60, -60}) - 1, netto({0, 60, -60}) + 1)
+        Dim pari = netto({30, -30, 90, -90, 150, -150})
+        Assert.InRange(Calcolo_caratteristiche.calcolaModuliDepuratiDaForiGenerico(10, 400, 1, 6, 60, 18, 0).Jy, pari - 1, pari + 1)
+    End Sub
+
+    <Fact>
     Public Sub DistanzeEC5()
         ' Tab. 8.2, chiodo d 4 senza preforo, rk 350, α 0: a1 (5+5)d, a2 5d, a3t (10+5)d, a3c 10d, a4t/a4c 5d
         Dim c = distanze.torna_distanzeZenrotec(tipoFerramenta.ChiodoLiscio, ModCalc.materiali.legno, 350, ModCalc.materiali.legno, Nothing, 4, 0, False)

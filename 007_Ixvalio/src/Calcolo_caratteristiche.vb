@@ -107,7 +107,7 @@ Module Calcolo_caratteristiche
             Dim distColFori(0 To nf / 2) As Single
             distColFori(0) = stacco / 2
             For i = 1 To nf / 2 - 1
-                distFori(i) = distFori(0) + inf
+                distFori(i) = inf * i
                 distColFori(i) = stacco
             Next
             distFori(nf / 2) = (hp / 2) - hf / 2
@@ -124,11 +124,11 @@ Module Calcolo_caratteristiche
                 ' For nf 1 the upper bound is 0, so the first loop does not run and slot 0 is
                 ' overwritten by the edge strip hf.
                 Dim distFori(0 To (nf - 1) / 2) As Single
-                distFori(0) = stacco / 2
+                distFori(0) = stacco / 2 + dc_max / 2
                 Dim distColFori(0 To (nf - 1) / 2) As Single
                 distColFori(0) = stacco
                 For i = 1 To ((nf - 1) / 2) - 1
-                    distFori(i) = distFori(0) + inf
+                    distFori(i) = distFori(i - 1) + inf
                     distColFori(i) = stacco
                 Next
                 distFori((nf - 1) / 2) = (hp / 2) - hf / 2
@@ -184,7 +184,7 @@ Module Calcolo_caratteristiche
             Dim distColFori(0 To nf / 2) As Single
             distColFori(0) = stacco / 2
             For i = 1 To nf / 2 - 1
-                distFori(i) = distFori(0) + inf
+                distFori(i) = inf * i
                 distColFori(i) = stacco
             Next
             distFori(nf / 2) = (hp / 2) - hf / 2
@@ -204,7 +204,7 @@ Module Calcolo_caratteristiche
                 Dim distColFori(0 To (nf - 1) / 2) As Single
                 distColFori(0) = stacco
                 For i = 1 To (nf - 1) / 2 - 1
-                    distFori(i) = distFori(0) + inf
+                    distFori(i) = distFori(i - 1) + inf
                     distColFori(i) = stacco
                 Next
                 distFori((nf - 1) / 2) = (hp / 2) - hf / 2
@@ -275,7 +275,7 @@ Module Calcolo_caratteristiche
                 For In_Id = 1 To (nf - 2) / 2 'calcolo con la forma dei fori e momenti da aggiungere(a meno del primo) in modo da parzializare
                     'il dato generale dell'asse ID
 
-                    Dim dist_foro_successivo As Single = inf / 2 + dist_fori_da_asse10
+                    Dim dist_foro_successivo As Single = dist_fori_da_asse10 + inf * In_Id
                     momentoForo += sp * dc_max ^ 3 / 12 + sp * dc_max * dist_foro_successivo ^ 2
                 Next
                 momentoForo *= 2
@@ -291,6 +291,8 @@ Module Calcolo_caratteristiche
                     Next
                     ' This mirrors the pairs to the other side of the axis.
                     momentoForo *= 2
+                    ' The hole on the axis adds only its own moment.
+                    momentoForo += sp * dc_max ^ 3 / 12
                 End If
             End If
             If momentoForo > momento_rispetto_asse_forato Then
@@ -309,7 +311,7 @@ Module Calcolo_caratteristiche
             Iy = momento_calcolato / (hp / 2)
             calcolaModuliDepuratiDaForiGenerico.Wy = Iy * elementi
 
-            If momento_calcolatoX < 0 Then
+            If calcolaModuliDepuratiDaForiGenerico.Jx < 0 Then
                 calcolaModuliDepuratiDaForiGenerico.ret = False
                 calcolaModuliDepuratiDaForiGenerico.stringaErrore = "Errore di rapporto fra altezza e fori! controllare che l'altezza della piastra sia sufficente e il diametro dei fori corretto"
                 calcolaModuliDepuratiDaForiGenerico.Jx = 1
