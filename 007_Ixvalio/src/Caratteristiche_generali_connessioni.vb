@@ -458,7 +458,7 @@ Module Caratteristiche_generali_connessioni
                     dxMin = vect.distanzaElementoPiuVicino
                 End If
 
-                connettori.connettore(indice).distXmin = dxMinFila
+                connettori.connettore(indice).distXmin = dxMin
                 ' Each connector is checked on its own nearest gap, so a close pair flags both
                 ' ends. Example X = 0, 40, 100 with a1 = 50: the first two fail on 40 and the last
                 ' passes on 60.
@@ -654,7 +654,7 @@ Module Caratteristiche_generali_connessioni
                         elementoComplessoColonna.Add(element)
                     Next
 
-                    elementoComplessoColonna = ordinaElementi(elementoComplessoColonna)
+                    elementoComplessoColonna.Sort(Function(a, b) a.xy.Y.CompareTo(b.xy.Y))
 
                     If XminColonna > connettori.Colonna(j).XCol Then
                         XminColonna = connettori.Colonna(j).XCol
@@ -780,14 +780,14 @@ Module Caratteristiche_generali_connessioni
                     kdxMin = vect.distanzaElementoPiuVicino
                 End If
 
-                connettori.connettore(kIndice).distYmin = dyMinFila
+                connettori.connettore(kIndice).distYmin = kdxMin
                 ' Spacings along Y inside a column are checked against a2.
                 If kdxMin < dm_intA.a2 Then
                     ' ret still True means no earlier failure was recorded in this call.
                     If connettori.controllo.ret Then
                         connettori.controllo.ret = False
                         connettori.controllo.TipoDistanza = tipiDistanza.file
-                    Else
+                    ElseIf connettori.controllo.TipoDistanza = tipiDistanza.colonne Then
                         connettori.controllo.TipoDistanza = tipiDistanza.fileEcolonne
                     End If
 
