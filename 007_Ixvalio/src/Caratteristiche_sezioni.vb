@@ -213,7 +213,7 @@
         msxc = b_ * h_
         J1 = h_ * b_ ^ 3 / 12
         ' Each chord centroid sits (b+dist)/2 from the axis of symmetry, hence the transport term.
-        Jz_ = J1 + 2 * (msxc * (b_ / 2 + dist / 2) ^ 2)
+        Jz_ = 2 * J1 + 2 * (msxc * (b_ / 2 + dist / 2) ^ 2)
         Jy_ = 2 * (b * h_ ^ 3 / 12)
         ' Divides by the distance from the axis to the outer face of a chord, dist/2 + b.
         Wz_ = Jz_ / (b_ + dist / 2)
