@@ -426,17 +426,17 @@ Public Class Carichi_SL
                 combinazione_iniz(3) = combinazione_iniz(1) & combinazione_iniz(2)
                 combinazione_iniz(4) = combinazione_iniz(2) & combinazione_iniz(1)
             Case 3
-                comb = 10
+                comb = 12
                 ReDim Preserve combinazione_iniz(comb)
                 combinazione_iniz(4) = combinazione_iniz(1) & combinazione_iniz(2)
                 combinazione_iniz(5) = combinazione_iniz(1) & combinazione_iniz(3)
                 combinazione_iniz(6) = combinazione_iniz(2) & combinazione_iniz(1)
-                combinazione_iniz(5) = combinazione_iniz(2) & combinazione_iniz(3)
-                combinazione_iniz(6) = combinazione_iniz(3) & combinazione_iniz(1)
-                combinazione_iniz(7) = combinazione_iniz(3) & combinazione_iniz(2)
-                combinazione_iniz(8) = combinazione_iniz(1) & combinazione_iniz(2) & combinazione_iniz(3)
-                combinazione_iniz(9) = combinazione_iniz(2) & combinazione_iniz(1) & combinazione_iniz(2)
-                combinazione_iniz(10) = combinazione_iniz(3) & combinazione_iniz(1) & combinazione_iniz(2)
+                combinazione_iniz(7) = combinazione_iniz(2) & combinazione_iniz(3)
+                combinazione_iniz(8) = combinazione_iniz(3) & combinazione_iniz(1)
+                combinazione_iniz(9) = combinazione_iniz(3) & combinazione_iniz(2)
+                combinazione_iniz(10) = combinazione_iniz(1) & combinazione_iniz(2) & combinazione_iniz(3)
+                combinazione_iniz(11) = combinazione_iniz(2) & combinazione_iniz(1) & combinazione_iniz(3)
+                combinazione_iniz(12) = combinazione_iniz(3) & combinazione_iniz(1) & combinazione_iniz(2)
             Case 4
                 comb = 32
                 ReDim Preserve combinazione_iniz(comb)
@@ -495,6 +495,8 @@ Public Class Carichi_SL
 
         For i = 1 To comb
             combinazioniSLU(i).indice = i
+            combinazioniSLU(i).entitaCaricoCombinato_parallelaAtrave = 0
+            combinazioniSLU(i).entitaCaricoCombinato_perpendicolareAtrave = 0
         Next i
 
         Dim ilc As Short
