@@ -121,14 +121,6 @@ Partial Public Class FormJoint
         End If
         ' The text starts 20 px right of the icon origin, clear of the joint icon.
         e.Graphics.DrawString(myItem, e.Font, Brushes.Black, r.X + 20, r.Y + 2)
-
-        ' This runs for every row that gets painted, not only on selection. The joint type is
-        ' 1-based: row 0 is passed as type 1.
-        lbl_Gconnessi.Text = commentoCollegatiGiunto(Index)
-        If Not inizializza Then
-            SettaTipoGiunto(Me, Index + 1)
-            If Not Carica Then Call AzioniControlloEcalcoloGIUNTO(Me, "-")
-        End If
     End Sub
     Private Sub txt_GSforzoNormale_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
         txt_GTAGLIO.TextChanged, _
@@ -252,6 +244,7 @@ Partial Public Class FormJoint
         ' closes.
         Opzione.tolleranza = TolleranzaIntaglioBMF
         Opzione.ShowDialog()
+        Opzione.Dispose()
     End Sub
     Private Sub cmb_TipoViti_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmb_TipoViti.SelectedIndexChanged
         'selezione TIPO di VITE da utilizzare
@@ -311,7 +304,12 @@ Partial Public Class FormJoint
         End If
 
         e.Graphics.DrawString(myItem, e.Font, Brushes.Black, r.X + 10, r.Y + 2)
-        ' Like the joint list, every painted row updates the connector selection and reloads the
+
+    End Sub
+    Private Sub lst_typeConnettori_SelezioneCambiata(ByVal sender As Object, ByVal e As System.EventArgs) Handles lst_typeConnettori.SelectedIndexChanged
+        Dim Index As Short = lst_typeConnettori.SelectedIndex
+        If Index < 0 Then Exit Sub
+        ' Like the joint list, a change of selection updates the connector selection and reloads the
         ' linked-material list from lst_matCollegati's current selection.
         selezioneTypeConnettori(Index)
         lbl_connettore.Text = commentoConnettori(Index)
@@ -390,7 +388,6 @@ Partial Public Class FormJoint
             Case tipoCalcoloJoint.Parete
 
                 Call AzioniControlloEcalcoloParete(Me, "-")
-                Stop
 
             ' With no calculation done yet, a code change only updates parameters.
             Case tipoCalcoloJoint.none
@@ -404,7 +401,13 @@ Partial Public Class FormJoint
 
     End Sub
     Private Sub lst_collegatiGiunto_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lst_collegatiGiunto.SelectedIndexChanged
-
+        Dim Index As Short = lst_collegatiGiunto.SelectedIndex
+        If Index < 0 Then Exit Sub
+        ' This runs when the selection changes, also when Load selects row 0. The joint type is
+        ' 1-based: row 0 is passed as type 1.
+        lbl_Gconnessi.Text = commentoCollegatiGiunto(Index)
+        SettaTipoGiunto(Me, Index + 1)
+        If Not inizializza And Not Carica Then Call AzioniControlloEcalcoloGIUNTO(Me, "-")
     End Sub
     Private Sub schede_Deselected(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles schede.Deselected
 
