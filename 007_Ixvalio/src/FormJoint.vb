@@ -25,6 +25,7 @@ Partial Public Class FormJoint
     Public commentoCollegati() As String = {"Collegamento:" & vbCrLf & "legno-legno", "Collegamento:" & vbCrLf & "acciaio-legno", "Collegamento:" & vbCrLf & "legno-legno-legno", "Collegamento:" & vbCrLf & "acciaio-legno-acciaio", "Collegamento:" & vbCrLf & "legno-acciaio-legno", "Collegamento:" & vbCrLf & "pannello-legno", "Collegamento:" & vbCrLf & "pannello-legno-pannello", "Collegamento:" & vbCrLf & "legno-pannello-legno"}
     Public commentoConnettori() As String = {"Connettore: chiodo liscio", "Connettore: chiodo Anker", "Connettore: vite legno", "Connettore: perno liscio", "Connettore: bullone", "Connettore: graffa"}
     Public monitor3D As New Stacco3D
+    Private chiusuraSenzaConferma As Boolean = False
     Public TabAttiva As Integer
     Public inApertura As Boolean
     Public xcontrol As Integer
@@ -51,6 +52,7 @@ Partial Public Class FormJoint
 
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Answering No sets e.Cancel, so the form stays open. Yes lets the close go ahead.
+        If chiusuraSenzaConferma Then Return
         Select Case MessageBox.Show("Sicuro di uscire?", "Uscita", MessageBoxButtons.YesNo,
                                     MessageBoxIcon.Information)
             Case Windows.Forms.DialogResult.Yes
@@ -84,9 +86,9 @@ Partial Public Class FormJoint
         Dim wSchermo As Single = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
         Dim hSchermo As Single = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height
 
-        ' Both sizes must be below the limit. A 1366x768 screen keeps the normal layout because
-        ' its width is 1280 or more.
-        If wSchermo < 1280 And hSchermo < 800 Then
+        ' Either size below its limit is enough. A 1366x768 screen gets auto scroll because
+        ' its height is below 800.
+        If wSchermo < 1280 Or hSchermo < 800 Then
             '
             '   se la risoluzione è minore di 1280 metto la maschera in modalità auto scroll
             '
@@ -252,7 +254,9 @@ Partial Public Class FormJoint
                     End If
                 End If
                 MyBase.Dispose(Me.Disposing)
+                chiusuraSenzaConferma = True
                 Application.Exit()
+                Return
 
         End Select
 
