@@ -189,6 +189,10 @@ Public Class FormSollecitazioni
                 Dim cls As New Jointlib.cls_GL
                 cls.parametri_classe(passaDati.IndiceClasseLegno)
                 .classeLegno = cls
+                .classeServizio = passaDati.classeServizio
+                .ImgM = passaDati.ImgM
+                .ImgN = passaDati.ImgN
+                .ImgT = passaDati.ImgT
                 Dim k As Short
                 For i = 1 To passaDati.NumeroCombinazioni
                     ' Index of the first row of combination i. This holds only while
