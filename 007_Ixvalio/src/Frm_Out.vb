@@ -321,12 +321,12 @@ Public Class Frm_Out
         HcorrPag *= scala
         WcorrPag *= scala
 
-        ' The first page is placed at the current page's old top and the others are restacked
-        ' below it; X uses the new width so pages stay centred.
+        ' The first page is offset so the current page keeps its old top and the others are
+        ' restacked around it; X uses the new width so pages stay centred.
         posY = pbx_pag(pagCorrente - 1).Top
         posX = (Me.Width - pbx_pag(pagCorrente - 1).Width * scala) / 2
 
-        Dim posYinizPag0 As Single = posY
+        Dim posYinizPag0 As Single = posY - (CInt(pbx_pag(0).Height * scala) + distanzaPagine) * (pagCorrente - 1)
         Dim posXinizPag0 As Single = posX
 
         With pbx_pag(0)
@@ -375,7 +375,7 @@ Public Class Frm_Out
 
     End Sub
     Public Sub settaPagina(ByVal pagina As Short)
-        pbx_pag(pagina - 1).Load("c:\Output" & Format(pagina, "0") & ".jpg")
+        pbx_pag(pagina - 1).Image = immagineDaFile(DirOut & "Output" & Format(pagina, "0") & ".jpg")
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
