@@ -121,7 +121,7 @@ Module GestioneCalcoloStandard
             End With
         Next
 
-        With ritegno.Lato(1)
+        With ritegno.Lato(Lato)
             Dim n_fori_confparziale As Short, vettore0pro As Short(), vettore90pro As Short()
             Dim n_fori_confTotale As Short
             ' vettore0pro receives whichever hole list matches config, including the 90 list for
