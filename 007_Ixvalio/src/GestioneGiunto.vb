@@ -106,6 +106,7 @@ Module GestioneGiunto
 
                 'DISEGNO SOLO LE CONNESSIONI
                 GR = graficaConnessioniGlobali(GR, imgConn.Width, imgConn.Height, Scorrimento, buffer, False, 0, 0, 0, 0, tmpInput.geometriaConnessioni)
+                GR.Dispose()
 
                 ' IMMAGINE DEL GIUNTO
                 GIUNTOglobale.imgConn = imgConn
