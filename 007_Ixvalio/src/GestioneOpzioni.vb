@@ -72,7 +72,7 @@ Module GestioneOpzioni
     End Sub
 
     Public Sub LeggiOpzioni()
-        Dim FileStreamLeggi As FileStream
+        Dim FileStreamLeggi As FileStream = Nothing
         Dim formatter As BinaryFormatter
 
         Try
@@ -83,6 +83,7 @@ Module GestioneOpzioni
             opzioni = CType(des_listoni, StrutturaOpzioni)
             FileStreamLeggi.Close()
         Catch
+            If FileStreamLeggi IsNot Nothing Then FileStreamLeggi.Close()
             MessageBox.Show("problemi di lettura opzioni", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

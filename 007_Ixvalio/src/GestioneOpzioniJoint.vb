@@ -100,7 +100,7 @@ Module GestioneOpzioniJoint
     End Sub
 
     Public Sub leggiFileIntestazioni()
-        Dim FileStreamLeggi As FileStream
+        Dim FileStreamLeggi As FileStream = Nothing
         Dim formatter As BinaryFormatter
 
         Try
@@ -111,6 +111,7 @@ Module GestioneOpzioniJoint
             FileStreamLeggi.Close()
 
         Catch
+            If FileStreamLeggi IsNot Nothing Then FileStreamLeggi.Close()
         End Try
 
     End Sub
