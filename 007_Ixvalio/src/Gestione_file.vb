@@ -98,10 +98,13 @@ Module Gestione_file
     Public Sub apriBMF(ByVal nomeFile As String)
         Dim fs As System.IO.FileStream
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
-        Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-        Dim o As Object = fo.Deserialize(fs)
-        ScarpaInternaGlobale = If(o Is Nothing, New dati_BMF(), CType(o, dati_BMF))
-        fs.Close()
+        Try
+            Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Dim o As Object = fo.Deserialize(fs)
+            ScarpaInternaGlobale = If(o Is Nothing, New dati_BMF(), CType(o, dati_BMF))
+        Finally
+            fs.Close()
+        End Try
     End Sub
     Public Sub salvaGiunto(ByVal nomeFile As String)
         Dim fs As System.IO.FileStream
@@ -114,10 +117,13 @@ Module Gestione_file
     Public Sub apriGiunto(ByVal nomeFile As String)
         Dim fs As System.IO.FileStream
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
-        Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-        Dim o As Object = fo.Deserialize(fs)
-        GIUNTOglobale = If(o Is Nothing, New dati_GIUNTO(), CType(o, dati_GIUNTO))
-        fs.Close()
+        Try
+            Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Dim o As Object = fo.Deserialize(fs)
+            GIUNTOglobale = If(o Is Nothing, New dati_GIUNTO(), CType(o, dati_GIUNTO))
+        Finally
+            fs.Close()
+        End Try
     End Sub
     Public Sub salvaGiuntoAngolare(ByVal nomeFile As String)
         Dim fs As System.IO.FileStream
@@ -146,26 +152,35 @@ Module Gestione_file
     Public Sub apriFerramentaBMF(ByVal nomeFile As String)
         Dim fs As System.IO.FileStream
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
-        Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-        Dim o As Object = fo.Deserialize(fs)
-        BMFStandard = If(o Is Nothing, New dati_BMFStandard(), CType(o, dati_BMFStandard))
-        fs.Close()
+        Try
+            Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Dim o As Object = fo.Deserialize(fs)
+            BMFStandard = If(o Is Nothing, New dati_BMFStandard(), CType(o, dati_BMFStandard))
+        Finally
+            fs.Close()
+        End Try
     End Sub
     Public Sub apriGiuntoAngolare(ByVal nomeFile As String)
         Dim fs As System.IO.FileStream
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
-        Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-        Dim o As Object = fo.Deserialize(fs)
-        GIUNTOANGOLAREglobale = If(o Is Nothing, New dati_GIUNTOANGOLARE(), CType(o, dati_GIUNTOANGOLARE))
-        fs.Close()
+        Try
+            Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Dim o As Object = fo.Deserialize(fs)
+            GIUNTOANGOLAREglobale = If(o Is Nothing, New dati_GIUNTOANGOLARE(), CType(o, dati_GIUNTOANGOLARE))
+        Finally
+            fs.Close()
+        End Try
     End Sub
     Public Sub apriFerramentaAngolare(ByVal nomeFile As String)
         Dim fs As System.IO.FileStream
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
-        Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-        Dim o As Object = fo.Deserialize(fs)
-        ferramentaStandard = If(o Is Nothing, New dati_ferramentaStandard(), CType(o, dati_ferramentaStandard))
-        fs.Close()
+        Try
+            Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Dim o As Object = fo.Deserialize(fs)
+            ferramentaStandard = If(o Is Nothing, New dati_ferramentaStandard(), CType(o, dati_ferramentaStandard))
+        Finally
+            fs.Close()
+        End Try
     End Sub
     Public Sub A0_caricaDatiConnettoreDaFile(ByVal scheda As FormJoint)
         Dichiarazioni.saltaRoutine = True
@@ -358,11 +373,11 @@ Module Gestione_file
                 Case ModCalc.tipoFerramenta.vite
                     controlli.controllavite(scheda)
                 Case ModCalc.tipoFerramenta.Bullone, ModCalc.tipoFerramenta.BulloneCalibrato
-                    controlli.controllaBullone(TxtToSng(scheda.txt_dPerno.Text), scheda)
+                    controlli.controllaBullone(TxtToSng(scheda.txt_dBull.Text), scheda)
                 Case ModCalc.tipoFerramenta.PernoAcciaio
                     controlli.controllaperno(TxtToSng(scheda.txt_dPerno.Text), scheda)
                 Case ModCalc.tipoFerramenta.Cambretta
-                    controlli.controllaGraffa(TxtToSng(scheda.txt_dPerno.Text), scheda)
+                    controlli.controllaGraffa(TxtToSng(scheda.txt_dGraff.Text), scheda)
             End Select
             editaGenerali(scheda, ConnessioneGenerale)
         End With
@@ -675,12 +690,14 @@ Module Gestione_file
                         caricaRitegniDistribuzione1(scheda)
 
                     Catch
+                        MessageBox.Show("Errore di caricamento ancoraggi parete")
                     End Try
 
                 Case tipiDistribuzione.HDTAG_ang
                     Try
                         caricaRitegniDistribuzione2(scheda)
                     Catch
+                        MessageBox.Show("Errore di caricamento ancoraggi parete")
 
                     End Try
 
@@ -1009,7 +1026,7 @@ Module Gestione_file
                         IDjoint_GIUNTOANGOLAREglobale = GIUNTOANGOLAREglobale.id
                     Case tipoCalcoloJoint.angolareStandard
                         ferramentaStandardAngolare = .StandardAngularJoint
-                        IDjoint_ArchivioTUTTOFILETTOcorrenti = A41_Joint_vitiTuttoFiletto.ArchivioTUTTOFILETTOcorrenti.id
+                        IDjoint_ferramentaStandardAngolare = ferramentaStandardAngolare.id
                     Case tipoCalcoloJoint.AncoraggioTuttofiletto
                         A41_Joint_vitiTuttoFiletto.ArchivioTUTTOFILETTOcorrenti = .Corrente_traveTUTTOFILETTO
                         IDjoint_ArchivioTUTTOFILETTOcorrenti = A41_Joint_vitiTuttoFiletto.ArchivioTUTTOFILETTOcorrenti.id
@@ -1186,8 +1203,9 @@ Module Gestione_file
         Dim main As Microsoft.Win32.RegistryKey
         Dim ok As Boolean
         main = Microsoft.Win32.Registry.LocalMachine
-        keyHome = main.OpenSubKey("Software")
-        keyHome = keyHome.OpenSubKey("Adobe")
+        key = main.OpenSubKey("Software")
+        keyHome = key.OpenSubKey("Adobe")
+        key.Close()
         If Not keyHome Is Nothing Then
             main = keyHome.OpenSubKey("Acrobat Reader")
             If Not main Is Nothing Then
@@ -1197,13 +1215,16 @@ Module Gestione_file
                 Dim itm As String
                 For Each itm In subkeys
                     key = main.OpenSubKey(itm & "\InstallPath", False)
-                    pattern = key.GetValue("") & "\"
-                    key.Close()
+                    If key IsNot Nothing Then
+                        pattern = key.GetValue("") & "\"
+                        key.Close()
+                    End If
                 Next itm
                 main.Close()
                 keyHome.Close()
             Else
                 ok = False
+                keyHome.Close()
                 MessageBox.Show(str_FormJoint_avvisi(2))
                 Exit Sub
             End If
@@ -1253,7 +1274,7 @@ Module Gestione_file
                 Try
                     Dim P1 As New System.Diagnostics.Process
                     With P1.StartInfo
-                        .Arguments = DocToOpen
+                        .Arguments = """" & DocToOpen & """"
                         .UseShellExecute = True
                         .WindowStyle = ProcessWindowStyle.Maximized
                         .WorkingDirectory = pattern
@@ -1377,6 +1398,8 @@ Module Gestione_file
                 fileCaricati.PiedePilastro = datiFile
             Case Idschede.GiuntoAginocchio
                 fileCaricati.GiuntoGinocchio = datiFile
+            Case Idschede.CollegamentiLegnoLegno
+                fileCaricati.CodaRondine = datiFile
             Case Idschede.Parete
                 fileCaricati.Parete = datiFile
         End Select
