@@ -103,7 +103,9 @@ Module Gestione_form
         Try
             ' Clearing first means a failed load leaves an empty picture rather than the previous
             ' screw's image.
+            Dim vecchiaImmagine As Image = pbx_imgVite.Image
             pbx_imgVite.Image = Nothing
+            If vecchiaImmagine IsNot Nothing Then vecchiaImmagine.Dispose()
             pbx_imgVite.Image = immagineDaFile(Dichiarazioni.Dir_supporto & viti_.ArchivioCatalogi.catalogo(indice).FileGraph)
         Catch
             pbx_imgVite.Image = Nothing
