@@ -69,7 +69,7 @@ Imports Bluebit.MatrixLibrary
 			' Enter commits the edit. Digits, '.' and '-' append, Backspace trims, and any other
 			' key is swallowed.
 			Case ChrW(13)
-				controllaEaggiorna(Me, testo, casellaVariaz, connettori)
+				If (variazioneAttiva) Then controllaEaggiorna(Me, testo, casellaVariaz, connettori)
 				variazioneAttiva = False
 				testo = ""
 				e.Handled = True
@@ -79,7 +79,7 @@ Imports Bluebit.MatrixLibrary
 				testo += e.KeyChar
 
 			Case ChrW(8)
-				If (testo.Length > 0) Then
+				If (Len(testo) > 0) Then
 					testo = testo.Substring(0, testo.Length - 1)
 				End If
 
@@ -87,13 +87,15 @@ Imports Bluebit.MatrixLibrary
 				e.Handled = True
 		End Select
 
-		Select Case casellaVariaz
-			Case casella.casellaX
-				' The trailing "_" marks the cell being edited.
-				ListView1.Items(casellaSel).SubItems(1).Text = testo + "_"
-			Case casella.casellaY
-				ListView1.Items(casellaSel).SubItems(2).Text = testo + "_"
-		End Select
+		If (variazioneAttiva) Then
+			Select Case casellaVariaz
+				Case casella.casellaX
+					' The trailing "_" marks the cell being edited.
+					ListView1.Items(casellaSel).SubItems(1).Text = testo + "_"
+				Case casella.casellaY
+					ListView1.Items(casellaSel).SubItems(2).Text = testo + "_"
+			End Select
+		End If
 
 	End Sub
 
@@ -133,10 +135,18 @@ Imports Bluebit.MatrixLibrary
 		' then keeps its designer value.
 		Try
 			num_X.Value = buffer.offsetX
+		Catch
+		End Try
+		Try
 			num_y.Value = buffer.offsetY
+		Catch
+		End Try
+		Try
 			bord_X.Value = buffer.bordoX
+		Catch
+		End Try
+		Try
 			bord_Y.Value = buffer.bordoY
-
 		Catch
 		End Try
 
@@ -167,6 +177,7 @@ Imports Bluebit.MatrixLibrary
 		buffer.Dy = 0
 
 		grafic = graficaConnessioni(Me, connettori, grafic, imgconn.Width, imgconn.Height, k1)
+		grafic.Dispose()
 
 		GIUNTOglobale.geometriaConnessioni = connettori
 		GIUNTOglobale.imgConn = imgconn
@@ -182,7 +193,8 @@ Imports Bluebit.MatrixLibrary
         Dim iData As IDataObject = Clipboard.GetDataObject()
 
         ' If the clipboard holds a bitmap, it replaces the 300x150 drawing stored above.
-        If iData.GetDataPresent(GetType(System.Drawing.Bitmap)) Then
+        If iData IsNot Nothing AndAlso iData.GetDataPresent(GetType(System.Drawing.Bitmap)) Then
+            imgconn.Dispose()
             GIUNTOglobale.imgConn = iData.GetData(GetType(System.Drawing.Bitmap))
         End If
 
