@@ -74,7 +74,7 @@ Module Grafica_collegamenti__modulo_
                 Dim punto3 As New Point3D(punto.X, 0, punto.Z - lato)
                 Dim punto4 As New Point3D(punto.X - lato, 0, punto.Z)
                 Dim snapPoint As New Quad(punto1, punto2, punto3, punto4)
-                snapPoint.ColorMethod = colorMethodType.byLayer
+                snapPoint.ColorMethod = colorMethodType.byEntity
                 snapPoint.Color = Color.Black
                 VP.Entities.Add(snapPoint)
                 ' The marker was added last, so its index is Count - 1. indexSnap returns to -1
@@ -243,7 +243,7 @@ Module Grafica_collegamenti__modulo_
                     .Columns.Add("dx min", 70, HorizontalAlignment.Right)
                     .Columns.Add("dx max", 70, HorizontalAlignment.Left)
                     .Columns.Add("Neff", 50, HorizontalAlignment.Left)
-                    For i = 1 To connettori.nFile
+                    For i = 1 To connettori.nColonne
                         .Columns.Add("conn", 50, HorizontalAlignment.Left)
                     Next
                 End With
@@ -274,7 +274,7 @@ Module Grafica_collegamenti__modulo_
                     ' This fifth fixed heading holds the first element, because column items start
                     ' right after dy max, at index 4.
                     .Columns.Add("conn", 50, HorizontalAlignment.Left)
-                    For i = 1 To connettori.nColonne
+                    For i = 2 To connettori.nFile
                         .Columns.Add("conn", 50, HorizontalAlignment.Left)
                     Next
                 End With
