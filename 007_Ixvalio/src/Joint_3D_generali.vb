@@ -99,7 +99,7 @@ Module Joint_3D_generali
 
         Dim data As IDataObject = Clipboard.GetDataObject()
 
-        If data.GetDataPresent(GetType(Bitmap)) Then
+        If data IsNot Nothing AndAlso data.GetDataPresent(GetType(Bitmap)) Then
             NuovaImmagine = CType(data.GetData(GetType(Bitmap)), Bitmap)
         End If
 
@@ -110,7 +110,10 @@ Module Joint_3D_generali
         rec.Height = 768
 
         ' fileImage gets a copy, so later clipboard use does not change it.
-        fileImage = NuovaImmagine.Clone
+        If NuovaImmagine IsNot Nothing Then
+            fileImage = NuovaImmagine.Clone
+            NuovaImmagine.Dispose()
+        End If
 
     End Sub
 
