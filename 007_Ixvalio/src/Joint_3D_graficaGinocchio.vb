@@ -322,11 +322,13 @@ Module Joint_3D_graficaGinocchio
 
                 ' Holes are punched in mirrored pairs about x=0, measured from the strip bottom.
                 For Ncon = 0 To connettori.ncolMom - 1
-                    Punto = New devDept.Geometry.Point2D(connettori.dtestaMom + Ncon * connettori.dcolMom, connettori.bordoY + Ncon * connettori.drigMom)
+                    For Nrig = 0 To connettori.nrigMom - 1
+                    Punto = New devDept.Geometry.Point2D(connettori.dtestaMom + Ncon * connettori.dcolMom, connettori.bordoY + Nrig * connettori.drigMom)
                     SolidoCerniera = Joint_3D_generali.creaforo(SolidoCerniera, Punto, connettori.d, connettori.bordoY)
 
-                    Punto = New devDept.Geometry.Point2D(-(connettori.dtestaMom + Ncon * connettori.dcolMom), connettori.bordoY + Ncon * connettori.drigMom)
+                    Punto = New devDept.Geometry.Point2D(-(connettori.dtestaMom + Ncon * connettori.dcolMom), connettori.bordoY + Nrig * connettori.drigMom)
                     SolidoCerniera = Joint_3D_generali.creaforo(SolidoCerniera, Punto, connettori.d, connettori.bordoY)
+                    Next
                 Next
 
                 Dim SolidoCerniera2, solidoPiastraSX As devDept.Eyeshot.Entities.Solid
