@@ -7,6 +7,7 @@ Partial Module Joint_Grafica3D
     ''' </summary>
     Public Sub A_disegna_connessioneGenerica(ByVal VP As devDept.Eyeshot.ViewportLayout, ByVal connessione As ModCalc.dati_connessione, ByVal disegnaForza As Boolean, Optional ByVal zoomExt3D As Boolean = False)
         Dim Graphics As Graphics = VP.CreateGraphics()
+        Graphics.Dispose()
         ' Clearing entities, blocks and layers first makes each call replace the previous drawing
         ' instead of adding to it.
         VP.Clear()
