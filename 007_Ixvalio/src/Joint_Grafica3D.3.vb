@@ -20,7 +20,7 @@ Partial Module Joint_Grafica3D
         'GESTIONE ERRORI 
         'questo errore si verifica quando la ferramenta standard viene 
         'eliminata quando cè unimmagine caricata e importata col file .dwg
-        VP.CreateGraphics()
+        VP.CreateGraphics().Dispose()
         ' Entities, blocks and layers are emptied, so each call rebuilds the scene and layer
         ' indexes start fresh.
         VP.Clear()
@@ -142,7 +142,7 @@ Partial Module Joint_Grafica3D
 
     Public Sub A_DisegnaScarpaBMF(ByVal VP As ViewportLayout, ByVal connessione As Dichiarazioni.dati_BMF, Optional ByVal zoomExt3D As Boolean = False)
 
-        VP.CreateGraphics()
+        VP.CreateGraphics().Dispose()
         VP.Clear()
         VP.Entities.Clear()
         VP.Blocks.Clear()
@@ -230,7 +230,7 @@ Partial Module Joint_Grafica3D
     Public Sub A_DisegnaTraveGiuntoConfiguraConnessioni(VP As ViewportLayout, GIUNTO As Dichiarazioni.dati_GIUNTO, connettori As Dichiarazioni.GeomConnessioni, griglia As Boolean, dx As Single,
                                                         dz As Single, spx As Single, spz As Single, zoomma As Boolean, Optional numeraConnettori As Boolean = True)
 
-        VP.CreateGraphics()
+        VP.CreateGraphics().Dispose()
         VP.Clear()
         VP.Entities.Clear()
         VP.Blocks.Clear()
@@ -255,7 +255,7 @@ Partial Module Joint_Grafica3D
 
 
         If griglia Then
-            disegnaGriglia(VP, dx, dz, spessTrav, GIUNTO.Gh, spx, spz)
+            disegnaGriglia(VP, dx, dz, spessTrav, altTrav, spx, spz)
         Else
             ' This drops the points from a previous grid, so nothing stale remains when the grid
             ' is off.
