@@ -12,7 +12,7 @@ Partial Module Joint_Grafica3D
         '********************************************************************
         '*** inizializzazione
         '********************************************************************
-        VP.CreateGraphics()
+        VP.CreateGraphics().Dispose()
         ' Every entity, block and layer is removed, so each call rebuilds the whole scene. The
         ' layer indices returned by Layers.Add below are only valid for this call.
         VP.Clear() ' clear 3d
@@ -57,7 +57,7 @@ Partial Module Joint_Grafica3D
         ' The inner box is 5 shorter than the outer one, so the difference leaves a 5-thick cap at
         ' the top end. At z = 0 both boxes start together, so the bottom stays open.
         Dim solido_femmina As Solid = Solid.CreateBox(connessione.htubo - connessione.sf * 2, connessione.btubo - connessione.ss * 2, connessione.Ltubo + trave_h - 5)
-        solido_femmina.Translate(connessione.ss, connessione.sf, 0)
+        solido_femmina.Translate(connessione.sf, connessione.ss, 0)
         Dim solidoCavoTrave() As Solid = Solid.Difference(solido_maschio, solido_femmina, False)
         ' If the boolean difference returns Nothing, the solid outer box is drawn instead.
         If Not IsNothing(solidoCavoTrave) Then
@@ -314,6 +314,7 @@ Partial Module Joint_Grafica3D
                             Case Else
                                 MessageBox.Show("numero colonne non supportato")
                         End Select
+                        If sequenze.sequenze Is Nothing Then Exit Select
                         Dim arraySequenze(CInt(.nfil - 1)) As String
                         ' When nBulloni fits in one row, the first and the last row each get the
                         ' pattern with nBulloni bolts and the rows between are all pins. Example:
@@ -343,7 +344,7 @@ Partial Module Joint_Grafica3D
                                 If riga_inizDoppia > parteIntera Then
                                     arraySequenze(parteIntera) = sequenze.sequenze(tornaSequenza(.nBulloni - parteIntera * .ncol, sequenze))
                                 End If
-                                Dim riga_sorgDoppiaPartenza As Short = .nfil - riga_inizDoppia - 1
+                                Dim riga_sorgDoppiaPartenza As Short = .nfil - riga_inizDoppia
                                 Dim k2 As Short = -1
                                 ' Rows from the top are copied, in order, onto rows from the last
                                 ' one upward, so the bottom edge mirrors the top edge.
@@ -351,7 +352,7 @@ Partial Module Joint_Grafica3D
                                     k2 += 1
                                     arraySequenze(rigSorgente) = arraySequenze(k2)
                                 Next
-                                For k As Integer = riga_inizDoppia + 1 To riga_sorgDoppiaPartenza - 1
+                                For k As Integer = riga_inizDoppia To riga_sorgDoppiaPartenza - 1
                                     arraySequenze(k) = sequenza1riga
                                 Next
                         End Select
