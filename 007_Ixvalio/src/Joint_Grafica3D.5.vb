@@ -42,6 +42,7 @@ Partial Module Joint_Grafica3D
         ' canc
         Dim g As Graphics
         g = VP.CreateGraphics
+        g.Dispose()
         ' Every call rebuilds the scene from nothing. Entities, blocks and layers are all cleared,
         ' so the layer indexes assigned below start over.
         VP.Clear()
