@@ -3,6 +3,7 @@ Partial Module Joint_Grafica3D
 
     Public Sub A_disegna_GIUNTOANGOLARE(ByVal VP As devDept.Eyeshot.ViewportLayout, ByVal connessione As Dichiarazioni.dati_GIUNTOANGOLARE, Optional ByVal numeraConnettori As Boolean = False)
         Dim g As Graphics = VP.CreateGraphics()
+        g.Dispose()
         ' Viewport contents, blocks and layers are emptied first so a redraw does not stack on the
         ' last one. Every layer is added again below.
         VP.Clear()
@@ -109,6 +110,7 @@ Partial Module Joint_Grafica3D
 
     Public Sub A_disegnaGiuntoCorrente(ByVal SW As devDept.Eyeshot.ViewportLayout, ByVal tmpFerramenta As A41_Joint_vitiTuttoFiletto.dati_GiuntiTUTTOFILETTOcorrenti, Optional ByVal zoomExt3D As Boolean = False)
         Dim g As Graphics = SW.CreateGraphics()
+        g.Dispose()
         SW.Clear()
         SW.Layers.Clear()
         SW.Entities.Clear()
@@ -211,7 +213,7 @@ Partial Module Joint_Grafica3D
                         For n As Integer = 0 To tmpFerramenta.Nelementi - 1
                             riferimentiViti(n) = New devDept.Eyeshot.Entities.BlockReference(New devDept.Geometry.Point3D(0, 0, 0), "Viti", 0)
                             riferimentiViti(n).Translate(0, 0, A41_Joint_vitiTuttoFiletto.dati_GiuntiTUTTOFILETTOcorrenti.LincassoSx * Math.Cos(tmpFerramenta.angloVite))
-                            puntoVite = New devDept.Geometry.Point3D(tmpFerramenta.xp(n), tmpFerramenta.mHTXdis, hp - tmpFerramenta.mNTYdis)
+                            puntoVite = New devDept.Geometry.Point3D(tmpFerramenta.xp(n), tmpFerramenta.mHTXdis, hp - tmpFerramenta.mHTYdis)
                             riferimentiViti(n).Rotate(CSng(Math.PI * 3 / 4), devDept.Geometry.Vector3D.AxisX)
                             riferimentiViti(n).Translate(0, puntoVite.Y, puntoVite.Z)
                             riferimentiViti(n).Rotate(tmpFerramenta.angoloLatSecondaria * (PIGRECO / 180), devDept.Geometry.Vector3D.AxisZ)
