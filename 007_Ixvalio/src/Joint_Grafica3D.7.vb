@@ -166,7 +166,7 @@ Partial Module Joint_Grafica3D
                                        , connettori(nConnettore).punto.Y + y + ((spessoreTotale - ArchivioPiedePilastro.Lperni) / 2) _
                                        , connettori(nConnettore).punto.Z + x)
 
-                Case ModCalc.tipoFerramenta.Bullone
+                Case ModCalc.tipoFerramenta.Bullone, ModCalc.tipoFerramenta.BulloneCalibrato
                     Bloccocitazione(nConnettore) = New BlockReference(New Point3D(0, 0, 0), "bullone", 0)
                     Bloccocitazione(nConnettore).Rotate(rotzLoc, Vector3D.AxisX)
                     Bloccocitazione(nConnettore).Translate(connettori(nConnettore).punto.X + z _
@@ -174,8 +174,10 @@ Partial Module Joint_Grafica3D
                                                                       , connettori(nConnettore).punto.Z + x)
 
             End Select
-            Bloccocitazione(nConnettore).Rotate(-ang * (PI / 180), Vector3D.AxisY)
-            SW.Entities.Add(Bloccocitazione(nConnettore))
+            If Not IsNothing(Bloccocitazione(nConnettore)) Then
+                Bloccocitazione(nConnettore).Rotate(-ang * (PI / 180), Vector3D.AxisY)
+                SW.Entities.Add(Bloccocitazione(nConnettore))
+            End If
 
             'cerco le pareti
             If res Then
@@ -286,7 +288,7 @@ Partial Module Joint_Grafica3D
         ' A column count of zero is treated as one column, so offc and the column loop still place
         ' connectors.
         If ncol = 0 Then ncol = 1
-        If nrig = 0 Then nrig = 0
+        If nrig = 0 Then nrig = 1
 
         Dim tipoBlocco As Block = Nothing
         Dim spessoreBlocco As Single
@@ -301,7 +303,7 @@ Partial Module Joint_Grafica3D
                 trave = Solid.CreateCylinder(diametro / 2, lungh * 5, 16)
                 resTrave = True
 
-            Case ModCalc.tipoFerramenta.Bullone
+            Case ModCalc.tipoFerramenta.Bullone, ModCalc.tipoFerramenta.BulloneCalibrato
                 Select Case tipoColl '0 - Legno-Legno; 1 - Legno-Legno-Legno; 2 - Acc-Leg-Ass; 3 - Acc-Leg; 4 - Pan-Leg; 5 - Pan-Leg-Pan; 6 - Leg-Pan-Leg
                     Case ModCalc.tipoCollegati.LegnoLegno, ModCalc.tipoCollegati.LegnoLegnoLegno, ModCalc.tipoCollegati.LegnoAcciaioLegno _
                         , ModCalc.tipoCollegati.PannelloLegno, ModCalc.tipoCollegati.LegnoPannelloLegno
