@@ -127,7 +127,7 @@ Partial Module Joint_Grafica3D
         GraffaChiodohead1.Translate(-Lform / 2, 0, -d / 2)
         GraffaChiodohead1.Rotate(Ang, Vector3D.AxisZ)
 
-        graffaChiodohead3 = devDept.Eyeshot.Entities.Solid.CreateCylinder(Lpunta / 2 * Math.Cos(PI / 4), Lpunta, 8)
+        graffaChiodohead3 = devDept.Eyeshot.Entities.Solid.CreateCylinder(d / 2, Lpunta, 8)
         graffaChiodohead3.Rotate(PI / 4, Vector3D.AxisY)
         graffaChiodohead3.Translate(Lform / 2, 0, -d / 2)
         graffaChiodohead3.Rotate(Ang, Vector3D.AxisZ)
@@ -232,7 +232,7 @@ Partial Module Joint_Grafica3D
 
             Case testa.svasata
 
-                vitehead1 = Solid.CreateCone(vite.Dtesta / 2, vite.Dgambo / 2, Dtesta, 8)   ' tronco di cono
+                vitehead1 = Solid.CreateCone(vite.Dtesta / 2, vite.Dgambo / 2, ltesta, 8)   ' tronco di cono
                 vitehead1.Translate(0, 0, -ltesta)
 
         End Select
@@ -688,7 +688,11 @@ Partial Module Joint_Grafica3D
 
             End If
             If trave1a.esiste Then
-                SW.Entities.RemoveAt(trave1a.nEntity)
+                If trave1.esiste AndAlso trave1a.nEntity > trave1.nEntity Then
+                    SW.Entities.RemoveAt(trave1a.nEntity - 1)
+                Else
+                    SW.Entities.RemoveAt(trave1a.nEntity)
+                End If
                 SW.Entities.Add(trave1a.elementoSolido, CType(trave1a.nlay, Short))
 
             End If
