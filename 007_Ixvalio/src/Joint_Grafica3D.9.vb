@@ -92,7 +92,7 @@ Partial Module Joint_Grafica3D
                         ' Reduces to Lconnettore/2, as in the other joint types: Gb 100 and
                         ' Lconnettore 80 give 50 - 10 = 40.
                         yConnettore = Dichiarazioni.GIUNTOglobale.Gb / 2 - (Dichiarazioni.GIUNTOglobale.Gb - Dichiarazioni.GIUNTOglobale.geometriaConnessioni.Lconnettore) / 2
-                    Case ModCalc.GiuntiGenerici.travePannello, ModCalc.GiuntiGenerici.traveCappuccio, ModCalc.GiuntiGenerici.traveGrecale
+                    Case ModCalc.GiuntiGenerici.travePannello, ModCalc.GiuntiGenerici.traveCappuccio, ModCalc.GiuntiGenerici.traveGrecale, ModCalc.GiuntiGenerici.TraviTubo
                         yConnettore = Dichiarazioni.GIUNTOglobale.geometriaConnessioni.Lconnettore / 2
                     Case Else
                         Stop
@@ -215,7 +215,7 @@ Partial Module Joint_Grafica3D
                             If Not IsNothing(forr) Then trave1.elementoSolido = forr(0)
                             forr = Solid.Difference(trave1.elementoSolido, laminaCONFORMEcincurva)
                             If Not IsNothing(forr) Then trave1.elementoSolido = forr(0)
-                        Case ModCalc.GiuntiGenerici.traveCappuccio, ModCalc.GiuntiGenerici.traveGrecale, ModCalc.GiuntiGenerici.travePannello
+                        Case ModCalc.GiuntiGenerici.traveCappuccio, ModCalc.GiuntiGenerici.traveGrecale, ModCalc.GiuntiGenerici.travePannello, ModCalc.GiuntiGenerici.TraviTrave, ModCalc.GiuntiGenerici.TraviTubo
                             Dim forr() As Solid = Solid.Difference(trave1.elementoSolido, laminaLIBERAlinea)
                             If Not IsNothing(forr) Then trave1.elementoSolido = forr(0)
                             Dim forr1() As Solid = Solid.Difference(trave1a.elementoSolido, laminaCONFORMEcincurva)
@@ -252,7 +252,7 @@ Partial Module Joint_Grafica3D
 
                     End If
                     If trave1a.esiste Then
-                        SW.Entities.RemoveAt(trave1a.nEntity)
+                        SW.Entities.RemoveAt(If(trave1.esiste AndAlso trave1.nEntity < trave1a.nEntity, trave1a.nEntity - 1, trave1a.nEntity))
                         SW.Entities.Add(trave1a.elementoSolido, trave1a.nlay)
 
                     End If
