@@ -30,9 +30,9 @@ Public Class Foglio0Tests
         Return f
     End Function
 
-    ''' <summary>Chiodo liscio d 4 × 60, testa 8, t1 20, t2 60, con preforo.</summary>
-    Friend Shared Function chiodatura() As FormJoint
-        Dim f = scheda0(0)
+    ''' <summary>Chiodo liscio (o della riga tipo) d 4 × 60, testa 8, t1 20, t2 60, con preforo.</summary>
+    Friend Shared Function chiodatura(Optional ByVal tipo As Short = 0) As FormJoint
+        Dim f = scheda0(tipo)
         f.txt_dChiodo.Text = "4"
         f.txt_lChiodo.Text = "60"
         f.txt_dTestaChiodo.Text = "8"
@@ -82,6 +82,12 @@ Public Class Foglio0Tests
         Finally
             f.cmb_norma_.SelectedIndex = n0
         End Try
+
+        ' chiodo ad aderenza migliorata, stessa chiodatura: (8.23) Fax,Rk = min(fax,k·d·tpen; fhead,k·dh²)
+        ' = min(20e-6·350²·4·40; 70e-6·350²·8²) = min(392; 548,8)
+        Dim m = chiodatura(1)
+        calcola(m)
+        Assert.Equal(392, ConnessioneGenerale.Faxrk, 0)
 
         Dim b = scheda0(4)
         b.cmb_norma_.SelectedIndex = n0

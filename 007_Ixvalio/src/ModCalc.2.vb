@@ -266,7 +266,7 @@ Partial Module ModCalc
                         Case Else
                             conn.Fheadk = 0.00007 * rho_k_Post ^ 2
                             Dim Fax_NoHead As Single = conn.Fheadk * conn.dh ^ 2
-                            conn.Faxrk = Math.Max(Fax_withHead, Fax_NoHead)
+                            conn.Faxrk = Math.Min(Fax_withHead, Fax_NoHead)
                     End Select
                 Case tipoFerramenta.ChiodoLiscio
                     conn.Faxk = 0.00002 * rho_k_Pre ^ 2
