@@ -141,7 +141,7 @@ Partial Module ModCalc
         ' Faxk = 2.45 and Fheadk = 8.575.
         conn.Faxk = (1.9999999999999998E-05) * conn.Legno_1.rk ^ 2
         conn.Fheadk = 0.00007 * conn.Legno_1.rk ^ 2
-        conn.Faxrk = min_(conn.Faxk * conn.d * conn.tef, conn.Faxk * conn.d * conn.tef + conn.Fheadk * conn.dh ^ 2)
+        conn.Faxrk = min_(conn.Faxk * conn.d * conn.tef, conn.Faxk * conn.d * conn.t1 + conn.Fheadk * conn.dh ^ 2)
         compila(stringheOut, "Resistenza a estrazione calcolata", "Fax,Rk", Format(conn.Faxrk, "0"), 1, False, "N")
 
         Select Case conn.collegati
