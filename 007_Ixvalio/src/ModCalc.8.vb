@@ -436,12 +436,12 @@ Partial Module ModCalc
             Case tipoCollegati.AcciaioLegnoAcciaio
                 conn.nTagli = 2
 
-                ' These bands match AcciaioLegno except that the thin test is strict. With d = 5,
-                ' CInt(2.5) = 2, so spAcc = 2 already falls in the intermediate band here.
+                ' These bands match AcciaioLegno, including the thin test. With d = 5,
+                ' CInt(2.5) = 2, so spAcc = 2 still falls in the thin band here.
                 Dim spAcc As Integer = conn.spessore_acciaio
 
                 'caso speciale che è un piano medio con due piastre collegate da connettori
-                If spAcc < CInt(0.5 * conn.d) Then
+                If spAcc <= CInt(0.5 * conn.d) Then
                     'Fvk3' = 1''*beta*t2*d                                          per a
                     conn.Fvrk(1).bu = 0.5 * conn.fh2k * conn.t2 * conn.d
                     meccanismoDiRottura(1) = "collasso tipo (j), rifollamento rigido nell'elemento in legno (rottura fragile)"
@@ -520,7 +520,7 @@ Partial Module ModCalc
                     'Fvk1' = 0.5*fhk*t2*d                          per a, applicabile se t2>0,5*d
                     conn.Fvrk(1).bu = 0.5 * conn.fh2k * conn.t2 * conn.d
                     ' This band is reached whenever the first two tests fail, because by then
-                    ' CInt(0.5 * d) <= spAcc < CInt(d). piastraSpIntermedio is set True so later
+                    ' CInt(0.5 * d) < spAcc < CInt(d). piastraSpIntermedio is set True so later
                     ' steps use the intermediate-plate selectors. Slots 5 and 6 keep the zero bu
                     ' left by ReDim.
                     meccanismoDiRottura(1) = "collasso tipo (j), rifollamento rigido nell'elemento in legno (rottura fragile)"
