@@ -28,6 +28,8 @@ Public Class MyViewportLayout
 
     Private mouseLocation As Point
 
+    Private labelFont As New System.Drawing.Font("Tahoma", 8.25F, GraphicsUnit.Point)
+
 
     Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
 
@@ -53,7 +55,10 @@ Public Class MyViewportLayout
         End If
 
         ScreenToWorld(mouseLocation, plane, current)
-        If current = Nothing Then Return
+        If current = Nothing Then
+            MyBase.DrawOverlay(myParams)
+            Return
+        End If
 
         OpenGL.gl.LineWidth(1.0F)
 
@@ -97,7 +102,7 @@ Public Class MyViewportLayout
 
         ' Mouse Y grows downward and text Y upward, so Height minus Y flips it; plus 10 lifts the
         ' label above the pointer.
-        DrawText(mouseLocation.X, Me.Height - mouseLocation.Y + 10, Me.current.X.ToString("0") & ", " & Me.current.Z.ToString("0"), New System.Drawing.Font("Tahoma", 8.25F, GraphicsUnit.Point), Color.DimGray, ContentAlignment.BottomLeft)
+        DrawText(mouseLocation.X, Me.Height - mouseLocation.Y + 10, Me.current.X.ToString("0") & ", " & Me.current.Z.ToString("0"), labelFont, Color.DimGray, ContentAlignment.BottomLeft)
 
         MyBase.DrawOverlay(myParams)
 
