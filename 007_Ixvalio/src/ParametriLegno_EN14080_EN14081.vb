@@ -1217,7 +1217,7 @@ Public Class ParametriLegno_EN14080_EN14081
                 E005 = 15500
                 E90mean = 1230
                 Gmean = 1160
-                rk = 700
+                rk = 750
                 rm = 900
                 beta_c = 0.1
                 materiale = "Massiccio latifoglia(no pioppo) D65"
