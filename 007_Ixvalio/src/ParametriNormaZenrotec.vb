@@ -1283,6 +1283,23 @@ Public Class ParametriNormaZenrotec
                             Return tipoApplicazioneAzione.InDirezionePerpendicolareAdInclinazione
 
                     End Select
+                Case norme.NTC2018
+                    Select Case tipo
+                        Case tipi_azione(1), tipi_azione(2),
+                            tipi_azione(3), tipi_azione(4), tipi_azione(5), tipi_azione(6), tipi_azione(7), tipi_azione(8),
+                            tipi_azione(9), tipi_azione(10)
+                            Return tipoApplicazioneAzione.GravidazionaleInProiezioneInclinata
+
+                        ' Under NTC2018, rows 12 and 13 (neveBreve and neveMedia) act on the
+                        ' horizontal projection. Row 11 (vento) acts perpendicular to the
+                        ' inclination.
+                        Case tipi_azione(12), tipi_azione(13)
+                            Return tipoApplicazioneAzione.GravidazionaleInProiezioneOrizzontale
+
+                        Case tipi_azione(11)
+                            Return tipoApplicazioneAzione.InDirezionePerpendicolareAdInclinazione
+
+                    End Select
                 Case Else
                     Stop
             End Select
@@ -1637,7 +1654,7 @@ Public Class ParametriNormaZenrotec
                                 k_modPannello(2) = 0.65
                                 k_modPannello(3) = 0.7
                                 k_modPannello(4) = 0.9
-                                k_modPannello(5) = 1.1
+                                k_modPannello(5) = 1
                                 k_modPannello(6) = 1
                                 k_modPannello(7) = 1
                                 k_modPannello(8) = 1
