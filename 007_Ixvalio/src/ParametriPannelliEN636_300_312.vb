@@ -144,12 +144,22 @@ Public Class ParametriPannelliEN636_300_312
         lb.DrawMode = DrawMode.OwnerDrawFixed
         lb.ItemHeight = 18
         With lb
-            ' Each pass rewrites this object's fields, so after the loop it holds the fermacell
-            ' values, not the earlier selection.
+            ' Each pass rewrites this object's fields; the earlier values are saved here
+            ' and put back after the loop.
+            Dim prec_materiale As String = materiale
+            Dim prec_tipo As tipo_pannello = tipo
+            Dim prec_tipoGenerale As tipo_GenericoPannello = tipoGenerale
+            Dim prec_testo_id As String = testo_id
+            Dim prec_indice As tipo_pannello = indice_classe
             For sel As tipo_pannello = tipo_pannello.CompensatoTipo1 To tipo_pannello.fermacell
                 parametri_classe(sel)
                 .Items.Add(testo_id)
             Next
+            materiale = prec_materiale
+            tipo = prec_tipo
+            tipoGenerale = prec_tipoGenerale
+            testo_id = prec_testo_id
+            indice_classe = prec_indice
         End With
     End Sub
 
