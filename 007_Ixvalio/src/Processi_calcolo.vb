@@ -687,6 +687,8 @@ Module Processi_calcolo
 
         End Select
 
+        If CalcolaConnettoriGiunto.stringaRitorno <> "" Then Exit Function
+
         ' Only PernoAcciaio goes to calcola_perno; bolts and calibrated bolts go to
         ' calcola_bullone. The resistances step has to follow, because it works on the connection
         ' returned here.
@@ -724,10 +726,10 @@ Module Processi_calcolo
                 CinputStd.STRsingElemento = "chiodo AM"
 
                 CinputStd.Acciaio_chiodi = FerramSTD.FEconnessioni
-                ' The timber thickness is the full width b when nail length plus plate reaches b.
+                ' The timber thickness is the full width b when nail length less plate reaches b.
                 ' Otherwise it is the nail length less the plate. Example: nail 60, plate 3 and b
                 ' 100 give t1 = 57.
-                If FerramSTD.ArticoloSTD.lchiodi + FerramSTD.ArticoloSTD.spAcciaio >= FerramSTD.b Then
+                If FerramSTD.ArticoloSTD.lchiodi - FerramSTD.ArticoloSTD.spAcciaio >= FerramSTD.b Then
                     CinputStd.t1 = FerramSTD.b
                     CinputStd.t2 = FerramSTD.ArticoloSTD.spAcciaio
                 Else
@@ -741,7 +743,7 @@ Module Processi_calcolo
                 CinputStd.STRsingElemento = "chiodo liscio"
 
                 CinputStd.Acciaio_chiodi = FerramSTD.FEconnessioni
-                If FerramSTD.ArticoloSTD.lchiodi + FerramSTD.ArticoloSTD.spAcciaio >= FerramSTD.b Then
+                If FerramSTD.ArticoloSTD.lchiodi - FerramSTD.ArticoloSTD.spAcciaio >= FerramSTD.b Then
                     CinputStd.t1 = FerramSTD.b
                     CinputStd.t2 = FerramSTD.ArticoloSTD.spAcciaio
                 Else
@@ -1238,16 +1240,16 @@ Module Processi_calcolo
                     End With
 
                     'tassi riferiti alla ferramenta Taglio da formJoint Excentro
-                    ritornoCalcolo.tassoLavoroTaglio = Taglio / datiRitornoTaglioRd
+                    ritornoCalcolo.tassoLavoroTaglio = Math.Abs(Taglio / datiRitornoTaglioRd)
                     If ritornoCalcolo.tassoLavoroTaglio > 100 Then ritornoCalcolo.tassoLavoroTaglio = 100
 
-                    ritornoCalcolo.tassoLavoroEstrazione = estrazione / datiRitornoEstrazioneRd
+                    ritornoCalcolo.tassoLavoroEstrazione = Math.Abs(estrazione / datiRitornoEstrazioneRd)
                     If ritornoCalcolo.tassoLavoroEstrazione > 100 Then ritornoCalcolo.tassoLavoroEstrazione = 100
 
-                    ' The combined ratio is the linear sum of the raw quotients, not of the capped
-                    ' ratios above, and it is capped afterwards. No absolute value is taken here,
-                    ' so negative loads give negative ratios.
-                    ritornoCalcolo.tassoLavoroCongiunto = (Taglio / datiRitornoTaglioRd + estrazione / datiRitornoEstrazioneRd)
+                    ' The combined ratio is the linear sum of the absolute quotients, not of the
+                    ' capped ratios above, and it is capped afterwards. The sign of a load only
+                    ' gives its direction.
+                    ritornoCalcolo.tassoLavoroCongiunto = (Math.Abs(Taglio / datiRitornoTaglioRd) + Math.Abs(estrazione / datiRitornoEstrazioneRd))
                     If ritornoCalcolo.tassoLavoroCongiunto > 100 Then ritornoCalcolo.tassoLavoroCongiunto = 100
 
                 Catch : End Try
