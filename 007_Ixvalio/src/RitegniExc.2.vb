@@ -139,11 +139,12 @@ Partial Public Class RitegniExc
         Dim ndl As Int16 = Max(ritegnoSelezionato.Lato(lato).NoMinConnettoriLato, NumeroMinimoSequenzaImposto)
 
 
-        Dim tmp As List(Of String) = Nothing
-        ' Every subset size from the side's minimum up to all holes is tried: 4 holes with a
+        Dim tmp As List(Of String) = New List(Of String)
+        ' Every subset size from the larger of the side's minimum and the imposed minimum up to
+        ' all holes is tried: 4 holes with a
         ' minimum of 2 give 6 + 4 + 1 = 11 configurations. If the minimum exceeds the number of
         ' holes, the loop does not run.
-        For k As Int16 = ritegnoSelezionato.Lato(lato).NoMinConnettoriLato To ritegno(IndexScelto).Lato(lato).NoConnettoriLato
+        For k As Int16 = ndl To ritegno(IndexScelto).Lato(lato).NoConnettoriLato
             tmp = CombinazioniSemplici(tmpStr, k)
 
             Dim caso As String, indiceCaso() As String
