@@ -129,10 +129,11 @@ Partial Public Class RitegniExc
                 ElseIf nPI = 0 And sx_cc2 > 0 Then
                     ctot = sx_cc2
                 Else
-                    ' The same rule is applied again between the shear result and withdrawal.
-                    ' With nPI = 0.25 and sx_cc2 = 0.5, this gives 0.0625 + 0.25 = 0.3125.
+                    ' The same rule is applied again between the shear result and withdrawal,
+                    ' but an nPI already squared from two shear ratios is not squared again.
+                    ' With nPI = 0.25 (from 0.3 and 0.4) and sx_cc2 = 0.5, this gives 0.25 + 0.25 = 0.5.
                     ' Fastener types other than the two nails leave nPI and ctot at 0.
-                    ctot = nPI ^ 2 + sx_cc2 ^ 2
+                    If sx_cc1 > 0 And sy_cc1 > 0 Then ctot = nPI + sx_cc2 ^ 2 Else ctot = nPI ^ 2 + sx_cc2 ^ 2
                 End If
 
         End Select
@@ -185,10 +186,10 @@ Partial Public Class RitegniExc
         If ritegno(IndexScelto).Lato(lato).valoriProve.DaConnettori Then
             Dim r As ModCalc.ritornoCalcoloConnessioneJointlib
             Dim nf0 As Short = ritegnoSelezionato.Lato(lato).nFori0pro
-            ' Fx and Fz are split equally over nFori0pro holes, e.g. 6000 over 4 holes gives
+            ' Tx and Ty are split equally over nFori0pro holes, e.g. 6000 over 4 holes gives
             ' 1500 per call. This is a Single division, so a zero count yields infinity or NaN
             ' rather than an exception.
-            r = Processi_calcolo.CalcoloRapidoConnettoriFerramenta(ritegnoSelezionato.Lato(lato), dati.Fx / nf0, dati.Fz / nf0, 0, dati.Kmod, dati.yMlegnoColl)
+            r = Processi_calcolo.CalcoloRapidoConnettoriFerramenta(ritegnoSelezionato.Lato(lato), Tx / nf0, Ty / nf0, 0, dati.Kmod, dati.yMlegnoColl)
             Rktag = r.RitornoConnessione.Rktag
             Rkestraz = r.RitornoConnessione.Rktraz
             Rdtag = r.RitornoConnessione.Rdtag
@@ -197,15 +198,15 @@ Partial Public Class RitegniExc
             tassoEstrazione = r.tassoLavoroEstrazione
             tassoCongiunto = r.tassoLavoroCongiunto
         Else
-            ' This branch always uses RktagT_O, whatever the fibre direction. It treats Fx as
-            ' shear and Fz as withdrawal, whatever the plane.
+            ' This branch always uses RktagT_O, whatever the fibre direction. It treats the
+            ' in-plane resultant as shear and the out-of-plane force as withdrawal.
             Rktag = ritegno(IndexScelto).Lato(lato).valoriProve.RktagT_O * 1000
             Rkestraz = ritegno(IndexScelto).Lato(lato).valoriProve.Rkestraz * 1000
             Rdtag = Rktag * dati.Kmod / gammaM
             Rdestraz = Rkestraz * dati.Kmod / gammaM
             Dim Tr, Restr As Single
-            Restr = dati.Fz
-            Tr = dati.Fx
+            Restr = Ty
+            Tr = Tx
             tassoTaglio = Tr / Rdtag
             tassoEstrazione = Restr / Rdestraz
             Select Case ritegnoSelezionato.Lato(lato).connettori.tipo
@@ -433,20 +434,20 @@ Partial Public Class RitegniExc
             ' VALORE DI DISTANZE MINIME DI TESTA E BORDO A SECONDA DELL'ANGOLO TTOT
             Dim distTestaMin_Dir_Tot, distBordotMin_Dir_Tot, distTestaMin_Dir_N, distBordoMin_Dir_N As Single
             ' Angles are in radians, and Select Case ranges include both ends. Between π/2 and
-            ' 2π/3 the loaded end takes the positive-direction distance; any other angle,
-            ' including ones outside 0–2π, takes the negative one.
+            ' 3π/2, or −π and −π/2 as atan2 gives them, the loaded end takes the positive-direction
+            ' distance; any other angle takes the negative one.
             Select Case cc.connettore(i).angoloTtot
-                Case Math.PI / 2 To 2 * Math.PI / 3
+                Case Math.PI / 2 To 3 * Math.PI / 2, -Math.PI To -Math.PI / 2
                     distTestaMin_Dir_N = ritegnoSelezionato.Lato(lato).Connettore(indice1).distanzaTestaDirezNegativa
                     distTestaMin_Dir_Tot = ritegnoSelezionato.Lato(lato).Connettore(indice1).distanzaTestaDirezPositiva
                 Case Else
                     distTestaMin_Dir_N = ritegnoSelezionato.Lato(lato).Connettore(indice1).distanzaTestaDirezPositiva
                     distTestaMin_Dir_Tot = ritegnoSelezionato.Lato(lato).Connettore(indice1).distanzaTestaDirezNegativa
             End Select
-            ' From π to 2π the loaded edge takes the positive-direction distance; otherwise it
-            ' takes the negative one.
+            ' From π to 2π, or below 0, the loaded edge takes the positive-direction distance;
+            ' otherwise it takes the negative one.
             Select Case cc.connettore(i).angoloTtot
-                Case Math.PI To 2 * Math.PI
+                Case Math.PI To 2 * Math.PI, Is < 0
                     distBordoMin_Dir_N = ritegnoSelezionato.Lato(lato).Connettore(indice1).distanzaBordoDirezNegativa
                     distBordotMin_Dir_Tot = ritegnoSelezionato.Lato(lato).Connettore(indice1).distanzaBordoDirezPositiva
                 Case Else
@@ -534,6 +535,7 @@ Partial Public Class RitegniExc
             Dim angoloT As Single
             Dim indiceConn As Short
             Dim cm As ModCalc.ritornoCalcoloConnessioneJointlib
+            Dim cmMax As ModCalc.ritornoCalcoloConnessioneJointlib
 
             For i As Integer = 0 To cc.nCon - 1
                 ' This call takes the angle in degrees, whereas the concrete check passes 0.
@@ -541,6 +543,7 @@ Partial Public Class RitegniExc
                 cc.connettore(i).tassoLavoroTaglio = cm.tassoLavoroTaglio
                 cc.connettore(i).tassoLavoroEstrazione = cm.tassoLavoroEstrazione
                 cc.connettore(i).tassoLavoroCongiunto = cm.tassoLavoroCongiunto
+                If i = 0 Or cm.tassoLavoroCongiunto > tmpTcongiuntoMax Then cmMax = cm
                 ' The strict > against a start of 0 means a layout whose combined ratios are
                 ' all 0 selects no connector, and indiceConn and the maximum fields stay 0.
                 If cm.tassoLavoroCongiunto > tmpTcongiuntoMax Then
@@ -581,7 +584,7 @@ Partial Public Class RitegniExc
                 ritegnoSelezionato.Lato(lato).configurazioneMax.EstrazioneMaxConnettore = EstrazioneMax
                 ritegnoSelezionato.Lato(lato).configurazioneMax.angoloTaglioConnettore = angoloT
                 ritegnoSelezionato.Lato(lato).configurazioneMax.indiceConnettore = indiceConn
-                ritegnoSelezionato.Lato(lato).configurazioneMax.connettore = cm.RitornoConnessione
+                ritegnoSelezionato.Lato(lato).configurazioneMax.connettore = cmMax.RitornoConnessione
                 ritegnoSelezionato.Lato(lato).configurazioneMax.tassoLavoroTaglioConnettore = tmpTmax
                 ritegnoSelezionato.Lato(lato).configurazioneMax.tassoLavoroEstrazioneConnettore = tmpEmax
                 ritegnoSelezionato.Lato(lato).configurazioneMax.tassoLavoroCongiuntoConnettore = tmpTcongiuntoMax
