@@ -55,6 +55,7 @@ Partial Public Class RitegniExc
         Dim angoloTtot As Single
         Dim indiceConnettore As Short
         Dim ritornoJointlib As ModCalc.ritornoCalcoloConnessioneJointlib
+        Dim ritornoJointlibMax As ModCalc.ritornoCalcoloConnessioneJointlib
 
         For i = 0 To cc.nCon - 1
             connessioneValida = True
@@ -85,10 +86,10 @@ Partial Public Class RitegniExc
                 Dim dbs_n, dbs As Single
 
                 ' Case ranges are inclusive and the angle is in radians. Only angles from π/2 to
-                ' 2π/3 take the positive-direction head distance as the loaded one; every other
-                ' angle takes the negative one.
+                ' 3π/2, or −π to −π/2 as atan2 gives them, take the positive-direction head distance
+                ' as the loaded one; every other angle takes the negative one.
                 Select Case cc.connettore(i).angoloTtot
-                    Case PI / 2 To 2 * PI / 3
+                    Case PI / 2 To 3 * PI / 2, -PI To -PI / 2
                         dtd_n = ritegnoSelezionato.Lato(lato).Connettore(resCalcolo_IN_SDPC).distanzaTestaDirezNegativa
                         dtd = ritegnoSelezionato.Lato(lato).Connettore(resCalcolo_IN_SDPC).distanzaTestaDirezPositiva
                     Case Else
@@ -96,10 +97,10 @@ Partial Public Class RitegniExc
                         dtd = ritegnoSelezionato.Lato(lato).Connettore(resCalcolo_IN_SDPC).distanzaTestaDirezNegativa
                 End Select
 
-                ' From π to 2π the positive-direction edge is the loaded one; below π it is the
-                ' negative one.
+                ' From π to 2π, or below 0, the positive-direction edge is the loaded one; from 0
+                ' to π it is the negative one.
                 Select Case cc.connettore(i).angoloTtot
-                    Case PI To 2 * PI
+                    Case PI To 2 * PI, Is < 0
                         dbs_n = ritegnoSelezionato.Lato(lato).Connettore(resCalcolo_IN_SDPC).distanzaBordoDirezNegativa
                         dbs = ritegnoSelezionato.Lato(lato).Connettore(resCalcolo_IN_SDPC).distanzaBordoDirezPositiva
                     Case Else
@@ -186,6 +187,7 @@ Partial Public Class RitegniExc
         For i = 0 To cc.nCon - 1
             ' The angle is passed in degrees here.
             ritornoJointlib = Processi_calcolo.CalcoloRapidoConnettoriFerramenta(ritegnoSelezionato.Lato(lato), cc.connettore(i).taglioTotale, cc.connettore(i).estrazione, cc.connettore(i).angoloTtot * 180 / PI, dati.Kmod, dati.yMlegnoColl)
+            If i = 0 Then ritornoJointlibMax = ritornoJointlib
 
             cc.connettore(i).tassoLavoroTaglio = ritornoJointlib.tassoLavoroTaglio
             cc.connettore(i).tassoLavoroEstrazione = ritornoJointlib.tassoLavoroEstrazione
@@ -206,6 +208,7 @@ Partial Public Class RitegniExc
                 EstrazioneMaxConnettore = cc.connettore(i).estrazione
                 angoloTtot = cc.connettore(i).angoloTtot
                 indiceConnettore = i
+                ritornoJointlibMax = ritornoJointlib
             End If
 
         Next i
@@ -230,7 +233,7 @@ Partial Public Class RitegniExc
             ritegnoSelezionato.Lato(lato).configurazioneMax.EstrazioneMaxConnettore = EstrazioneMaxConnettore
             ritegnoSelezionato.Lato(lato).configurazioneMax.angoloTaglioConnettore = angoloTtot
             ritegnoSelezionato.Lato(lato).configurazioneMax.indiceConnettore = indiceConnettore
-            ritegnoSelezionato.Lato(lato).configurazioneMax.connettore = ritornoJointlib.RitornoConnessione
+            ritegnoSelezionato.Lato(lato).configurazioneMax.connettore = ritornoJointlibMax.RitornoConnessione
             ritegnoSelezionato.Lato(lato).configurazioneMax.tassoLavoroTaglioConnettore = jointlibTassoLavoroTaglioMax
             ritegnoSelezionato.Lato(lato).configurazioneMax.tassoLavoroEstrazioneConnettore = jointlibTassoLavoroEstrazione
             ritegnoSelezionato.Lato(lato).configurazioneMax.tassoLavoroCongiuntoConnettore = jointlibtassoLavoroCongiuntoMax
