@@ -387,7 +387,7 @@ Partial Public Class RitegniExc
                         Case "y"
                             .tmpazioniPossibili(ilato) = TipoAzioniPossibili.Fy
                         Case "z"
-                            .tmpazioniPossibili(ilato) = TipoAzioniPossibili.Fyz
+                            .tmpazioniPossibili(ilato) = TipoAzioniPossibili.Fz
                         Case "xy"
                             .tmpazioniPossibili(ilato) = TipoAzioniPossibili.Fxy
                         Case "xz"
