@@ -280,8 +280,9 @@ Public Class Scrivi_su_bmp
         ' under the frame, so the image must be drawn after this call.
         dispositivo.FillRectangle(Brushes.LightGray, rect.Left + 10, rect.Top + 10, rect.Width, rect.Height)
         dispositivo.FillRectangle(Brushes.White, rect)
-        Dim shadowPen = New Pen(Color.Gray, 1)
-        dispositivo.DrawRectangle(shadowPen, rect)
+        Using shadowPen = New Pen(Color.Gray, 1)
+            dispositivo.DrawRectangle(shadowPen, rect)
+        End Using
     End Sub
 
     Sub riquadra_documento(ByVal TipoColore As colore)
@@ -318,7 +319,7 @@ Public Class Scrivi_su_bmp
             Case colore.verde
                 coloreLinea = Pens.Green
         End Select
-        dispositivo.DrawLine(coloreLinea, X0, ya, X0 + width_, ya)
+        dispositivo.DrawLine(coloreLinea, X0, ya, X0 + l_doc, ya)
     End Sub
 
     Sub scrive_stringa(ByVal Stringa As String, ByVal TipoFont As stile, ByVal TipoColore As colore, Optional ByVal x As Short = 0, Optional ByVal No_righe As Single = 0)
@@ -441,7 +442,7 @@ Public Class Scrivi_su_bmp
 
 
 
-        X_prog = xCommento + dispositivo.MeasureString(Stringa, font).Width
+        X_prog = xCommento + lunghezzaCommento + lunghezzaSimbolo + lunghezzaSeparatore + dispositivo.MeasureString(separatore, font).Width
 
     End Sub
 
@@ -559,8 +560,8 @@ Public Class Scrivi_su_bmp
         Dim xx As Short = X0 + x
 
         Dim rec As New Rectangle(xx, Y_prog, Lung_c, dh)
-        dispositivo.DrawRectangle(coloreRettangolo, rec)
         dispositivo.FillRectangle(coloreFondo, rec)
+        dispositivo.DrawRectangle(coloreRettangolo, rec)
 
         dispositivo.DrawString(Stringa, TipoFont, coloreStringa, xx, Y_prog + deltaHeigthRectangle / 2)
 
@@ -633,6 +634,9 @@ Public Class Scrivi_su_bmp
         Dim lunghezza As Short = str_su.Length - 1
         If str_giu.Length > lunghezza Then lunghezza = str_giu.Length - 1
         If str_centro.Length > lunghezza Then lunghezza = str_centro.Length - 1
+        ReDim Preserve str_su(lunghezza)
+        ReDim Preserve str_centro(lunghezza)
+        ReDim Preserve str_giu(lunghezza)
 
         Dim num_righe As Short
         Dim xx, yy As Short
@@ -673,12 +677,12 @@ Public Class Scrivi_su_bmp
                 ' Numerator and denominator are each centered over the wider of the two. The
                 ' column then advances by that width plus 3 px.
                 xx = XX0 + (maxL - lung_su) / 2
-                dispositivo.DrawString(str_su(num_righe), font, Brushes.Black, xx, yy)
+                dispositivo.DrawString(str_su(num_righe), font, coloreCarattere, xx, yy)
 
                 yy = Y_prog + dh / 2
-                dispositivo.DrawLine(Pens.Black, XX0, yy, XX0 + maxL, yy)
+                dispositivo.DrawLine(coloreLinea, XX0, yy, XX0 + maxL, yy)
                 xx = XX0 + (maxL - lung_giu) / 2
-                dispositivo.DrawString(str_giu(num_righe), font, Brushes.Black, xx, yy)
+                dispositivo.DrawString(str_giu(num_righe), font, coloreCarattere, xx, yy)
                 XX0 += maxL + distanza
             Else
                 If str_centro(num_righe) = "(" Then
@@ -698,13 +702,13 @@ Public Class Scrivi_su_bmp
                     misura_font = dispositivo.MeasureString(str_centro(num_righe), font)
                     lung_su = misura_font.Width
                     yy = Y_prog - dh / 2
-                    dispositivo.DrawString(str_centro(num_righe), font, Brushes.Black, XX0, yy)
+                    dispositivo.DrawString(str_centro(num_righe), font, coloreCarattere, XX0, yy)
                     XX0 += lung_su + distanza
                 Else
                     misura_font = dispositivo.MeasureString(str_centro(num_righe), font)
                     lung_su = misura_font.Width
                     yy = Y_prog
-                    dispositivo.DrawString(str_centro(num_righe), font, Brushes.Black, XX0, yy)
+                    dispositivo.DrawString(str_centro(num_righe), font, coloreCarattere, XX0, yy)
                     XX0 += lung_su + distanza
                 End If
             End If
@@ -874,6 +878,10 @@ Public Class Scrivi_su_bmp
         salvaImmagine(LayoutFile, outDirectory & nomeFileOutput & ".jpg")
         LayoutFile.Dispose()
         dispositivo.Dispose()
+        PF_titolo.Dispose()
+        PF_paragrafo.Dispose()
+        PF_sottoparagrafo.Dispose()
+        PF_descrizione.Dispose()
     End Sub
 
 End Class
