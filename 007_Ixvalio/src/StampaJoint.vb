@@ -53,9 +53,9 @@ Module StampaJoint
                 GestioneOpzioniJoint.opzioniJoint.Telefono,
                 GestioneOpzioniJoint.opzioniJoint.IndirizzoEM)
 
-        ' A bare Catch takes every exception from here to End Try, including a missing drawing or
-        ' a Nothing result array. The report stops where it failed, and the pages already composed
-        ' are still counted, closed and returned.
+        ' The Catch takes every exception from here to End Try, including a missing drawing or
+        ' a Nothing result array. The report stops where it failed, the error is shown to the
+        ' user, and the pages already composed are still counted, closed and returned.
         Try
 
             With Dichiarazioni.ConnessioneGenerale
@@ -514,8 +514,9 @@ Module StampaJoint
 
             End With
 
-        Catch
+        Catch ex As Exception
             'errore come hai potuto insidiare le porte del calcolo?
+            MsgBox("Errore nella composizione della relazione: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The page count is read and stored in temp_calcolo before chiudi is called. The Int16
@@ -777,8 +778,9 @@ Module StampaJoint
 
             End With
 
-        Catch
+        Catch ex As Exception
             'errore come hai potuto insidiare le porte del calcolo?
+            MsgBox("Errore nella composizione della relazione: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The page count is taken before chiudi, stored in temp_calcolo and returned.
@@ -949,6 +951,7 @@ Module StampaJoint
                     strInput = "Numero chiodi Anker in orizzontale" & "|" & "ncc" & "|" & "=" & "|" & Format(.ncC, "0")
                     cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
                     strInput = "Distanza chiodi in orizzontale" & "|" & "icc" & "|" & "=" & "|" & Format(.dcC, "0") & " mm"
+                    cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
                 End If
                 strInput = "Tipo perni " & "|" & "" & "|" & "=" & "|" & "Perni trafilati in acciaio Ø" & Format(.dP, "0.0") & "x" & Format(.lP, "0") & " mm"
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 2)
@@ -959,6 +962,7 @@ Module StampaJoint
                 strInput = "Numero perni in orizzontale" & "|" & "ncp" & "|" & "=" & "|" & Format(.ncP, "0")
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
                 strInput = "Distanza perni in orizzontale" & "|" & "icp" & "|" & "=" & "|" & Format(.dcP, "0") & " mm"
+                cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
                 strInput = "Distanza prima fila perni da testa" & "|" & "dtp" & "|" & "=" & "|" & Format(.d1fP, "0") & " mm"
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
 
@@ -1030,8 +1034,9 @@ Module StampaJoint
 
             End With
 
-        Catch
+        Catch ex As Exception
             'errore come hai potuto insidiare le porte del calcolo?
+            MsgBox("Errore nella composizione della relazione: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The page count is read before chiudi and returned as Int16.
@@ -1400,8 +1405,9 @@ Module StampaJoint
 
             End With
 
-        Catch
+        Catch ex As Exception
             'errore come hai potuto insidiare le porte del calcolo?
+            MsgBox("Errore nella composizione della relazione: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The page count is taken before chiudi and returned.
@@ -1425,6 +1431,7 @@ Module StampaJoint
         ' function catches it.
         fileImage = immagineDaFile(Dir_relazioneJoint & "Melmeno pagina.bmp")
         cls_bmp.disegna_immagineSfondo(fileImage)
+        fileImage.Dispose()
 
         ' With the project data excluded, no text is written and y is simply fixed at 220. The
         ' normal path starts at 200 and moves down with each row.
@@ -1724,8 +1731,9 @@ Module StampaJoint
 
             End With
 
-        Catch
+        Catch ex As Exception
             'errore come hai potuto insidiare le porte del calcolo?
+            MsgBox("Errore nella composizione della relazione: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The page count is taken before chiudi and returned.
@@ -1861,14 +1869,14 @@ Module StampaJoint
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
                 ' 0.001F * 0.001F is the same 1e-6 scale used for moments elsewhere. For example,
                 ' 2000000 prints as 2.00.
-                strInput = "Momento di progetto Montante" & "|" & "Mm" & "|" & "=" & "|" & Format(.GMomentoP * 0.001F * 0.001F, "0.00") & " KN"
+                strInput = "Momento di progetto Montante" & "|" & "Mm" & "|" & "=" & "|" & Format(.GMomentoP * 0.001F * 0.001F, "0.00") & " KNm"
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
 
                 strInput = "Forza di taglio di progetto trave falda" & "|" & "Tt" & "|" & "=" & "|" & Format(.GTaglioT * 0.001F, "0.00") & " KN"
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
                 strInput = "Sforzo normale di progetto trave falda" & "|" & "Nt" & "|" & "=" & "|" & Format(.GsforzoNormaleT * 0.001F, "0.00") & " KN"
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
-                strInput = "Momento di progetto trave falda" & "|" & "Mt" & "|" & "=" & "|" & Format(.GMomentoT * 0.001F * 0.001F, "0.00") & " KN"
+                strInput = "Momento di progetto trave falda" & "|" & "Mt" & "|" & "=" & "|" & Format(.GMomentoT * 0.001F * 0.001F, "0.00") & " KNm"
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
 
 
@@ -1960,8 +1968,9 @@ Module StampaJoint
 
             End With
 
-        Catch
+        Catch ex As Exception
             'errore come hai potuto insidiare le porte del calcolo?
+            MsgBox("Errore nella composizione della relazione: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The page count is read before chiudi and returned.
@@ -2262,8 +2271,9 @@ Module StampaJoint
 
             End With
 
-        Catch
+        Catch ex As Exception
             'errore come hai potuto insidiare le porte del calcolo?
+            MsgBox("Errore nella composizione della relazione: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The page count is taken before chiudi and returned.
@@ -2462,8 +2472,9 @@ Module StampaJoint
                 Next
             End With
 
-        Catch
+        Catch ex As Exception
             'errore come hai potuto insidiare le porte del calcolo?
+            MsgBox("Errore nella composizione della relazione: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The page count is read before chiudi and returned.
@@ -2543,6 +2554,9 @@ Module StampaJoint
 
                 offimage = 150
                 cls_bmp.disegna_immagine(img, 2000, offimage + startHeightImage1, 1.0, , , 920, 540)
+                img.Dispose()
+                If fileBitmapTipoCoda IsNot Nothing Then fileBitmapTipoCoda.Dispose()
+                If fileBitmap IsNot Nothing Then fileBitmap.Dispose()
                 ' col_note 2000 places the norm line in the column under the verification-planes
                 ' picture.
                 col_note = 2000
@@ -2577,6 +2591,7 @@ Module StampaJoint
                 strInput = "Coefficente sicurezza connessione legno principale" & "|" & "ϒMl,p" & "|" & "=" & "|" & Format(.yMlegnoMatPrinc, "0.00")
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
                 strInput = "Coefficente sicurezza connessione legno secondaria" & "|" & "ϒMl,s" & "|" & "=" & "|" & Format(.yMlegnoMatSec, "0.00")
+                cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
 
                 offimage = 20
                 cls_bmp.y = cls_bmp.y + offimage
@@ -2717,8 +2732,9 @@ Module StampaJoint
 
             End With
 
-        Catch
+        Catch ex As Exception
             'errore come hai potuto insidiare le porte del calcolo?
+            MsgBox("Errore nella composizione della relazione: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The page count is taken before chiudi and returned.
