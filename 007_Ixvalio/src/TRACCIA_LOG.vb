@@ -22,9 +22,9 @@ Public Class Traccia_log
             Exit Sub
         End If
         Dim t As New tracciamento
-        ' Today carries only the date with time 00:00:00, so every entry from one day shows the
-        ' same stamp.
-        t.data = Today
+        ' Now carries the date and the time of day, so entries within one day can be told
+        ' apart.
+        t.data = Now
         t.azione = azione
         Dim stringa = "|" & t.data.ToString() & "[" & versioneSoftware & "]: fase " & fase & "-> " & t.azione
         'scrittura dati su file di testo
