@@ -435,7 +435,7 @@ Partial Module ModCalc
 
                     If conn.ttEstr > 0 Then
                         Dim Fa_head_k As Double
-                        Fa_head_k = 0.52 * conn.dFiletto ^ -0.5 * caratteristica_partetennuta ^ 0.8
+                        Fa_head_k = 0.52 * conn.dFiletto ^ -0.5 * caratteristica_partetennuta ^ 0.8 * conn.ttEstr ^ -0.1
 
                         kd_head = Math.Min(conn.dFiletto / 8, 1.0!)
                         fa_head = conn.nefe * Fa_head_k * conn.dFiletto * conn.ttEstr * kd_head / (Math.Sin(conn.a3) ^ 2 + 1.2 * Math.Cos(conn.a3) ^ 2)
