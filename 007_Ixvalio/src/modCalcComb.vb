@@ -14,7 +14,7 @@ Module modCalcComb
     Private t As Long
 
     Public Function CombinazioniS_RR(ByVal N As Long, ByVal K As Long, _
-                ByVal CombiS() As Long, ByRef NR As Long, ByRef Ultima As Boolean) As Boolean
+                ByRef CombiS() As Long, ByRef NR As Long, ByRef Ultima As Boolean) As Boolean
         ' Esegue il calcolo delle combinazioni di n oggetti di classe k
         ' N oggetti
         ' K classe
@@ -34,6 +34,10 @@ Module modCalcComb
             'Prima volta
             NR = 1
             r = Cnk(N, K)
+            If r = 0 Then
+                NR = 0
+                Exit Function
+            End If
             ReDim CombiS(K)
             'Inizializza il primo elemento di CombiS
             For j = 1 To K
@@ -301,7 +305,7 @@ RiprendiDisS:
     ''' fastest digit. Example: N=2, K=2 gives (1,1), (2,1), (1,2), (2,2).
     ''' </summary>
     Public Function PermutazioniR_RR(ByVal N As Long, ByVal K As Long, _
-        ByVal PermuR() As Long, ByRef NR As Long, ByRef Ultima As Boolean) As Boolean
+        ByRef PermuR() As Long, ByRef NR As Long, ByRef Ultima As Boolean) As Boolean
         'Esegue il calcolo delle permutazioni RIPETUTE
         '
         'INGRESSO              USCITA
@@ -318,6 +322,10 @@ RiprendiDisS:
             'prima volta che chiamo la funzione
             NR = 1
             t = Vnk(N, K)
+            If t = 0 Then
+                NR = 0
+                Exit Function
+            End If
             'Inizializza il primo elemento di PermuR
             ReDim PermuR(K)
             For J = 1 To K
@@ -487,7 +495,7 @@ RiprendiDnk:
     End Function
 
     Public Sub comb(ByVal a, ByVal b)
-        Dim lunghezza As Short
+        Dim lunghezza As Short = Len(a) + Len(b)
         If Len(a) = lunghezza Then
             Debug.Print(a)
         End If
