@@ -219,7 +219,7 @@ Public Class Solutore
                         Else
                             c = Vettore_codici(a) - 1
                             d = Vettore_codici(b) - 1
-                            Matrice_rigidezza_sistema(c, d) += Matrice_rigidezza_elemento(a, b)
+                            If c <= d Then Matrice_rigidezza_sistema(c, d) += Matrice_rigidezza_elemento(a, b) Else Matrice_rigidezza_sistema(d, c) += Matrice_rigidezza_elemento(a, b)
                         End If
                     Next b
                 End If
@@ -252,6 +252,7 @@ Public Class Solutore
             n1 = carichi_asta(Z).nodo_ini
             n2 = carichi_asta(Z).nodo_fin
             'trovo l'asta soggetta al carico
+            N_c = 0
             For cont As Int16 = 1 To N_aste
                 If aste(cont).nodo_ini = n1 Then
                     If aste(cont).nodo_fin = n2 Then
@@ -259,6 +260,7 @@ Public Class Solutore
                     End If
                 End If
             Next
+            If N_c = 0 Then Continue For
             s = carichi_asta(Z).entità
             L = aste(N_c).L
             lj = L - D1
@@ -658,8 +660,8 @@ Public Class Solutore
             For j As Int16 = i + 1 To colonne
                 compl = compl + matrice(riga, j) * ictot(j)
             Next
-            ictot(riga) = termini_noti(fz(riga)) - compl
-            risolve_matrice.x(riga) = CDbl(ictot(riga))
+            ictot(i) = termini_noti(riga) - compl
+            risolve_matrice.x(i) = CDbl(ictot(i))
         Next
     End Function
 
