@@ -198,6 +198,7 @@ Public Class CataloghiAngolari
     Public AngolareCorrente As DatiAngolareCorrente
 
     Private DirCataloghi As String
+    Private catalogoCaricato_ As Boolean
     Public nomeIndice As String = "IndiceAngolari.Viv"
 
     Public Sub New(DirC As String)
@@ -216,10 +217,10 @@ Public Class CataloghiAngolari
 
     Public Sub caricaIndice()
         Try
-            Dim fs As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
-            Dim formatter As New BinaryFormatter
-            IndiceCataloghi = formatter.Deserialize(fs)
-            fs.Close()
+            Using fs As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
+                Dim formatter As New BinaryFormatter
+                IndiceCataloghi = formatter.Deserialize(fs)
+            End Using
         Catch
         End Try
     End Sub
@@ -229,10 +230,15 @@ Public Class CataloghiAngolari
             Return indexCatalogoCorrente_
         End Get
         Set(ByVal value As Single)
+            Dim indicePrecedente = indexCatalogoCorrente_
             indexCatalogoCorrente_ = value
 
             Dim nomeFileCatalogo As String = IndiceCataloghi.NomiFileCat(indexCatalogoCorrente_)
             caricaCataloghi(nomeFileCatalogo)
+            If Not catalogoCaricato_ Then
+                indexCatalogoCorrente_ = indicePrecedente
+                Exit Property
+            End If
             ' carica i dati dei riferimenti debole ad alcune informazioni
             With AngolareCorrente
                 .azienda = ArchivioCatalogi.azienda
@@ -244,12 +250,13 @@ Public Class CataloghiAngolari
     End Property
 
     Public Sub caricaCataloghi(ByVal nomeFileCatalogo As String)
-        Dim fs As FileStream
+        catalogoCaricato_ = False
         Try
-            fs = New FileStream(DirCataloghi & nomeFileCatalogo, FileMode.Open, FileAccess.Read)
-            Dim formatter As New BinaryFormatter
-            ArchivioCatalogi = formatter.Deserialize(fs)
-            fs.Close()
+            Using fs As New FileStream(DirCataloghi & nomeFileCatalogo, FileMode.Open, FileAccess.Read)
+                Dim formatter As New BinaryFormatter
+                ArchivioCatalogi = formatter.Deserialize(fs)
+            End Using
+            catalogoCaricato_ = True
 
         Catch
             MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -13,6 +13,7 @@ Public Class CataloghiAngolariSchede
     Public AngolareCorrente As DatiAngolareCorrente
     Public selezionatoAngolare, selezionatoConnL1, selezionatoConnL2 As Boolean
     Private DirCataloghi As String
+    <NonSerialized()> Private catalogoCaricato_ As Boolean
     Public nomeIndice As String = "IndiceAngolariSchede.Viv"
 
     Sub New(DirC As String)
@@ -47,10 +48,10 @@ Public Class CataloghiAngolariSchede
 
     Public Sub caricaIndice()
         Try
-            Dim fs As New FileStream(DirCataloghi + nomeIndice, FileMode.Open)
-            Dim f As New BinaryFormatter
-            Me.IndiceCataloghi = f.Deserialize(fs)
-            fs.Close()
+            Using fs As New FileStream(DirCataloghi + nomeIndice, FileMode.Open)
+                Dim f As New BinaryFormatter
+                Me.IndiceCataloghi = f.Deserialize(fs)
+            End Using
         Catch
         End Try
 
@@ -62,9 +63,14 @@ Public Class CataloghiAngolariSchede
             Return indexCatalogoCorrente_
         End Get
         Set(value As Int16)
+            Dim indicePrecedente = indexCatalogoCorrente_
             indexCatalogoCorrente_ = value
             Dim fileCatalogo = IndiceCataloghi.NomiFileCat(indexCatalogoCorrente_)
             caricaCataloghi(fileCatalogo)
+            If Not catalogoCaricato_ Then
+                indexCatalogoCorrente_ = indicePrecedente
+                Exit Property
+            End If
             With AngolareCorrente
                 .azienda = ArchivioCatalogi.azienda
                 .versione = ArchivioCatalogi.versione
@@ -210,12 +216,13 @@ Public Class CataloghiAngolariSchede
     End Property
 
     Public Sub caricaCataloghi(nomeFileCatalogo As String)
-
+        catalogoCaricato_ = False
         Try
-            Dim fs As New FileStream(DirCataloghi + nomeFileCatalogo, FileMode.Open)
-            Dim f As New BinaryFormatter
-            Me.ArchivioCatalogi = f.Deserialize(fs)
-            fs.Close()
+            Using fs As New FileStream(DirCataloghi + nomeFileCatalogo, FileMode.Open)
+                Dim f As New BinaryFormatter
+                Me.ArchivioCatalogi = f.Deserialize(fs)
+            End Using
+            catalogoCaricato_ = True
         Catch
             MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
