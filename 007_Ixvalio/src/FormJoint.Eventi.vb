@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Gestori degli input delle schede di calcolo. Ogni casella, scelta o combo di una scheda rilancia
-''' il controllo e calcolo della sua scheda, come fanno i gestori di FormJoint.2.vb, dopo aver
+''' il controllo e calcolo della sua scheda, come fanno i gestori di FormJoint.Gestori.vb, dopo aver
 ''' aggiornato le variabili che solo queste scelte impostano (acciai, contrasto, tipo di giunto
 ''' legno-legno).
 ''' </summary>
@@ -97,7 +97,7 @@ Partial Public Class FormJoint
 
     ''' <summary>
     ''' Scheda 2, giunto a momento: legni, acciai di connettori e anima, coefficienti kcrit (le
-    ''' altre caselle hanno già il loro gestore in FormJoint.2.vb).
+    ''' altre caselle hanno già il loro gestore in FormJoint.Gestori.vb).
     ''' </summary>
     Private Sub InputGiunto_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
         txt_GKcritC.TextChanged, txt_GKcritM.TextChanged, txt_GKcritC1.TextChanged, txt_GKcritM1.TextChanged, cmb_G2Slegno.SelectedIndexChanged, _
