@@ -1304,30 +1304,30 @@
                 Wy_ = 2 * b_ * h_ ^ 2 / 6
                 ro_y_ = (Jy_ / Area_) ^ 0.5
 
-                Dim kxrerg As Single
+                Dim k_1 As Single
                 Dim rapp As Single = h_ / b
                 If rapp >= 0 And rapp <= 1 Then
-                    kxrerg = 0.141
+                    k_1 = 0.141
                 ElseIf rapp >= 1 And rapp <= 1.2 Then
-                    kxrerg = 0.166
+                    k_1 = 0.166
                 ElseIf rapp >= 1.2 And rapp <= 1.5 Then
-                    kxrerg = 0.196
+                    k_1 = 0.196
                 ElseIf rapp >= 1.5 And rapp <= 2 Then
-                    kxrerg = 0.229
+                    k_1 = 0.229
                 ElseIf rapp >= 2 And rapp <= 2.5 Then
-                    kxrerg = 0.249
+                    k_1 = 0.249
                 ElseIf rapp >= 2.5 And rapp <= 3 Then
-                    kxrerg = 0.263
+                    k_1 = 0.263
                 ElseIf rapp >= 3 And rapp <= 5 Then
-                    kxrerg = 0.291
+                    k_1 = 0.291
                 ElseIf rapp >= 5 And rapp <= 10 Then
-                    kxrerg = 0.312
+                    k_1 = 0.312
                 Else
-                    kxrerg = 0.333
+                    k_1 = 0.333
                 End If
 
                 ' Jt_ is the sum of the torsion constants of the two separate chords.
-                Jt_ = 2 * kxrerg * h_ * b_ ^ 3
+                Jt_ = 2 * k_1 * h_ * b_ ^ 3
                 rapportoLuci = ical_t / iirr_t
 
             End If
@@ -1392,28 +1392,28 @@
                 Jy_ = 2 * b_ * h_ ^ 3 / 12
                 Wz_ = Jz_ / (b_ + dist / 2)
                 Wy_ = 2 * b_ * h_ ^ 2 / 6
-                Dim kxrerg As Single
+                Dim k_1 As Single
                 Dim rapp As Single = h_ / b
                 If rapp >= 0 And rapp <= 1 Then
-                    kxrerg = 0.141
+                    k_1 = 0.141
                 ElseIf rapp >= 1 And rapp <= 1.2 Then
-                    kxrerg = 0.166
+                    k_1 = 0.166
                 ElseIf rapp >= 1.2 And rapp <= 1.5 Then
-                    kxrerg = 0.196
+                    k_1 = 0.196
                 ElseIf rapp >= 1.5 And rapp <= 2 Then
-                    kxrerg = 0.229
+                    k_1 = 0.229
                 ElseIf rapp >= 2 And rapp <= 2.5 Then
-                    kxrerg = 0.249
+                    k_1 = 0.249
                 ElseIf rapp >= 2.5 And rapp <= 3 Then
-                    kxrerg = 0.263
+                    k_1 = 0.263
                 ElseIf rapp >= 3 And rapp <= 5 Then
-                    kxrerg = 0.291
+                    k_1 = 0.291
                 ElseIf rapp >= 5 And rapp <= 10 Then
-                    kxrerg = 0.312
+                    k_1 = 0.312
                 Else
-                    kxrerg = 0.333
+                    k_1 = 0.333
                 End If
-                Jt_ = 2 * kxrerg * h_ * b_ ^ 3
+                Jt_ = 2 * k_1 * h_ * b_ ^ 3
 
                 i0 = (inerziaSingola / areaSingola) ^ 0.5
                 ialb_t = (Jz_ / Area_) ^ 0.5
@@ -1498,29 +1498,29 @@
                 d_y_id = Math.Abs(ystar - (h_inf + b_des + h_sup / 2))
                 Jy_ = i_cxss + a_inf * d_y_si ^ 2 + a_des * d_y_ss ^ 2 + a_sup * d_y_id ^ 2
 
-                Dim kxrerg As Single
+                Dim k_1 As Single
                 Dim rapp As Single = h_ / b
                 If rapp >= 0 And rapp <= 1 Then
-                    kxrerg = 0.141
+                    k_1 = 0.141
                 ElseIf rapp >= 1 And rapp <= 1.2 Then
-                    kxrerg = 0.166
+                    k_1 = 0.166
                 ElseIf rapp >= 1.2 And rapp <= 1.5 Then
-                    kxrerg = 0.196
+                    k_1 = 0.196
                 ElseIf rapp >= 1.5 And rapp <= 2 Then
-                    kxrerg = 0.229
+                    k_1 = 0.229
                 ElseIf rapp >= 2 And rapp <= 2.5 Then
-                    kxrerg = 0.249
+                    k_1 = 0.249
                 ElseIf rapp >= 2.5 And rapp <= 3 Then
-                    kxrerg = 0.263
+                    k_1 = 0.263
                 ElseIf rapp >= 3 And rapp <= 5 Then
-                    kxrerg = 0.291
+                    k_1 = 0.291
                 ElseIf rapp >= 5 And rapp <= 10 Then
-                    kxrerg = 0.312
+                    k_1 = 0.312
                 Else
-                    kxrerg = 0.333
+                    k_1 = 0.333
                 End If
 
-                Jt_ = kxrerg * h_ * b_ ^ 3
+                Jt_ = k_1 * h_ * b_ ^ 3
                 Wz_ = Jz_ / Math.Max(xstar, b_ - xstar)
                 Wy_ = Jy_ / Math.Max(ystar, h_inf + b_des + h_sup - ystar)
                 ro_y_ = (Jy_ / Area_) ^ 0.5
@@ -1600,14 +1600,14 @@
                 Stop
         End Select
         Dim Mi As Single
-        Dim GammaCon, BotBot As Single
+        Dim GammaCon, Jcon As Single
 
         ' kht reduces the stiffness when an interlayer of thickness hTav_ is present, using the
         ' steel/timber modulus ratio and dCon_, which calcola_sezione sets equal to dcon. With
         ' hTav_ = 0, kht = 3/((-1)^3 + 4) = 1.
         Mi = 16.86 * (S.E / LL_.E0mean) ^ (1 / 3)
-        BotBot = Math.PI * dCon_ ^ 4 / 64
-        GammaCon = (LL_.E0mean / (4 * Mi * S.E * BotBot)) ^ 0.25
+        Jcon = Math.PI * dCon_ ^ 4 / 64
+        GammaCon = (LL_.E0mean / (4 * Mi * S.E * Jcon)) ^ 0.25
         kht_ = 3 * ((GammaCon * hTav_ - 1) ^ 3 + 4) ^ -1
         ' The base Kser_ must be computed before this line. It is doubled and reduced by kht, and
         ' Ku_ is then derived from the reduced value.
@@ -1786,28 +1786,28 @@
                 Jy_ = b_ * h_ ^ 3 / 12 - Is1Y - Is2Y - Is3Y - Is4Y
                 Wz_ = Jz_ / Math.Max(yg_, b - yg_)
                 Wy_ = Jy_ / Math.Max(zg_, h - zg_)
-                Dim kxrerg As Single
+                Dim k_1 As Single
                 Dim rapp As Single = h_ / b
                 If rapp >= 0 And rapp <= 1 Then
-                    kxrerg = 0.141
+                    k_1 = 0.141
                 ElseIf rapp >= 1 And rapp <= 1.2 Then
-                    kxrerg = 0.166
+                    k_1 = 0.166
                 ElseIf rapp >= 1.2 And rapp <= 1.5 Then
-                    kxrerg = 0.196
+                    k_1 = 0.196
                 ElseIf rapp >= 1.5 And rapp <= 2 Then
-                    kxrerg = 0.229
+                    k_1 = 0.229
                 ElseIf rapp >= 2 And rapp <= 2.5 Then
-                    kxrerg = 0.249
+                    k_1 = 0.249
                 ElseIf rapp >= 2.5 And rapp <= 3 Then
-                    kxrerg = 0.263
+                    k_1 = 0.263
                 ElseIf rapp >= 3 And rapp <= 5 Then
-                    kxrerg = 0.291
+                    k_1 = 0.291
                 ElseIf rapp >= 5 And rapp <= 10 Then
-                    kxrerg = 0.312
+                    k_1 = 0.312
                 Else
-                    kxrerg = 0.333
+                    k_1 = 0.333
                 End If
-                Jt_ = kxrerg * h_ * b_ ^ 3
+                Jt_ = k_1 * h_ * b_ ^ 3
                 ro_y_ = (Jy_ / Area_) ^ 0.5
                 ro_z_ = (Jz_ / Area_) ^ 0.5
 
@@ -1890,29 +1890,29 @@
                 d_y_id = Math.Abs(ystar - (h_inf + b_des + h_sup / 2))
                 Jy_ = i_cxss + a_inf * d_y_si ^ 2 + a_des * d_y_ss ^ 2 + a_sup * d_y_id ^ 2
 
-                Dim kxrerg As Single
+                Dim k_1 As Single
                 Dim rapp As Single = h_ / b
                 If rapp >= 0 And rapp <= 1 Then
-                    kxrerg = 0.141
+                    k_1 = 0.141
                 ElseIf rapp >= 1 And rapp <= 1.2 Then
-                    kxrerg = 0.166
+                    k_1 = 0.166
                 ElseIf rapp >= 1.2 And rapp <= 1.5 Then
-                    kxrerg = 0.196
+                    k_1 = 0.196
                 ElseIf rapp >= 1.5 And rapp <= 2 Then
-                    kxrerg = 0.229
+                    k_1 = 0.229
                 ElseIf rapp >= 2 And rapp <= 2.5 Then
-                    kxrerg = 0.249
+                    k_1 = 0.249
                 ElseIf rapp >= 2.5 And rapp <= 3 Then
-                    kxrerg = 0.263
+                    k_1 = 0.263
                 ElseIf rapp >= 3 And rapp <= 5 Then
-                    kxrerg = 0.291
+                    k_1 = 0.291
                 ElseIf rapp >= 5 And rapp <= 10 Then
-                    kxrerg = 0.312
+                    k_1 = 0.312
                 Else
-                    kxrerg = 0.333
+                    k_1 = 0.333
                 End If
 
-                Jt_ = kxrerg * h_ * b_ ^ 3
+                Jt_ = k_1 * h_ * b_ ^ 3
                 Wz_ = Jz_ / Math.Max(xstar, b_ - xstar)
                 Wy_ = Jy_ / Math.Max(ystar, h_inf + b_des + h_sup - ystar)
                 ro_y_ = (Jy_ / Area_) ^ 0.5

@@ -198,8 +198,8 @@
         h_ = passa_alt
         ' d_ must be set before the lines below, which read it through the dist property.
         d_ = passa_dist
-        Dim rama_ = passa_ical
-        Dim fiammafia_ = passa_iirr
+        Dim ical_ = passa_ical
+        Dim iirr_ = passa_iirr
         Dim cala_ = passa_cala
 
         '       - dichiarazione variabili interne
@@ -246,7 +246,7 @@
 
         ro_yy = Math.Sqrt(J1 / msxc)
         ro_zz = Math.Sqrt(Jz_ / Area_)
-        eta = rama_ / fiammafia_
+        eta = ical_ / iirr_
         ' Reduced radius. With cala_ = 0 it equals ro_zz, and any positive cala_ term makes it
         ' smaller.
         ro_z_ = (1 / Math.Sqrt(((1 / ro_zz) ^ 2) + cala_ * (eta / ro_yy) ^ 2))
