@@ -1545,37 +1545,37 @@ Module A7_Joint_GiuntoAginocchio
     ''' by the shared geometry routine.
     ''' </summary>
     Public Function geometriaConnettoriGINOCCHIO(ByVal tipo As tipoFerramenta, ByVal d As Single, ByVal nf As Short, ByVal intf As Single, ByVal nc As Short, ByVal intc As Single, ByVal dbordoInf As Single, ByVal dbordoSup As Single, ByVal dtesta As Single) As InputGiuntoGinocchio
-        Dim giuntoGiao As New InputGiuntoGinocchio
+        Dim giunto As New InputGiuntoGinocchio
         ' INPUT: nf,nc numero file e colonne
         '        interfil,intecol interfili, intercolonne
         '        dbordoInf,dbordoSup : distanza dal bordo del piu in basso e piu in alto
         '        dtesta : distanza dalla testa
-        giuntoGiao.tipoConnettore = tipoFerramenta.spinottoAutoforante
+        giunto.tipoConnettore = tipoFerramenta.spinottoAutoforante
         Dim indice As Short = 0
         ' Arrays are 1-based, so slot 0 is left empty and numero equals nf*nc.
-        giuntoGiao.geometriaConnessioni.numero = nf * nc
-        ReDim giuntoGiao.geometriaConnessioni.connettore(giuntoGiao.geometriaConnessioni.numero)
+        giunto.geometriaConnessioni.numero = nf * nc
+        ReDim giunto.geometriaConnessioni.connettore(giunto.geometriaConnessioni.numero)
         For ind1 As Integer = 1 To nf
 
             For ind2 As Integer = 1 To nc
                 indice = indice + 1
-                giuntoGiao.geometriaConnessioni.connettore(indice).numero = indice
-                giuntoGiao.geometriaConnessioni.connettore(indice).xy.Y = intf * (ind1 - 1)
-                giuntoGiao.geometriaConnessioni.connettore(indice).xy.X = intc * (ind2 - 1)
+                giunto.geometriaConnessioni.connettore(indice).numero = indice
+                giunto.geometriaConnessioni.connettore(indice).xy.Y = intf * (ind1 - 1)
+                giunto.geometriaConnessioni.connettore(indice).xy.X = intc * (ind2 - 1)
             Next
         Next
-        giuntoGiao.geometriaConnessioni.d = d
-        giuntoGiao.geometriaConnessioni.tipo = giuntoGiao.tipoConnettore
-        giuntoGiao.geometriaConnessioni.dBordoInf = dbordoInf
-        giuntoGiao.geometriaConnessioni.dBordoSup = dbordoSup
-        giuntoGiao.geometriaConnessioni.dTesta = dtesta
-        giuntoGiao.geometriaConnessioni.iFile = intf
-        giuntoGiao.geometriaConnessioni.iColonne = intc
+        giunto.geometriaConnessioni.d = d
+        giunto.geometriaConnessioni.tipo = giunto.tipoConnettore
+        giunto.geometriaConnessioni.dBordoInf = dbordoInf
+        giunto.geometriaConnessioni.dBordoSup = dbordoSup
+        giunto.geometriaConnessioni.dTesta = dtesta
+        giunto.geometriaConnessioni.iFile = intf
+        giunto.geometriaConnessioni.iColonne = intc
         ' Height spanned by the group plus its two edge distances. Example: nf=3, intf=50, edges
         ' 100 and 100 give 300 mm.
         Dim hTrave As Single = (nf - 1) * intf + dbordoInf + dbordoSup
-        giuntoGiao.geometriaConnessioni = Calcoli_geometria_connessioni.definisceCaratteristicheInsiemeConnessione(giuntoGiao.geometriaConnessioni, hTrave)
-        Return giuntoGiao
+        giunto.geometriaConnessioni = Calcoli_geometria_connessioni.definisceCaratteristicheInsiemeConnessione(giunto.geometriaConnessioni, hTrave)
+        Return giunto
     End Function
 
     ''' <summary>
@@ -1583,34 +1583,34 @@ Module A7_Joint_GiuntoAginocchio
     ''' not get the angle-dependent neff adjustment of the self-drilling type.
     ''' </summary>
     Public Function geometriaConnettori_generico(ByVal tipo As tipoFerramenta, ByVal d As Single, ByVal nf As Short, ByVal intf As Single, ByVal nc As Short, ByVal intc As Single, ByVal dbordoInf As Single, ByVal dbordoSup As Single, ByVal dtesta As Single) As Dichiarazioni.GeomConnessioni
-        Dim giuntoGiao As GeomConnessioni
+        Dim geometria As GeomConnessioni
         ' INPUT: nf,nc numero file e colonne
         '        interfil,intecol interfili, intercolonne
         '        dbordoInf,dbordoSup : distanza dal bordo del piu in basso e piu in alto
         '        dtesta : distanza dalla testa
-        giuntoGiao.tipo_ = tipoFerramenta.PernoAcciaio
+        geometria.tipo_ = tipoFerramenta.PernoAcciaio
         Dim indice As Short = 0
-        giuntoGiao.numero = nf * nc
-        ReDim giuntoGiao.connettore(giuntoGiao.numero)
+        geometria.numero = nf * nc
+        ReDim geometria.connettore(geometria.numero)
         For ind1 As Integer = 1 To nf
 
             For ind2 As Integer = 1 To nc
                 indice = indice + 1
-                giuntoGiao.connettore(indice).numero = indice
-                giuntoGiao.connettore(indice).xy.Y = intf * (ind1 - 1)
-                giuntoGiao.connettore(indice).xy.X = intc * (ind2 - 1)
+                geometria.connettore(indice).numero = indice
+                geometria.connettore(indice).xy.Y = intf * (ind1 - 1)
+                geometria.connettore(indice).xy.X = intc * (ind2 - 1)
             Next
         Next
-        giuntoGiao.d = d
-        giuntoGiao.tipo = giuntoGiao.tipo_
-        giuntoGiao.dBordoInf = dbordoInf
-        giuntoGiao.dBordoSup = dbordoSup
-        giuntoGiao.dTesta = dtesta
-        giuntoGiao.iFile = intf
-        giuntoGiao.iColonne = intc
+        geometria.d = d
+        geometria.tipo = geometria.tipo_
+        geometria.dBordoInf = dbordoInf
+        geometria.dBordoSup = dbordoSup
+        geometria.dTesta = dtesta
+        geometria.iFile = intf
+        geometria.iColonne = intc
         Dim hTrave As Single = (nf - 1) * intf + dbordoInf + dbordoSup
-        giuntoGiao = Calcoli_geometria_connessioni.definisceCaratteristicheInsiemeConnessione(giuntoGiao, hTrave)
-        Return giuntoGiao
+        geometria = Calcoli_geometria_connessioni.definisceCaratteristicheInsiemeConnessione(geometria, hTrave)
+        Return geometria
     End Function
 
     ''' <summary>
