@@ -66,8 +66,8 @@ Module A3_Joint_giunto
         Dim combTlgno As Short
         Dim combTAcc As Short
         ' compila receives 4 when a ratio is below 1 and 5 when it is 1 or more.
-        Dim alert As Short = 4
-        Dim nonalert As Short = 5
+        Dim codVerificato As Short = 4
+        Dim codNonVerificato As Short = 5
         Dim CodVerifica As Short
         Dim ErrInGiunto As Boolean = True
 
@@ -452,11 +452,11 @@ Module A3_Joint_giunto
 
             End With
 
-            Dim vrutts As String
+            Dim strElemento As String
 
-            vrutts = RitornoConnessioneGiunto.STRelemento
-            Dim vrutt As String = RitornoConnessioneGiunto.STRupElemento
-            Dim vretemp As String = RitornoConnessioneGiunto.STRsingElemento
+            strElemento = RitornoConnessioneGiunto.STRelemento
+            Dim strUpElemento As String = RitornoConnessioneGiunto.STRupElemento
+            Dim strSingElemento As String = RitornoConnessioneGiunto.STRsingElemento
             Dim Giunto As dati_GIUNTO = GIUNTOglobale      'ELEMENTO RESISTENTE
 
 
@@ -502,23 +502,23 @@ Module A3_Joint_giunto
 
 
             compila(Out, "", "", "", 2, True)
-            compila(Out, "Caratteristiche " & vrutt & ":", "", "", 2, True)
-            compila(Out, "Tipo acciaio " & vrutt, "", Giunto.GFconnessioni.strClasse, 1, False, "")
+            compila(Out, "Caratteristiche " & strUpElemento & ":", "", "", 2, True)
+            compila(Out, "Tipo acciaio " & strUpElemento, "", Giunto.GFconnessioni.strClasse, 1, False, "")
             compila(Out, "Resistenza ultima caratteristica", "fuk", Giunto.GFconnessioni.fuk, 1, False, "N/mm²")
-            compila(Out, "Diametro " & vrutt, "d", Format(Giunto.connessione.d, "0.0"), 1, False, "mm")
+            compila(Out, "Diametro " & strUpElemento, "d", Format(Giunto.connessione.d, "0.0"), 1, False, "mm")
 
             ' Pins report their length, while bolts report their recess depth and washer diameter
             ' instead.
             If ferramentaGiunto = tipoFerramenta.PernoAcciaio Then
-                compila(Out, "Lunghezza " & vrutt, "lh", Format(Giunto.connessione.lh, "0"), 1, False, "mm")
+                compila(Out, "Lunghezza " & strUpElemento, "lh", Format(Giunto.connessione.lh, "0"), 1, False, "mm")
             Else
-                compila(Out, "Incasso " & vrutt, "", Format(Giunto.Glc, "0"), 1, False, "mm")
+                compila(Out, "Incasso " & strUpElemento, "", Format(Giunto.Glc, "0"), 1, False, "mm")
 
-                compila(Out, "Diametro rondella " & vrutt, "", Format(Giunto.Gdr, "0"), 1, False, "mm")
+                compila(Out, "Diametro rondella " & strUpElemento, "", Format(Giunto.Gdr, "0"), 1, False, "mm")
             End If
-            compila(Out, "Lunghezza efficace laterale " & vrutt, "t1", Format(Giunto.connessione.t1, "0"), 1, False, "mm")
+            compila(Out, "Lunghezza efficace laterale " & strUpElemento, "t1", Format(Giunto.connessione.t1, "0"), 1, False, "mm")
 
-            compila(Out, "Geometria " & vrutt & ":", "", "", 2, True)
+            compila(Out, "Geometria " & strUpElemento & ":", "", "", 2, True)
 
             ' Spacings are printed only for a regular grid. For any other layout only the counts
             ' and edge distances are printed.
@@ -563,8 +563,8 @@ Module A3_Joint_giunto
 
             End Select
 
-            compila(Out, "Momento polare " & vrutts, "Jp", Format(GIUNTOglobale.geometriaConnessioni.Jp.JP, "0"), 1, False, "mm²")
-            compila(Out, "Sollecitazioni " & vrutt & ":", "", "", 2, True)
+            compila(Out, "Momento polare " & strElemento, "Jp", Format(GIUNTOglobale.geometriaConnessioni.Jp.JP, "0"), 1, False, "mm²")
+            compila(Out, "Sollecitazioni " & strUpElemento & ":", "", "", 2, True)
             compila(Out, "ELEMENTO PIU' SOLLECITATO: ", "", "", 1, False)
 
             compila(Out, "Distanza dal centro di rotazione", "dG", Format(GIUNTOglobale.geometriaConnessioni.Max_dist, "0"), 1, False, "mm")
@@ -575,12 +575,12 @@ Module A3_Joint_giunto
             ' Max_ang is stored in radians. Example: 0.7854 prints as 45.00.
             compila(Out, "Angolo risultante rispetto alle fibre", "", Format(GIUNTOglobale.geometriaConnessioni.Max_ang * 180 / Math.PI, "0.00"), 1, False, "°")
 
-            compila(Out, "Resistenza caratteristica " & vretemp, "Fc,Rk", Format(GIUNTOglobale.geometriaConnessioni.Max_Frk * 0.001F, "0.00"), 1, True, "KN")
-            compila(Out, "Resistenza di design " & vretemp, "Fc,Rd", Format(GIUNTOglobale.geometriaConnessioni.Max_Frd * 0.001F, "0.00"), 1, True, "KN")
-            compila(Out, "Resistenza di design " & vretemp & " ridotto per nef", "Fc,Rd'", Format(GIUNTOglobale.geometriaConnessioni.Max_Frdeff * 0.001F, "0.00"), 3, True, "KN")
-            If SollecitazioniGiunto.verificaConnettori.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
-            compila(Out, "Verifica " & vrutts, "", Format(GIUNTOglobale.verificaConnettori.valore, "0.00"), CodVerifica, True, SollecitazioniGiunto.verificaConnettori.strVerificato)
-            compila(OutSint, "Verifica " & vrutts, "", Format(GIUNTOglobale.verificaConnettori.valore, "0.00"), CodVerifica, True, SollecitazioniGiunto.verificaConnettori.strVerificato)
+            compila(Out, "Resistenza caratteristica " & strSingElemento, "Fc,Rk", Format(GIUNTOglobale.geometriaConnessioni.Max_Frk * 0.001F, "0.00"), 1, True, "KN")
+            compila(Out, "Resistenza di design " & strSingElemento, "Fc,Rd", Format(GIUNTOglobale.geometriaConnessioni.Max_Frd * 0.001F, "0.00"), 1, True, "KN")
+            compila(Out, "Resistenza di design " & strSingElemento & " ridotto per nef", "Fc,Rd'", Format(GIUNTOglobale.geometriaConnessioni.Max_Frdeff * 0.001F, "0.00"), 3, True, "KN")
+            If SollecitazioniGiunto.verificaConnettori.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
+            compila(Out, "Verifica " & strElemento, "", Format(GIUNTOglobale.verificaConnettori.valore, "0.00"), CodVerifica, True, SollecitazioniGiunto.verificaConnettori.strVerificato)
+            compila(OutSint, "Verifica " & strElemento, "", Format(GIUNTOglobale.verificaConnettori.valore, "0.00"), CodVerifica, True, SollecitazioniGiunto.verificaConnettori.strVerificato)
             compila(Out, "", "", "", 2, True)
             ' This block reports the inner element and the block after it reports the outer one.
             ' TraviTrave reports the inner beam from verTl and verMNl, and the outer beams from
@@ -596,7 +596,7 @@ Module A3_Joint_giunto
                     compila(Out, "Momento resistente depurato da fori", "Wef", Format(Giunto.Wp, "0"), 1, False, "mm³")
                     compila(Out, "Coeff. sicurezza acciaio", "уM", Format(Val(Giunto.yMacciaioColl), "0.00"), 1, False, "")
                     compila(Out, "Coeff. influenza Taglio", "ρ", Format(Giunto.GFanima.ro, "0.00"), 1, False, "")
-                    If Giunto.ver.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                    If Giunto.ver.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                     compila(Out, "Verifica lama interna", "", Format(Giunto.ver.valore, "0.00"), CodVerifica, True, Giunto.ver.strVerificato)
                     compila(OutSint, "Verifica lama interna", "", Format(Giunto.ver.valore, "0.00"), CodVerifica, True, Giunto.ver.strVerificato)
                 Case GiuntiGenerici.TraviTubo
@@ -613,7 +613,7 @@ Module A3_Joint_giunto
                     ' lbl_gammaMa rather than from Giunto.yMacciaioColl.
                     compila(Out, "Coeff. sicurezza acciaio", "уM", Format(Val(scheda.lbl_gammaMa.Text), "0.00"), 1, False, "")
                     compila(Out, "Coeff. influenza Taglio", "ρ", Format(Giunto.GFanima.ro, "0.00"), 1, False, "")
-                    If Giunto.ver.valore < 1 Then CodVerifica = 4 Else CodVerifica = nonalert
+                    If Giunto.ver.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                     compila(Out, "Verifica lama interna", "", Format(Giunto.ver.valore, "0.00"), CodVerifica, True, Giunto.ver.strVerificato)
                     compila(OutSint, "Verifica lama interna", "", Format(Giunto.ver.valore, "0.00"), CodVerifica, True, Giunto.ver.strVerificato)
                 Case GiuntiGenerici.TraviTrave
@@ -626,12 +626,12 @@ Module A3_Joint_giunto
                         compila(Out, "Altezza trave", "h", Format(Giunto.Gh1, "0"), 1, False, "mm")
                         compila(Out, "Area depurata da fori", "Aef", Format(Giunto.Al, "0"), 1, False, "mm²")
                         compila(Out, "Momento resistente depurato da fori", "Wef", Format(Giunto.Wl, "0"), 1, False, "mm³")
-                        If Giunto.verTl.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                        If Giunto.verTl.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                         compila(Out, "Verifica taglio trave interna", "", Format(Giunto.verTl.valore, "0.00"), CodVerifica, True, Giunto.verTl.strVerificato)
                         compila(OutSint, "Verifica taglio trave interna", "", Format(Giunto.verTl.valore, "0.00"), CodVerifica, True, Giunto.verTl.strVerificato)
                         compila(Out, "Coeff. instab. di colonna", "Kcrit,c", Format(Giunto.GKcritC1, "0"), 1, False, "")
                         compila(Out, "Coeff. instab. flessionale", "Kcrit,m", Format(Giunto.GKcritM1, "0"), 1, False, "")
-                        If Giunto.verMNl.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                        If Giunto.verMNl.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                         compila(Out, "Verifica pressoflessione trave interna", "", Format(Giunto.verMNl.valore, "0.00"), CodVerifica, True, Giunto.verMNl.strVerificato)
                         compila(OutSint, "Verifica pressoflessione trave interna", "", Format(Giunto.verMNl.valore, "0.00"), CodVerifica, True, Giunto.verMNl.strVerificato)
                     End With
@@ -643,12 +643,12 @@ Module A3_Joint_giunto
                     compila(Out, "Altezza trave", "h", Format(Giunto.Gh, "0"), 1, False, "mm")
                     compila(Out, "Area depurata da fori", "Aef", Format(Giunto.Al, "0"), 1, False, "mm²")
                     compila(Out, "Momento resistente depurato da fori", "Wef", Format(Giunto.Wl, "0"), 1, False, "mm³")
-                    If Giunto.verTl.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                    If Giunto.verTl.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                     compila(Out, "Verifica taglio trave", "", Format(Giunto.verTl.valore, "0.00"), CodVerifica, True, Giunto.verTl.strVerificato)
                     compila(OutSint, "Verifica taglio trave", "", Format(Giunto.verTl.valore, "0.00"), CodVerifica, True, Giunto.verTl.strVerificato)
                     compila(Out, "Coeff. instab. di colonna", "Kcrit,c", Format(Giunto.GKcritC, "0"), 1, False, "")
                     compila(Out, "Coeff. instab. flessionale", "Kcrit,m", Format(Giunto.GKcritM, "0"), 1, False, "")
-                    If Giunto.verMNl.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                    If Giunto.verMNl.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                     compila(Out, "Verifica pressoflessione trave", "", Format(Giunto.verMNl.valore, "0.00"), CodVerifica, True, Giunto.verMNl.strVerificato)
                     compila(OutSint, "Verifica pressoflessione trave", "", Format(Giunto.verMNl.valore, "0.00"), CodVerifica, True, Giunto.verMNl.strVerificato)
             End Select
@@ -663,12 +663,12 @@ Module A3_Joint_giunto
                     compila(Out, "Altezza trave", "h", Format(Giunto.Gh, "0"), 1, False, "mm")
                     compila(Out, "Area depurata da fori", "Aef", Format(Giunto.Al, "0"), 1, False, "mm²")
                     compila(Out, "Momento resistente depurato da fori", "Wef", Format(Giunto.Wl, "0"), 1, False, "mm³")
-                    If Giunto.verTl.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                    If Giunto.verTl.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                     compila(Out, "Verifica taglio trave", "", Format(Giunto.verTl.valore, "0.00"), CodVerifica, True, Giunto.verTl.strVerificato)
                     compila(OutSint, "Verifica taglio trave", "", Format(Giunto.verTl.valore, "0.00"), CodVerifica, True, Giunto.verTl.strVerificato)
                     compila(Out, "Coeff. instab. di colonna", "Kcrit,c", Format(Giunto.GKcritC, "0"), 1, False, "")
                     compila(Out, "Coeff. instab. flessionale", "Kcrit,m", Format(Giunto.GKcritM, "0"), 1, False, "")
-                    If Giunto.verMNl.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                    If Giunto.verMNl.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                     compila(Out, "Verifica pressoflessione trave", "", Format(Giunto.verMNl.valore, "0.00"), CodVerifica, True, Giunto.verMNl.strVerificato)
                     compila(OutSint, "Verifica pressoflessione trave", "", Format(Giunto.verMNl.valore, "0.00"), CodVerifica, True, Giunto.verMNl.strVerificato)
 
@@ -682,12 +682,12 @@ Module A3_Joint_giunto
                         compila(Out, "Altezza trave", "h", Format(Giunto.Gh, "0"), 1, False, "mm")
                         compila(Out, "Area depurata da fori", "Aef", Format(Giunto.Al, "0"), 1, False, "mm²")
                         compila(Out, "Momento resistente depurato da fori", "Wef", Format(Giunto.Wl, "0"), 1, False, "mm³")
-                        If Giunto.verT2.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                        If Giunto.verT2.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                         compila(Out, "Verifica taglio travi esterne", "", Format(Giunto.verT2.valore, "0.00"), CodVerifica, True, Giunto.verT2.strVerificato)
                         compila(OutSint, "Verifica taglio travi esterne", "", Format(Giunto.verT2.valore, "0.00"), CodVerifica, True, Giunto.verT2.strVerificato)
                         compila(Out, "Coeff. instab. di colonna", "Kcrit,c", Format(Giunto.GKcritC, "0"), 1, False, "")
                         compila(Out, "Coeff. instab. flessionale", "Kcrit,m", Format(Giunto.GKcritM, "0"), 1, False, "")
-                        If Giunto.verMN2.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                        If Giunto.verMN2.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                         compila(Out, "Verifica pressoflessione travi esterne", "", Format(Giunto.verMN2.valore, "0.00"), CodVerifica, True, Giunto.verMN2.strVerificato)
                         compila(OutSint, "Verifica pressoflessione travi esterne", "", Format(Giunto.verMN2.valore, "0.00"), CodVerifica, True, Giunto.verMN2.strVerificato)
                     End With
@@ -700,13 +700,13 @@ Module A3_Joint_giunto
                         compila(Out, "Altezza trave", "h", Format(Giunto.Gh, "0"), 1, False, "mm")
                         compila(Out, "Area depurata da fori", "Aef", Format(Giunto.Al, "0"), 1, False, "mm²")
                         compila(Out, "Momento resistente depurato da fori", "Wef", Format(Giunto.Wl, "0"), 1, False, "mm³")
-                        If Giunto.verTl.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                        If Giunto.verTl.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                         compila(Out, "Verifica taglio travi esterne", "", Format(Giunto.verTl.valore, "0.00"), CodVerifica, True, Giunto.verTl.strVerificato)
                         compila(OutSint, "Verifica taglio travi esterne", "", Format(Giunto.verTl.valore, "0.00"), CodVerifica, True, Giunto.verTl.strVerificato)
 
                         compila(Out, "Coeff. instab. di colonna", "Kcrit,c", Format(Giunto.GKcritC, "0"), 1, False, "")
                         compila(Out, "Coeff. instab. flessionale", "Kcrit,m", Format(Giunto.GKcritM, "0"), 1, False, "")
-                        If Giunto.verMNl.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                        If Giunto.verMNl.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                         compila(Out, "Verifica pressoflessione travi esterne", "", Format(Giunto.verMNl.valore, "0.00"), CodVerifica, True, Giunto.verMNl.strVerificato)
                         compila(OutSint, "Verifica pressoflessione travi esterne", "", Format(Giunto.verMNl.valore, "0.00"), CodVerifica, True, Giunto.verMNl.strVerificato)
                     End With
@@ -722,7 +722,7 @@ Module A3_Joint_giunto
                     compila(Out, "Coeff. sicurezza acciaio", "уM", Format(Giunto.yMacciaioColl, "0.00"), 1, False, "")
                     compila(Out, "Coeff. influenza Taglio", "ρ", Format(Giunto.GFanima.ro, "0.00"), 1, False, "")
 
-                    If Giunto.ver.valore < 1 Then CodVerifica = alert Else CodVerifica = nonalert
+                    If Giunto.ver.valore < 1 Then CodVerifica = codVerificato Else CodVerifica = codNonVerificato
                     compila(Out, "Verifica lama interna", "", Format(Giunto.ver.valore, "0.00"), CodVerifica, True, Giunto.ver.strVerificato)
                     compila(OutSint, "Verifica lama interna", "", Format(Giunto.ver.valore, "0.00"), CodVerifica, True, Giunto.ver.strVerificato)
 
@@ -764,8 +764,6 @@ Module A3_Joint_giunto
 
 
         scheda.lbx_allerta.Items.Clear() 'elimino elenco allerte precedenti()
-        Dim alert As Short = 4
-        Dim nonalert As Short = 5
         Dim CodVerifica As Short
         Dim spessoreLama As Single
         Dim Angolo_ As Single
