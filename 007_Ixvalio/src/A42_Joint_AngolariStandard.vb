@@ -394,11 +394,11 @@ Module A42_Joint_AngolariStandard
    Function calcolaAngolari(scheda As FormJoint, calcolo As tipoCalcoloLista, Optional indiceConfig As Short = 0S) As Boolean
        Dim Vmax As Boolean = True
 
-       Dim anAcc As Short = 4S
-       Dim anLigno As Short = 5S
+       Dim codVerificato As Short = 4S
+       Dim codNonVerificato As Short = 5S
        Dim anMaxSTD As Short
        Dim Best1 As RitegniExc.DatiritegnoSelezionato = Nothing
-       Dim pssrv As New RitegniExc.PassaDatiCalcolo
+       Dim datiCalcolo As New RitegniExc.PassaDatiCalcolo
        Dim avviso As String = ""
        Dim direzioneLamelleAng As direzioneLamelle
        'PROVA 
@@ -413,7 +413,7 @@ Module A42_Joint_AngolariStandard
            calcoloEseguitoJoint = tipoCalcoloJoint.angolareStandard
 
 
-           Dim sslayer As coeffNorma
+           Dim tmpNorma As coeffNorma
            Dim ccP(), ccc(), ccS() As strutturaStringa
            compila(ccP, "", , , , , , True)
            compila(ccc, "", , , , , , True)
@@ -436,12 +436,12 @@ Module A42_Joint_AngolariStandard
 
 
                'definizione delle caratteristiche del legno
-               sslayer = definisce_yM_Kmod(.generali.classeServizio, .generali.classeCarico, .Legno_.CL, pptemp.tipo)
+               tmpNorma = definisce_yM_Kmod(.generali.classeServizio, .generali.classeCarico, .Legno_.CL, pptemp.tipo)
 
 
-               .kmod = sslayer.kmodLegno
-               .yMacciaioColl = sslayer.yM2acciaio
-               .yMlegnoColl = sslayer.yMlegnoColl
+               .kmod = tmpNorma.kmodLegno
+               .yMacciaioColl = tmpNorma.yM2acciaio
+               .yMlegnoColl = tmpNorma.yMlegnoColl
 
 
                ' Index 0 is unused: side 1 is timber and side 2 is concrete. The same 1-based
@@ -451,22 +451,22 @@ Module A42_Joint_AngolariStandard
                .MaterialeLato(2) = materiali.ca
 
                '''''''''''''SOLLECITAZIONI 
-               pssrv.Kmod = .kmod
-               pssrv.yMlegnoColl = .yMlegnoColl
-               pssrv.ClasseServizio = .generali.classeServizio
-               pssrv.classeCarico = .generali.classeCarico
+               datiCalcolo.Kmod = .kmod
+               datiCalcolo.yMlegnoColl = .yMlegnoColl
+               datiCalcolo.ClasseServizio = .generali.classeServizio
+               datiCalcolo.classeCarico = .generali.classeCarico
 
                ' Loads are split evenly over the brackets. Example: T = 10 kN is stored as 10000
                ' N, and with two brackets Fx = 5000 N each. Fy is always zero.
-               pssrv.Fx = .FTaglio / .noAngolari
-               pssrv.Fy = 0 / .noAngolari
-               pssrv.Fz = .FsforzoNormale / .noAngolari
+               datiCalcolo.Fx = .FTaglio / .noAngolari
+               datiCalcolo.Fy = 0 / .noAngolari
+               datiCalcolo.Fz = .FsforzoNormale / .noAngolari
 
-               pssrv.rkLegno = ferramentaStandardAngolare.Legno_.rk
+               datiCalcolo.rkLegno = ferramentaStandardAngolare.Legno_.rk
 
-               ReDim pssrv.materialiLato(2)
-               pssrv.materialiLato(1) = .MaterialeLato(1)
-               pssrv.materialiLato(2) = .MaterialeLato(2)
+               ReDim datiCalcolo.materialiLato(2)
+               datiCalcolo.materialiLato(1) = .MaterialeLato(1)
+               datiCalcolo.materialiLato(2) = .MaterialeLato(2)
 
                'TIPI FORI
                Select Case .AngolareA
@@ -474,28 +474,28 @@ Module A42_Joint_AngolariStandard
                    ' sides are edges (bordo). Only the lower limit at 0 is near the holes; the
                    ' other three are 100000 away.
                    Case direzioneLamelle.montante
-                       pssrv.direzioneFibre = RitegniExc.direzioniFibre.y
-                       pssrv.TipoOrdinata = RitegniExc.tipoBordo.testa
-                       pssrv.ordinataGiu = 0
-                       pssrv.ordinataSu = 100000
-                       pssrv.TipoAscissa = RitegniExc.tipoBordo.bordo
-                       pssrv.ascissaSx = -100000
-                       pssrv.ascissaDx = 100000
+                       datiCalcolo.direzioneFibre = RitegniExc.direzioniFibre.y
+                       datiCalcolo.TipoOrdinata = RitegniExc.tipoBordo.testa
+                       datiCalcolo.ordinataGiu = 0
+                       datiCalcolo.ordinataSu = 100000
+                       datiCalcolo.TipoAscissa = RitegniExc.tipoBordo.bordo
+                       datiCalcolo.ascissaSx = -100000
+                       datiCalcolo.ascissaDx = 100000
                        ' direzioneLamelleAng only drives the drawing at the end: with any shear,
                        ' the montante case is drawn as traverso.
-                       If pssrv.Fx = 0S Then
+                       If datiCalcolo.Fx = 0S Then
                            direzioneLamelleAng = direzioneLamelle.montante
                        Else
                            direzioneLamelleAng = direzioneLamelle.traverso
                        End If
                    Case direzioneLamelle.traverso
-                       pssrv.direzioneFibre = RitegniExc.direzioniFibre.x
-                       pssrv.TipoOrdinata = RitegniExc.tipoBordo.bordo
-                       pssrv.ordinataGiu = 0
-                       pssrv.ordinataSu = 100000
-                       pssrv.TipoAscissa = RitegniExc.tipoBordo.testa
-                       pssrv.ascissaSx = -100000
-                       pssrv.ascissaDx = 100000
+                       datiCalcolo.direzioneFibre = RitegniExc.direzioniFibre.x
+                       datiCalcolo.TipoOrdinata = RitegniExc.tipoBordo.bordo
+                       datiCalcolo.ordinataGiu = 0
+                       datiCalcolo.ordinataSu = 100000
+                       datiCalcolo.TipoAscissa = RitegniExc.tipoBordo.testa
+                       datiCalcolo.ascissaSx = -100000
+                       datiCalcolo.ascissaDx = 100000
 
                        direzioneLamelleAng = direzioneLamelle.traverso
 
@@ -525,19 +525,19 @@ Module A42_Joint_AngolariStandard
 
                'verifica resistenza angolare
                .AngolareStandard.ritegnoSelezionato.Lato(iLato).resistenzaAcciaio = _
-                   min_(.AngolareStandard.ritegnoSelezionato.Lato(iLato).areaAcciaio * 355 / sslayer.yMacciaio, _
-                       0.9 * .AngolareStandard.ritegnoSelezionato.Lato(iLato).AreaNettaAcciaio * 510 / sslayer.yM2acciaio)
+                   min_(.AngolareStandard.ritegnoSelezionato.Lato(iLato).areaAcciaio * 355 / tmpNorma.yMacciaio, _
+                       0.9 * .AngolareStandard.ritegnoSelezionato.Lato(iLato).AreaNettaAcciaio * 510 / tmpNorma.yM2acciaio)
 
                ' resistenzaAcciaio, set just above, is the smaller of gross-section yielding (355
                ' N/mm² over yMacciaio) and net-section rupture (0.9 × 510 N/mm² over yM2acciaio).
                ' With both factors 1 and the areas above, min(106500, 123930) = 106500 N. The
                ' ratio uses Fz per bracket and keeps its sign, so compression gives a negative
                ' ratio. The report prints it only for Fz > 0.
-               .AngolareStandard.ritegnoSelezionato.Lato(iLato).VerificaAcciaioAngolare = pssrv.Fz / .AngolareStandard.ritegnoSelezionato.Lato(iLato).resistenzaAcciaio
+               .AngolareStandard.ritegnoSelezionato.Lato(iLato).VerificaAcciaioAngolare = datiCalcolo.Fz / .AngolareStandard.ritegnoSelezionato.Lato(iLato).resistenzaAcciaio
 
                'LAMELLARE
                Dim fori$ = ferramentaStandardAngolare.AngolareStandard.ritegnoSelezionato.Lato(iLato).stringaFori
-               Dim aziF As RitegniExc.DaticonfigurazioniValide = ferramentaStandardAngolare.AngolareStandard.DefinisceAzioniFori(RitegniExc.lati.lato1, pssrv, fori)
+               Dim aziF As RitegniExc.DaticonfigurazioniValide = ferramentaStandardAngolare.AngolareStandard.DefinisceAzioniFori(RitegniExc.lati.lato1, datiCalcolo, fori)
                ' Forces are copied by position. The connectors returned by DefinisceAzioniFori
                ' must therefore follow the order of Lato(1).Connettore and number at least
                ' noFori. This step must come before determinaCaratteristicheAncoranti, which
@@ -635,9 +635,9 @@ Module A42_Joint_AngolariStandard
            For iLato As Short = 1S To 2S
                ' Best1 is overwritten on each pass. After the loop it holds the object returned
                ' for side 2, and the report reads both Lato(1) and Lato(2) from it.
-               Best1 = ferramentaStandardAngolare.AngolareStandard.A_VerificaSelezione(CType(iLato, RitegniExc.lati), pssrv, indiceConfig)
+               Best1 = ferramentaStandardAngolare.AngolareStandard.A_VerificaSelezione(CType(iLato, RitegniExc.lati), datiCalcolo, indiceConfig)
                'verifiche con i valori di certificazione del produttore (VerificheMaxStandard, stesse righe di Lato di Best1)
-               ferramentaStandardAngolare.AngolareStandard.VerificaStandard(CType(iLato, RitegniExc.lati), pssrv)
+               ferramentaStandardAngolare.AngolareStandard.VerificaStandard(CType(iLato, RitegniExc.lati), datiCalcolo)
                'memorizza i risultati delle verifiche
                ritegnoVerificaSelezione.ritegno = Best1
                ReDim Preserve ritegnoVerificaSelezione.fatto(2)
@@ -713,14 +713,14 @@ Module A42_Joint_AngolariStandard
                                    compila(ccP, "Resistenza di design a taglio", "Rdv", Format(.VerificheMaxStandard.ResistenzaDesignTaglio * 0.1, "0"), , , "daN")
 
                                    If .VerificheMaxStandard.TassoLavoroTaglio > 0 Then
-                                       ' anAcc is chosen when the ratio is at most 1 and anLigno
+                                       ' codVerificato is chosen when the ratio is at most 1 and codNonVerificato
                                        ' otherwise. The value goes to compila with the row.
-                                       If .VerificheMaxStandard.TassoLavoroTaglio <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                       If .VerificheMaxStandard.TassoLavoroTaglio <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                        compila(ccP, "Verifica unitaria a taglio ", "ver", Format(.VerificheMaxStandard.TassoLavoroTaglio, "0.00"), anMaxSTD)
                                        compila(ccc, "Verifica unitaria a taglio ", "ver", Format(.VerificheMaxStandard.TassoLavoroTaglio, "0.00"), anMaxSTD)
                                    End If
                                    If .VerificheMaxStandard.TassoLavoroEstrazione > 0 Then
-                                       If .VerificheMaxStandard.TassoLavoroEstrazione <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                       If .VerificheMaxStandard.TassoLavoroEstrazione <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                        compila(ccP, "Verifica unitaria a estrazione", "ver", Format(.VerificheMaxStandard.TassoLavoroEstrazione, "0.00"), anMaxSTD)
                                        compila(ccc, "Verifica unitaria a estrazione", "ver", Format(.VerificheMaxStandard.TassoLavoroEstrazione, "0.00"), anMaxSTD)
                                    End If
@@ -728,7 +728,7 @@ Module A42_Joint_AngolariStandard
                                    ' the withdrawal ratios are positive. The per-connector branch
                                    ' below tests for non-zero instead.
                                    If (.VerificheMaxStandard.TassoLavoroTaglio <= 0 Or .VerificheMaxStandard.TassoLavoroEstrazione <= 0) = False Then
-                                       If .VerificheMaxStandard.TassoLavoroCongiunto <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                       If .VerificheMaxStandard.TassoLavoroCongiunto <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                        compila(ccP, "Verifica unitaria congiunta", "ver", Format(.VerificheMaxStandard.TassoLavoroCongiunto, "0.00"), anMaxSTD)
                                        compila(ccc, "Verifica unitaria congiunta", "ver", Format(.VerificheMaxStandard.TassoLavoroCongiunto, "0.00"), anMaxSTD)
 
@@ -757,17 +757,17 @@ Module A42_Joint_AngolariStandard
                                    compila(ccP, "Resistenza di design a taglio assiale ", "Rad", Format(.VerificheMaxStandard.ResistenzaDesignTaglioLong * 0.1, "0"), , , "daN")
 
                                    If .VerificheMaxStandard.TassoLavoroTaglio > 0 Then
-                                       If .VerificheMaxStandard.TassoLavoroTaglio <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                       If .VerificheMaxStandard.TassoLavoroTaglio <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                        compila(ccP, "Verifica unitaria a taglio ", "ver", Format(.VerificheMaxStandard.TassoLavoroTaglio, "0.00"), anMaxSTD)
                                        compila(ccc, "Verifica unitaria a taglio ", "ver", Format(.VerificheMaxStandard.TassoLavoroTaglio, "0.00"), anMaxSTD)
                                    End If
                                    If .VerificheMaxStandard.TassoLavoroEstrazione > 0 Then
-                                       If .VerificheMaxStandard.TassoLavoroEstrazione <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                       If .VerificheMaxStandard.TassoLavoroEstrazione <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                        compila(ccP, "Verifica unitaria a estrazione", "ver", Format(.VerificheMaxStandard.TassoLavoroEstrazione, "0.00"), anMaxSTD)
                                        compila(ccc, "Verifica unitaria a estrazione", "ver", Format(.VerificheMaxStandard.TassoLavoroEstrazione, "0.00"), anMaxSTD)
                                    End If
                                    If (.VerificheMaxStandard.TassoLavoroTaglio <= 0 Or .VerificheMaxStandard.TassoLavoroEstrazione <= 0) = False Then
-                                       If .VerificheMaxStandard.TassoLavoroCongiunto <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                       If .VerificheMaxStandard.TassoLavoroCongiunto <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                        compila(ccP, "Verifica unitaria congiunta", "ver", Format(.VerificheMaxStandard.TassoLavoroCongiunto, "0.00"), anMaxSTD)
                                        compila(ccc, "Verifica unitaria congiunta", "ver", Format(.VerificheMaxStandard.TassoLavoroCongiunto, "0.00"), anMaxSTD)
 
@@ -788,7 +788,7 @@ Module A42_Joint_AngolariStandard
                    compila(ccP, "DATI INGRESSO:", , , 2, True)
                    compila(ccP, "Classe di servizio", "cl", tornaClasseSer(ferramentaStandardAngolare.generali.classeServizio))
                    compila(ccP, "Durata carico dominante", "tq", tornaClasseCar(ferramentaStandardAngolare.generali.classeCarico))
-                   compila(ccP, "coefficente kmod", "kmod", pssrv.Kmod)
+                   compila(ccP, "coefficente kmod", "kmod", datiCalcolo.Kmod)
 
                    compila(ccP, "Taglio sul giunto", "T", frmt(ferramentaStandardAngolare.FTaglio * 0.1, 0, 0), , , "daN")
                    compila(ccP, "Sforzo normale sul giunto", "N", frmt(ferramentaStandardAngolare.FsforzoNormale * 0.1, 0, 0), , , "daN")
@@ -851,18 +851,18 @@ Module A42_Joint_AngolariStandard
 
 
                                        If .configurazioneMax.tassoLavoroTaglioConnettore > 0 Then
-                                           If .configurazioneMax.tassoLavoroTaglioConnettore <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                           If .configurazioneMax.tassoLavoroTaglioConnettore <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                            compila(ccP, "Verifica unitaria a taglio", "ver", Format(.configurazioneMax.tassoLavoroTaglioConnettore, "0.00"), anMaxSTD)
                                            compila(ccc, "Verifica unitaria a taglio", "ver", Format(.configurazioneMax.tassoLavoroTaglioConnettore, "0.00"), anMaxSTD)
                                        End If
                                        If .configurazioneMax.tassoLavoroEstrazioneConnettore > 0 Then
-                                           If .configurazioneMax.tassoLavoroEstrazioneConnettore <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                           If .configurazioneMax.tassoLavoroEstrazioneConnettore <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                            compila(ccP, "Verifica unitaria a estrazione", "ver", Format(.configurazioneMax.tassoLavoroEstrazioneConnettore, "0.00"), anMaxSTD)
                                            compila(ccc, "Verifica unitaria a estrazione", "ver", Format(.configurazioneMax.tassoLavoroEstrazioneConnettore, "0.00"), anMaxSTD)
                                        End If
 
                                        If (.configurazioneMax.tassoLavoroTaglioConnettore = 0 Or .configurazioneMax.tassoLavoroEstrazioneConnettore = 0) = False Then
-                                           If .configurazioneMax.tassoLavoroCongiuntoConnettore <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                           If .configurazioneMax.tassoLavoroCongiuntoConnettore <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                            compila(ccP, "Verifica unitaria congiunta", "ver", Format(.configurazioneMax.tassoLavoroCongiuntoConnettore, "0.00"), anMaxSTD)
                                            compila(ccc, "Verifica unitaria congiunta", "ver", Format(.configurazioneMax.tassoLavoroCongiuntoConnettore, "0.00"), anMaxSTD)
 
@@ -891,18 +891,18 @@ Module A42_Joint_AngolariStandard
 
 
                                        If .configurazioneMax.tassoLavoroTaglioConnettore > 0 Then
-                                           If .configurazioneMax.tassoLavoroTaglioConnettore <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                           If .configurazioneMax.tassoLavoroTaglioConnettore <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                            compila(ccP, "Verifica unitaria a taglio", "ver", Format(.configurazioneMax.tassoLavoroTaglioConnettore, "0.00"), anMaxSTD)
                                            compila(ccc, "Verifica unitaria a taglio", "ver", Format(.configurazioneMax.tassoLavoroTaglioConnettore, "0.00"), anMaxSTD)
                                        End If
                                        If .configurazioneMax.tassoLavoroEstrazioneConnettore > 0 Then
-                                           If .configurazioneMax.tassoLavoroEstrazioneConnettore <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                           If .configurazioneMax.tassoLavoroEstrazioneConnettore <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                            compila(ccP, "Verifica unitaria a estrazione", "ver", Format(.configurazioneMax.tassoLavoroEstrazioneConnettore, "0.00"), anMaxSTD)
                                            compila(ccc, "Verifica unitaria a estrazione", "ver", Format(.configurazioneMax.tassoLavoroEstrazioneConnettore, "0.00"), anMaxSTD)
                                        End If
 
                                        If (.configurazioneMax.tassoLavoroTaglioConnettore = 0 Or .configurazioneMax.tassoLavoroEstrazioneConnettore = 0) = False Then
-                                           If .configurazioneMax.tassoLavoroCongiuntoConnettore <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                           If .configurazioneMax.tassoLavoroCongiuntoConnettore <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                            compila(ccP, "Verifica unitaria congiunta", "ver", Format(.configurazioneMax.tassoLavoroCongiuntoConnettore, "0.00"), anMaxSTD)
                                            compila(ccc, "Verifica unitaria congiunta", "ver", Format(.configurazioneMax.tassoLavoroCongiuntoConnettore, "0.00"), anMaxSTD)
 
@@ -915,13 +915,13 @@ Module A42_Joint_AngolariStandard
                            If iLato = 1 Then
                                ' The steel section check is reported for side 1 only, and only
                                ' under tension (Fz > 0).
-                               If pssrv.Fz > 0S Then
+                               If datiCalcolo.Fz > 0S Then
                                    compila(ccP, "Sezione trasversale angolare ", "Aa", Format(Best1.Lato(iLato).areaAcciaio, "0"), , , "mmq")
                                    compila(ccP, "Sezione trasversale netta angolare ", "Anet", Format(Best1.Lato(iLato).AreaNettaAcciaio, "0"), , , "mmq")
                                    'scrive e stampa a schermo le verifiche dell'angolare
                                    compila(ccP, "", , , 2)
                                    compila(ccP, "Resistenza di design a trazione ", "Rtd", Format(Best1.Lato(iLato).resistenzaAcciaio * 0.1, "0"), , , "daN")
-                                   If Best1.Lato(iLato).VerificaAcciaioAngolare <= 1 Then anMaxSTD = anAcc Else anMaxSTD = anLigno
+                                   If Best1.Lato(iLato).VerificaAcciaioAngolare <= 1 Then anMaxSTD = codVerificato Else anMaxSTD = codNonVerificato
                                    compila(ccP, "Verifica acciaio angolare", "ver", Format(Best1.Lato(iLato).VerificaAcciaioAngolare, "0.00"), anMaxSTD)
                                    compila(ccc, "Verifica acciaio angolare", "ver", Format(Best1.Lato(iLato).VerificaAcciaioAngolare, "0.00"), anMaxSTD)
 

@@ -608,8 +608,8 @@ Module A5_Joint_giuntoAcorona
             Dim tnM1 As Single = (Mp / Math.PI) * ((sommat) / Jp) - (Tp / 2)
             Dim tnM2 As Single = (Mt / Math.PI) * ((sommat) / Jp) - (Tt / 2)
 
-            Dim tresisG As ParametriLegno_EN14080_EN14081
-            Dim tresisGmont As ParametriLegno_EN14080_EN14081
+            Dim legnoMontante As ParametriLegno_EN14080_EN14081
+            Dim legnoFalda As ParametriLegno_EN14080_EN14081
             Dim cls As tipoAcciaio
 
             ' DEFINISCE LA GEOMETRIA delle connessioni
@@ -681,26 +681,26 @@ Module A5_Joint_giuntoAcorona
                 End With
 
             Next
-            tresisG = New ParametriLegno_EN14080_EN14081
-            tresisGmont = New ParametriLegno_EN14080_EN14081
+            legnoMontante = New ParametriLegno_EN14080_EN14081
+            legnoFalda = New ParametriLegno_EN14080_EN14081
             GIUNTOANGOLAREglobale.controllato = scheda.ckb_Connessioni_controllato.Checked
 
-            tresisG.indice_Classe = scheda.cmb_GRlegnoMont.Tag(scheda.cmb_GRlegnoMont.SelectedIndex)
-            tresisGmont.indice_Classe = scheda.cmb_GRlegnoFald.Tag(scheda.cmb_GRlegnoFald.SelectedIndex)
+            legnoMontante.indice_Classe = scheda.cmb_GRlegnoMont.Tag(scheda.cmb_GRlegnoMont.SelectedIndex)
+            legnoFalda.indice_Classe = scheda.cmb_GRlegnoFald.Tag(scheda.cmb_GRlegnoFald.SelectedIndex)
 
             cls = setta_classeAcciaio(scheda.cmb_GRconnettori.Text)
 
             GIUNTOANGOLAREglobale.generali.classeCarico = scheda.cmb_clsCarico4.SelectedIndex
             GIUNTOANGOLAREglobale.generali.classeServizio = scheda.cmb_classeServ4.SelectedIndex
-            Dim coeffroto As HBS_e_viti.coeffNorma = HBS_e_viti.definisce_yM_Kmod(scheda.cmb_classeServ4.SelectedIndex, scheda.cmb_clsCarico4.SelectedIndex, tresisG.CL, ParametriPannelliEN636_300_312.tipo_pannello.CompensatoTipo1)
-            GIUNTOANGOLAREglobale.kmod = coeffroto.kmodLegno
-            GIUNTOANGOLAREglobale.yMacciaioColl = coeffroto.yM2acciaio
-            GIUNTOANGOLAREglobale.yMlegnoColl = coeffroto.yMlegnoColl
+            Dim tmpNorma As HBS_e_viti.coeffNorma = HBS_e_viti.definisce_yM_Kmod(scheda.cmb_classeServ4.SelectedIndex, scheda.cmb_clsCarico4.SelectedIndex, legnoMontante.CL, ParametriPannelliEN636_300_312.tipo_pannello.CompensatoTipo1)
+            GIUNTOANGOLAREglobale.kmod = tmpNorma.kmodLegno
+            GIUNTOANGOLAREglobale.yMacciaioColl = tmpNorma.yM2acciaio
+            GIUNTOANGOLAREglobale.yMlegnoColl = tmpNorma.yMlegnoColl
 
 
             '------------
-            giunto.Legno_1 = tresisG
-            giunto.Legno_2 = tresisGmont
+            giunto.Legno_1 = legnoMontante
+            giunto.Legno_2 = legnoFalda
             giunto.collegati = tipoCollegati.LegnoLegnoLegno
             giunto.ferramenta = tipoFerramenta.PernoAcciaio
             giunto.STRelemento = "perni"
@@ -966,17 +966,17 @@ Module A5_Joint_giuntoAcorona
             Dim tTsmp As Single = 1.5 * Tp / (ATM1)
             Dim tTsmp1 As Single = 1.5 * tnM1 / ATM1
             Dim tNspt As Single = Np / (ATM1)
-            Dim ktm1 As Single = tTsmp / (tresisG.fvk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)
-            Dim ktm11 As Single = tTsmp1 / (tresisG.fvk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)
+            Dim ktm1 As Single = tTsmp / (legnoMontante.fvk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)
+            Dim ktm11 As Single = tTsmp1 / (legnoMontante.fvk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)
             ' This is the combined compression and bending ratio. The axial stress is divided by
             ' kc × fc0d and the bending stress by km × fmd, each design strength being f × kmod /
             ' γM. The check passes when the ratio is below 1.
-            Dim knp As Single = tNspt / (kcc1 * (tresisG.fc0k * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)) + tNsmp / (kcm1 * (tresisG.fmk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl))
+            Dim knp As Single = tNspt / (kcc1 * (legnoMontante.fc0k * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)) + tNsmp / (kcm1 * (legnoMontante.fmk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl))
 
             compila(OUTlegnoLegnoDX, "MONTANTI LAMELLARE:", "", "", 2, True, "", False)
             compila(OUTlegnoLegnoDX, "Azione tagliante globale", "Fd,pil", tnM1 * 0.001, 1, False, "KN", False)
-            compila(OUTlegnoLegnoDX, "Tipo legno", "", tresisG.materiale, 1, False, "", False)
-            compila(OUTlegnoLegnoDX, "Massa volumetrica legno", "rk", tresisG.rk, 1, False, "Kg/m3", False)
+            compila(OUTlegnoLegnoDX, "Tipo legno", "", legnoMontante.materiale, 1, False, "", False)
+            compila(OUTlegnoLegnoDX, "Massa volumetrica legno", "rk", legnoMontante.rk, 1, False, "Kg/m3", False)
             compila(OUTlegnoLegnoDX, "Base trave", "b", Ba, 1, False, "mm", False)
             compila(OUTlegnoLegnoDX, "Altezza trave", "h", Format(Ha, "0"), 1, False, "mm", False)
             compila(OUTlegnoLegnoDX, "Area depurata da fori", "Aef", Format(ATM1, "0"), 1, False, "mm2", False)
@@ -1013,14 +1013,14 @@ Module A5_Joint_giuntoAcorona
             Dim tTsmt As Single = 1.5 * Tt / (ATM11)
             Dim tTsmt1 As Single = 1.5 * tnM2 / ATM11
             Dim tNspp As Single = Nt / (ATM11)
-            Dim ktm1t As Single = tTsmt / (tresisGmont.fvk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)
-            Dim ktm11t As Single = tTsmt1 / (tresisGmont.fvk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)
-            Dim knpT As Single = tNspp / (kcc2 * (tresisGmont.fc0k * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)) + tNsmt / (kcm2 * (tresisGmont.fmk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl))
+            Dim ktm1t As Single = tTsmt / (legnoFalda.fvk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)
+            Dim ktm11t As Single = tTsmt1 / (legnoFalda.fvk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)
+            Dim knpT As Single = tNspp / (kcc2 * (legnoFalda.fc0k * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl)) + tNsmt / (kcm2 * (legnoFalda.fmk * GIUNTOANGOLAREglobale.kmod / GIUNTOANGOLAREglobale.yMlegnoColl))
 
             compila(OUTlegnoLegnoDX, "TRAVE FALDA LAMELLARE:", "", "", 2, True, "", False)
             compila(OUTlegnoLegnoDX, "Azione tagliante globale", "Fd,tr", tnM2 * 0.001, 1, False, "KN", False)
-            compila(OUTlegnoLegnoDX, "Tipo legno", "", tresisGmont.materiale, 1, False, "", False)
-            compila(OUTlegnoLegnoDX, "Massa volumetrica legno", "rk", tresisGmont.rk, 1, False, "Kg/m3", False)
+            compila(OUTlegnoLegnoDX, "Tipo legno", "", legnoFalda.materiale, 1, False, "", False)
+            compila(OUTlegnoLegnoDX, "Massa volumetrica legno", "rk", legnoFalda.rk, 1, False, "Kg/m3", False)
             compila(OUTlegnoLegnoDX, "Base trave", "b", BT, 1, False, "mm", False)
             compila(OUTlegnoLegnoDX, "Altezza trave", "h", Format(HT, "0"), 1, False, "mm", False)
             compila(OUTlegnoLegnoDX, "Area depurata da fori", "Aef", Format(ATM11, "0"), 1, False, "mm2", False)
@@ -1063,8 +1063,8 @@ Module A5_Joint_giuntoAcorona
                 .GKcritM1 = kcm1
                 .GKcritM2 = kcm2
                 .Glc = LP
-                .LegnoMont = tresisG
-                .LegnoFald = tresisGmont
+                .LegnoMont = legnoMontante
+                .LegnoFald = legnoFalda
                 .GMomentoP = Mp
                 .GMomentoT = Mt
                 .GRintcor = interasseCorona
