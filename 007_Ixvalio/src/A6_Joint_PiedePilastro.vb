@@ -1591,18 +1591,18 @@ As Ixvalio.A6_Joint_PiedePilastro.dati_PiedePilastro
         definisceCaratteristicheInsiemeConnessionePilastro.ymin = ymin
         '------------ definizione delle file e delle colonne
 
-        Dim Seinspiegabili() As Single = {xmax}
-        Dim nElemInspiegabili As Short = 0
+        Dim yFile() As Single = {xmax}
+        Dim nFile As Short = 0
         ' Fixed 101×101 tables allow at most 100 distinct rows or columns and 100 elements in
         ' each.
-        Dim SequenzeElementiDaInspiegabili(100, 100) As Short
+        Dim iElFile(100, 100) As Short
 
-        Dim Scinspiegabili() As Single = {xmax}
-        Dim ncnspiegabili As Short = 0
-        Dim SequenzeElementiDaCnspiegabili(100, 100) As Short
+        Dim xColonna() As Single = {xmax}
+        Dim nColonne As Short = 0
+        Dim iElColonna(100, 100) As Short
 
-        Dim XsuFila() As Int16 = Nothing
-        Dim YsuColonna() As Int16 = Nothing
+        Dim contElColonna() As Int16 = Nothing
+        Dim contElFile() As Int16 = Nothing
         Dim temp As Single
         Dim pos_array As Short
 
@@ -1632,71 +1632,71 @@ As Ixvalio.A6_Joint_PiedePilastro.dati_PiedePilastro
             ' Array.IndexOf compares Single values exactly. Connectors join one row only when
             ' their coordinates are bit-identical, and a value that differs only by rounding
             ' starts a new row.
-            pos_array = Array.IndexOf(Seinspiegabili, temp)
+            pos_array = Array.IndexOf(yFile, temp)
 
             If pos_array = -1 Then
-                nElemInspiegabili = nElemInspiegabili + 1
-                ReDim Preserve Seinspiegabili(nElemInspiegabili)
-                ReDim Preserve YsuColonna(nElemInspiegabili)
-                Seinspiegabili(nElemInspiegabili) = definisceCaratteristicheInsiemeConnessionePilastro.connettore(i).xy.Y
-                YsuColonna(nElemInspiegabili) = 1
+                nFile = nFile + 1
+                ReDim Preserve yFile(nFile)
+                ReDim Preserve contElFile(nFile)
+                yFile(nFile) = definisceCaratteristicheInsiemeConnessionePilastro.connettore(i).xy.Y
+                contElFile(nFile) = 1
 
-                SequenzeElementiDaInspiegabili(nElemInspiegabili, YsuColonna(nElemInspiegabili)) = i
+                iElFile(nFile, contElFile(nFile)) = i
             Else
-                YsuColonna(pos_array) += 1
-                SequenzeElementiDaInspiegabili(pos_array, YsuColonna(pos_array)) = i
+                contElFile(pos_array) += 1
+                iElFile(pos_array, contElFile(pos_array)) = i
             End If
 
             temp = definisceCaratteristicheInsiemeConnessionePilastro.connettore(i).xy.X
-            pos_array = Array.IndexOf(Scinspiegabili, temp)
+            pos_array = Array.IndexOf(xColonna, temp)
 
             If pos_array = -1 Then
-                ncnspiegabili = ncnspiegabili + 1
-                ReDim Preserve Scinspiegabili(ncnspiegabili)
-                ReDim Preserve XsuFila(ncnspiegabili)
-                Scinspiegabili(ncnspiegabili) = definisceCaratteristicheInsiemeConnessionePilastro.connettore(i).xy.X
-                XsuFila(ncnspiegabili) = 1
-                SequenzeElementiDaCnspiegabili(ncnspiegabili, XsuFila(ncnspiegabili)) = i
+                nColonne = nColonne + 1
+                ReDim Preserve xColonna(nColonne)
+                ReDim Preserve contElColonna(nColonne)
+                xColonna(nColonne) = definisceCaratteristicheInsiemeConnessionePilastro.connettore(i).xy.X
+                contElColonna(nColonne) = 1
+                iElColonna(nColonne, contElColonna(nColonne)) = i
             Else
-                XsuFila(pos_array) += 1
-                SequenzeElementiDaCnspiegabili(pos_array, XsuFila(pos_array)) = i
+                contElColonna(pos_array) += 1
+                iElColonna(pos_array, contElColonna(pos_array)) = i
             End If
 
         Next
 
         'ordina gli elementi di ogni fila e di ogni colonna
-        For i = 1 To nElemInspiegabili
-            ordinaElementiFilaPerX(YsuColonna(i), i, SequenzeElementiDaInspiegabili, definisceCaratteristicheInsiemeConnessionePilastro)
+        For i = 1 To nFile
+            ordinaElementiFilaPerX(contElFile(i), i, iElFile, definisceCaratteristicheInsiemeConnessionePilastro)
         Next
-        For i = 1 To ncnspiegabili
-            ordinaElementiColonnaPerY(XsuFila(i), i, SequenzeElementiDaCnspiegabili, definisceCaratteristicheInsiemeConnessionePilastro)
+        For i = 1 To nColonne
+            ordinaElementiColonnaPerY(contElColonna(i), i, iElColonna, definisceCaratteristicheInsiemeConnessionePilastro)
         Next
 
-        ordina(nElemInspiegabili, Seinspiegabili, YsuColonna, SequenzeElementiDaInspiegabili)
-        ordina(ncnspiegabili, Scinspiegabili, XsuFila, SequenzeElementiDaCnspiegabili)
+        ordina(nFile, yFile, contElFile, iElFile)
+        ordina(nColonne, xColonna, contElColonna, iElColonna)
 
 
-        definisceCaratteristicheInsiemeConnessionePilastro.nFile = nElemInspiegabili
+        definisceCaratteristicheInsiemeConnessionePilastro.nFile = nFile
         ReDim Preserve definisceCaratteristicheInsiemeConnessionePilastro.Fila(definisceCaratteristicheInsiemeConnessionePilastro.nFile)
 
         For i = 1 To definisceCaratteristicheInsiemeConnessionePilastro.nFile
-            definisceCaratteristicheInsiemeConnessionePilastro.Fila(i).numeroElementiFila = YsuColonna(i)
-            definisceCaratteristicheInsiemeConnessionePilastro.Fila(i).Yfila = Seinspiegabili(i)
+            definisceCaratteristicheInsiemeConnessionePilastro.Fila(i).numeroElementiFila = contElFile(i)
+            definisceCaratteristicheInsiemeConnessionePilastro.Fila(i).Yfila = yFile(i)
             ReDim Preserve definisceCaratteristicheInsiemeConnessionePilastro.Fila(i).Elemento(definisceCaratteristicheInsiemeConnessionePilastro.Fila(i).numeroElementiFila)
             For j = 1 To definisceCaratteristicheInsiemeConnessionePilastro.Fila(i).numeroElementiFila
-                definisceCaratteristicheInsiemeConnessionePilastro.Fila(i).Elemento(j).numero = SequenzeElementiDaInspiegabili(i, j)
+                definisceCaratteristicheInsiemeConnessionePilastro.Fila(i).Elemento(j).numero = iElFile(i, j)
             Next
         Next
 
-        definisceCaratteristicheInsiemeConnessionePilastro.nColonne = ncnspiegabili
+        definisceCaratteristicheInsiemeConnessionePilastro.nColonne = nColonne
         ReDim Preserve definisceCaratteristicheInsiemeConnessionePilastro.Colonna(definisceCaratteristicheInsiemeConnessionePilastro.nColonne)
 
         For i = 1 To definisceCaratteristicheInsiemeConnessionePilastro.nColonne
-            definisceCaratteristicheInsiemeConnessionePilastro.Colonna(i).numeroElementiCol = XsuFila(i)
-            definisceCaratteristicheInsiemeConnessionePilastro.Colonna(i).XCol = Scinspiegabili(i)
+            definisceCaratteristicheInsiemeConnessionePilastro.Colonna(i).numeroElementiCol = contElColonna(i)
+            definisceCaratteristicheInsiemeConnessionePilastro.Colonna(i).XCol = xColonna(i)
             ReDim Preserve definisceCaratteristicheInsiemeConnessionePilastro.Colonna(i).Elemento(definisceCaratteristicheInsiemeConnessionePilastro.Colonna(i).numeroElementiCol)
             For j = 1 To definisceCaratteristicheInsiemeConnessionePilastro.Colonna(i).numeroElementiCol
-                definisceCaratteristicheInsiemeConnessionePilastro.Colonna(i).Elemento(j).numero = SequenzeElementiDaCnspiegabili(i, j)
+                definisceCaratteristicheInsiemeConnessionePilastro.Colonna(i).Elemento(j).numero = iElColonna(i, j)
             Next
         Next
 
