@@ -16,16 +16,16 @@ Partial Public Class RitegniExc
         Dim nFile, riga, CE, CI As Short
         ' Slot 0 holds a placeholder, so real rows and columns are numbered from 1, and IndexOf
         ' returning -1 means a new key.
-        Dim OrdineSeparatori() As Single = {-1000000}
-        Dim IndiceSeparatori() As Single = {-1000000}
-        Dim nSepar, nSepart As Short
+        Dim ordinateFile() As Single = {-1000000}
+        Dim ascisseColonne() As Single = {-1000000}
+        Dim nFileTrovate, nColonneTrovate As Short
         ' At most 100 rows or columns of at most 100 fasteners each fit these tables.
-        Dim Separatori(100, 100), Separatoret(100, 100) As Short
-        Dim placehold1(), Placehold2() As Short
+        Dim elementiFila(100, 100), elementiColonna(100, 100) As Short
+        Dim nElementiFila(), nElementiColonna() As Short
         Dim k As Short
         Dim OrdRiga(), AscRiga() As Single
         Dim GrupOrd, GrupAsc As Short
-        Dim Nomin, Nomin1 As Short
+        Dim j, nCol As Short
         Dim nfilesingola As Object()
         Dim conf As Short
         Dim d1, d2 As Single
@@ -53,29 +53,29 @@ Partial Public Class RitegniExc
                 End Select
                 ' Keys must match exactly as Single, so coordinates that differ only by rounding
                 ' end up in separate rows.
-                If Array.IndexOf(OrdineSeparatori, w) = -1 Then
-                    nSepar = nSepar + 1
-                    ReDim Preserve OrdineSeparatori(nSepar)
-                    ReDim Preserve placehold1(nSepar)
-                    OrdineSeparatori(nSepar) = w
-                    placehold1(nSepar) = 1
-                    Separatori(nSepar, placehold1(nSepar)) = riga
+                If Array.IndexOf(ordinateFile, w) = -1 Then
+                    nFileTrovate = nFileTrovate + 1
+                    ReDim Preserve ordinateFile(nFileTrovate)
+                    ReDim Preserve nElementiFila(nFileTrovate)
+                    ordinateFile(nFileTrovate) = w
+                    nElementiFila(nFileTrovate) = 1
+                    elementiFila(nFileTrovate, nElementiFila(nFileTrovate)) = riga
                 Else
-                    CE = Array.IndexOf(OrdineSeparatori, w)
-                    placehold1(CE) = placehold1(CE) + 1
-                    Separatori(CE, placehold1(CE)) = riga
+                    CE = Array.IndexOf(ordinateFile, w)
+                    nElementiFila(CE) = nElementiFila(CE) + 1
+                    elementiFila(CE, nElementiFila(CE)) = riga
                 End If
-                If Array.IndexOf(IndiceSeparatori, s) = -1 Then
-                    nSepart = nSepart + 1
-                    ReDim Preserve IndiceSeparatori(nSepart)
-                    ReDim Preserve Placehold2(nSepart)
-                    IndiceSeparatori(nSepart) = s
-                    Placehold2(nSepart) = 1
-                    Separatoret(nSepart, Placehold2(nSepart)) = riga
+                If Array.IndexOf(ascisseColonne, s) = -1 Then
+                    nColonneTrovate = nColonneTrovate + 1
+                    ReDim Preserve ascisseColonne(nColonneTrovate)
+                    ReDim Preserve nElementiColonna(nColonneTrovate)
+                    ascisseColonne(nColonneTrovate) = s
+                    nElementiColonna(nColonneTrovate) = 1
+                    elementiColonna(nColonneTrovate, nElementiColonna(nColonneTrovate)) = riga
                 Else
-                    CI = Array.IndexOf(IndiceSeparatori, s)
-                    Placehold2(CI) = Placehold2(CI) + 1
-                    Separatoret(CI, Placehold2(CI)) = riga
+                    CI = Array.IndexOf(ascisseColonne, s)
+                    nElementiColonna(CI) = nElementiColonna(CI) + 1
+                    elementiColonna(CI, nElementiColonna(CI)) = riga
                 End If
             Next
             ' OrdRiga holds each fastener's position along its row and AscRiga its position along
@@ -97,38 +97,38 @@ Partial Public Class RitegniExc
 
             ' Later steps take neighbours k and k+1 as consecutive fasteners, so they rely on the
             ' order these calls leave within each row and column.
-            For nFile = 1 To nSepar
-                Call ordinaElementiFila(placehold1(nFile), nFile, Separatori, OrdRiga)
+            For nFile = 1 To nFileTrovate
+                Call ordinaElementiFila(nElementiFila(nFile), nFile, elementiFila, OrdRiga)
             Next
-            For Nomin1 = 1 To nSepart
-                Call ordinaElementiColonna(Placehold2(Nomin1), Nomin1, Separatoret, AscRiga)
+            For nCol = 1 To nColonneTrovate
+                Call ordinaElementiColonna(nElementiColonna(nCol), nCol, elementiColonna, AscRiga)
             Next
             ' Keys, counts and member tables must stay aligned by index, because the copy below
             ' reads all three with the same index.
-            Call ordina(nSepar, OrdineSeparatori, placehold1, Separatori)
-            Call ordina(nSepart, IndiceSeparatori, Placehold2, Separatoret)
+            Call ordina(nFileTrovate, ordinateFile, nElementiFila, elementiFila)
+            Call ordina(nColonneTrovate, ascisseColonne, nElementiColonna, elementiColonna)
             'passo dalle possibili 2 fila a quella effettiva (prima dei calcoli)
-            .nFile = nSepar
+            .nFile = nFileTrovate
             ' Index 0 is unused. Preserve keeps row entries left from an earlier run, so every
             ' field used later is rewritten here.
             ReDim Preserve .Fila(.nFile)
             For nFile = 1 To .nFile
-                .Fila(nFile).numeroElementiFila = placehold1(nFile)
-                .Fila(nFile).Ordfila = OrdineSeparatori(nFile)
+                .Fila(nFile).numeroElementiFila = nElementiFila(nFile)
+                .Fila(nFile).Ordfila = ordinateFile(nFile)
                 ReDim Preserve .Fila(nFile).numeroElemento(.Fila(nFile).numeroElementiFila)
-                For Nomin = 1 To .Fila(nFile).numeroElementiFila
-                    .Fila(nFile).numeroElemento(Nomin) = Separatori(nFile, Nomin)
+                For j = 1 To .Fila(nFile).numeroElementiFila
+                    .Fila(nFile).numeroElemento(j) = elementiFila(nFile, j)
                 Next
             Next
             'passo dalle possibili 2 colonne a quella effettiva (prima dei calcoli)
-            .nColonne = nSepart
+            .nColonne = nColonneTrovate
             ReDim Preserve .Colonna(.nColonne)
-            For Nomin1 = 1 To .nColonne
-                .Colonna(Nomin1).numeroElementiCol = Placehold2(Nomin1)
-                .Colonna(Nomin1).AscCol = IndiceSeparatori(Nomin1)
-                ReDim Preserve .Colonna(Nomin1).numeroElemento(.Colonna(Nomin1).numeroElementiCol)
-                For k = 1 To .Colonna(Nomin1).numeroElementiCol
-                    .Colonna(Nomin1).numeroElemento(k) = Separatoret(Nomin1, k)
+            For nCol = 1 To .nColonne
+                .Colonna(nCol).numeroElementiCol = nElementiColonna(nCol)
+                .Colonna(nCol).AscCol = ascisseColonne(nCol)
+                ReDim Preserve .Colonna(nCol).numeroElemento(.Colonna(nCol).numeroElementiCol)
+                For k = 1 To .Colonna(nCol).numeroElementiCol
+                    .Colonna(nCol).numeroElemento(k) = elementiColonna(nCol, k)
                 Next
             Next
 
@@ -142,9 +142,9 @@ Partial Public Class RitegniExc
                 For k = 1 To .Fila(nFile).numeroElementiFila
                     Elem1 = .Fila(nFile).numeroElemento(k)
                     dminCol = 10000
-                    For Nomin1 = 1 To .Fila(nFile).numeroElementiFila
-                        ElementoSuOrdM = .Fila(nFile).numeroElemento(Nomin1)
-                        If Nomin1 <> k Then
+                    For nCol = 1 To .Fila(nFile).numeroElementiFila
+                        ElementoSuOrdM = .Fila(nFile).numeroElemento(nCol)
+                        If nCol <> k Then
                             If dminCol > ritegno.Lato(lato).Connettore(Elem1).distanzaParallDa(ElementoSuOrdM) Then
                                 dminCol = ritegno.Lato(lato).Connettore(Elem1).distanzaParallDa(ElementoSuOrdM)
                             End If
@@ -155,8 +155,8 @@ Partial Public Class RitegniExc
                 Next
                 dminCol = 10000
                 dmaxcol = -10000
-                For Nomin1 = 1 To .Fila(nFile).numeroElementiFila
-                    ElementoSuAscM = .Fila(nFile).numeroElemento(Nomin1)
+                For nCol = 1 To .Fila(nFile).numeroElementiFila
+                    ElementoSuAscM = .Fila(nFile).numeroElemento(nCol)
                     If dmaxcol < .connettore(ElementoSuAscM).distAscMin Then dmaxcol = .connettore(ElementoSuAscM).distAscMin
                     If dminCol > .connettore(ElementoSuAscM).distAscMin Then dminCol = .connettore(ElementoSuAscM).distAscMin
                 Next
@@ -284,9 +284,9 @@ Partial Public Class RitegniExc
                 For k = 1 To .Colonna(nFile).numeroElementiCol
                     Elem1 = .Colonna(nFile).numeroElemento(k)
                     dminCol = 10000
-                    For Nomin1 = 1 To .Colonna(nFile).numeroElementiCol
-                        ElementoSuOrdM = .Colonna(nFile).numeroElemento(Nomin1)
-                        If Nomin1 <> k Then
+                    For nCol = 1 To .Colonna(nFile).numeroElementiCol
+                        ElementoSuOrdM = .Colonna(nFile).numeroElemento(nCol)
+                        If nCol <> k Then
                             Select Case .TipoAscissa
                                 Case tipoBordo.testa
                                     dAsc = Abs(.connettore(Elem1).coord.Y - .connettore(ElementoSuOrdM).coord.Y)
@@ -347,8 +347,8 @@ Partial Public Class RitegniExc
                 End If
                 dminCol = 10000
                 dmaxcol = -10000
-                For Nomin1 = 1 To .Colonna(nFile).numeroElementiCol
-                    ElementoSuAscM3 = .Colonna(nFile).numeroElemento(Nomin1)
+                For nCol = 1 To .Colonna(nFile).numeroElementiCol
+                    ElementoSuAscM3 = .Colonna(nFile).numeroElemento(nCol)
                     ' Column dOrdMax comes from the largest neighbour spacing and dOrdMin from the
                     ' smallest nearest distance.
                     If dmaxcol < .connettore(ElementoSuAscM3).distOrdmax Then dmaxcol = .connettore(ElementoSuAscM3).distOrdmax
