@@ -952,11 +952,10 @@ Module Gestione_file
             Case tipoCalcoloJoint.angolareStandard
                 If ferramentaStandardAngolare.id = "" Then ferramentaStandardAngolare.id = Format(DateTime.Now, "s")
                 ferramentaStandardAngolare.generali.commento = commento
-                Dim fergram = New dati_ferramentaStandardAngolari
-                fergram = ferramentaStandardAngolare
-                fergram.AngolareStandard = ferramentaStandardAngolare.AngolareStandard.Clone()
-                fergram.AngolareStandard.annullaControlli()
-                listajoint.StandardAngularJoint = fergram
+                Dim copiaAngolare As dati_ferramentaStandardAngolari = ferramentaStandardAngolare
+                copiaAngolare.AngolareStandard = ferramentaStandardAngolare.AngolareStandard.Clone()
+                copiaAngolare.AngolareStandard.annullaControlli()
+                listajoint.StandardAngularJoint = copiaAngolare
             Case tipoCalcoloJoint.AncoraggioTuttofiletto
                 If A41_Joint_vitiTuttoFiletto.ArchivioTUTTOFILETTOcorrenti.id = "" Then A41_Joint_vitiTuttoFiletto.ArchivioTUTTOFILETTOcorrenti.id = Format(DateTime.Now, "s")
                 A41_Joint_vitiTuttoFiletto.ArchivioTUTTOFILETTOcorrenti.generali.commento = commento

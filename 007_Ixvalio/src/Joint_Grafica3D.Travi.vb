@@ -131,10 +131,10 @@ Partial Module Joint_Grafica3D
 
         Dim connettoreLay As Short = SW.Layers.Add("layConnettore", Color.Green)
 
-        Dim Bloccocitazione(0 To connettori.Length - 1) As BlockReference
+        Dim riferimentiBlocco(0 To connettori.Length - 1) As BlockReference
 
-        Bloccocitazione(0) = New BlockReference(New Point3D(0, 0, 0), "Connettore", 0)
-        Bloccocitazione(0).Rotate(4.71238898038469, Vector3D.AxisX)
+        riferimentiBlocco(0) = New BlockReference(New Point3D(0, 0, 0), "Connettore", 0)
+        riferimentiBlocco(0).Rotate(4.71238898038469, Vector3D.AxisX)
 
         'creo il blocco del perno e del bullone
         Dim x As Single = P0.Y
@@ -158,25 +158,25 @@ Partial Module Joint_Grafica3D
 
             Select Case connettori(nConnettore).tipo
                 Case ModCalc.tipoFerramenta.PernoAcciaio
-                    Bloccocitazione(nConnettore) = New BlockReference(New Point3D(0, 0, 0), "perno", 0)
-                    Bloccocitazione(nConnettore).Rotate(rotzLoc, Vector3D.AxisX)
+                    riferimentiBlocco(nConnettore) = New BlockReference(New Point3D(0, 0, 0), "perno", 0)
+                    riferimentiBlocco(nConnettore).Rotate(rotzLoc, Vector3D.AxisX)
                     ' (spessoreTotale - Lperni) / 2 centres the pin in the total thickness. With
                     ' 200 and 160, that leaves 20 on each side.
-                    Bloccocitazione(nConnettore).Translate(connettori(nConnettore).punto.X + z _
+                    riferimentiBlocco(nConnettore).Translate(connettori(nConnettore).punto.X + z _
                                        , connettori(nConnettore).punto.Y + y + ((spessoreTotale - ArchivioPiedePilastro.Lperni) / 2) _
                                        , connettori(nConnettore).punto.Z + x)
 
                 Case ModCalc.tipoFerramenta.Bullone, ModCalc.tipoFerramenta.BulloneCalibrato
-                    Bloccocitazione(nConnettore) = New BlockReference(New Point3D(0, 0, 0), "bullone", 0)
-                    Bloccocitazione(nConnettore).Rotate(rotzLoc, Vector3D.AxisX)
-                    Bloccocitazione(nConnettore).Translate(connettori(nConnettore).punto.X + z _
+                    riferimentiBlocco(nConnettore) = New BlockReference(New Point3D(0, 0, 0), "bullone", 0)
+                    riferimentiBlocco(nConnettore).Rotate(rotzLoc, Vector3D.AxisX)
+                    riferimentiBlocco(nConnettore).Translate(connettori(nConnettore).punto.X + z _
                                                                       , connettori(nConnettore).punto.Y + y + ArchivioPiedePilastro.incassoBulloni _
                                                                       , connettori(nConnettore).punto.Z + x)
 
             End Select
-            If Not IsNothing(Bloccocitazione(nConnettore)) Then
-                Bloccocitazione(nConnettore).Rotate(-ang * (PI / 180), Vector3D.AxisY)
-                SW.Entities.Add(Bloccocitazione(nConnettore))
+            If Not IsNothing(riferimentiBlocco(nConnettore)) Then
+                riferimentiBlocco(nConnettore).Rotate(-ang * (PI / 180), Vector3D.AxisY)
+                SW.Entities.Add(riferimentiBlocco(nConnettore))
             End If
 
             'cerco le pareti
@@ -362,10 +362,10 @@ Partial Module Joint_Grafica3D
         'chiodi
         Dim connettoreLay As Short = SW.Layers.Add("layConnettore", Color.Green)
 
-        Dim Bloccocitazione(0 To nrig, 0 To ncol) As BlockReference
+        Dim riferimentiBlocco(0 To nrig, 0 To ncol) As BlockReference
 
-        Bloccocitazione(0, 0) = New BlockReference(New Point3D(0, 0, 0), "Connettore", 0)
-        Bloccocitazione(0, 0).Rotate(4.71238898038469, Vector3D.AxisX)
+        riferimentiBlocco(0, 0) = New BlockReference(New Point3D(0, 0, 0), "Connettore", 0)
+        riferimentiBlocco(0, 0).Rotate(4.71238898038469, Vector3D.AxisX)
 
 
         ' These offsets centre the grid. With ncol = 3 and dcol = 40, offc = 40 and the columns
@@ -380,19 +380,19 @@ Partial Module Joint_Grafica3D
                 ' Label numbers start at 0 and run row by row, so the connector at row xi, column
                 ' xj gets xi * ncol + xj.
                 NFiglY += 1
-                Bloccocitazione(xi, xj) = New BlockReference(New Point3D(0, 0, 0), "Connettore", 0)
-                Bloccocitazione(xi, xj).Rotate(rotzLoc, Vector3D.AxisX)
+                riferimentiBlocco(xi, xj) = New BlockReference(New Point3D(0, 0, 0), "Connettore", 0)
+                riferimentiBlocco(xi, xj).Rotate(rotzLoc, Vector3D.AxisX)
 
                 Dim tx As Single = xi * drig + offr
                 Dim ty As Single = -spessoreAncoratoDaYnullo - spessorePerConnettore
                 Dim tz As Single = -xj * dcol + hsup + offc
-                Bloccocitazione(xi, xj).Translate(tx, ty, tz)
+                riferimentiBlocco(xi, xj).Translate(tx, ty, tz)
                 ' This rotates about the world Y axis after the translation, so the whole pattern
                 ' swings by ang around the origin. Rotating before translating would only spin
                 ' each connector in place.
-                Bloccocitazione(xi, xj).Rotate(-ang * (PI / 180), Vector3D.AxisY)
+                riferimentiBlocco(xi, xj).Rotate(-ang * (PI / 180), Vector3D.AxisY)
 
-                SW.Entities.Add(Bloccocitazione(xi, xj))
+                SW.Entities.Add(riferimentiBlocco(xi, xj))
 
                 If flagEt Then
 
