@@ -394,10 +394,8 @@ Public Class DxfWrite
 
     Private Function DXF_BlockHeader() As String
         'Blocks are used to create solid filled areas as filled areas have to be contained within a block
-        Dim S As String
 
-        S = "SECTION" & vbCrLf & "  2" & vbCrLf & "BLOCKS" & vbCrLf & "  0" & vbCrLf
-        Return S
+        Return "SECTION" & vbCrLf & "  2" & vbCrLf & "BLOCKS" & vbCrLf & "  0" & vbCrLf
 
     End Function
 
@@ -422,10 +420,8 @@ Public Class DxfWrite
     End Function
 
     Private Function DXF_BlockFooter() As String
-        Dim S As String
 
-        S = "ENDSEC" & vbCrLf & "0" & vbCrLf
-        Return S
+        Return "ENDSEC" & vbCrLf & "0" & vbCrLf
 
     End Function
 

@@ -333,8 +333,7 @@ Public Class CaricaCataloghiLingua
     End Sub
     Public Property Nschede() As Object
         Get
-            Nschede = Wb.Worksheets.Count
-            Return Nschede
+            Return Wb.Worksheets.Count
         End Get
         Set(ByVal Value As Object)
 

@@ -814,7 +814,7 @@ Module A41_Joint_vitiTuttoFiletto
                 .generali.classeServizio = CType(scheda.cmb_classeServ3.SelectedIndex, ClasseServ)
                 '---------------------------
                 Dim Clegno As ParametriLegno_EN14080_EN14081.classe = ParametriLegno_EN14080_EN14081.minimo(CType(.LegnoPrincipale.CL, ParametriLegno_EN14080_EN14081.classe), CType(.LegnoSecondaria.CL, ParametriLegno_EN14080_EN14081.classe))
-                tmpNorma = HBS_e_viti.definisce_yM_Kmod(CType(.generali.classeServizio, ClasseServ), CType(.generali.classeCarico, classeCar), Clegno, ParametriPannelliEN636_300_312.tipo_pannello.CompensatoTipo1)
+                tmpNorma = HBS_e_viti.definisce_yM_Kmod(.generali.classeServizio, .generali.classeCarico, Clegno, ParametriPannelliEN636_300_312.tipo_pannello.CompensatoTipo1)
                 kmod = tmpNorma.kmodLegno
                 .yMacciaioColl = tmpNorma.yM2acciaio
                 .yMacciaioMat = tmpNorma.yMacciaio
@@ -1245,8 +1245,7 @@ Module A41_Joint_vitiTuttoFiletto
             Case Else
                 kapa_v = 1 / (beta_v + Math.Sqrt(beta_v ^ 2 - l_barra_v ^ 2))
         End Select
-        Dim tmp As Single = kapa_v * Fsnr
-        Return tmp
+        Return kapa_v * Fsnr
     End Function
 
     ''' <summary>

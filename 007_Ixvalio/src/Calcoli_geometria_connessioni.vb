@@ -748,8 +748,7 @@ Module Calcoli_geometria_connessioni
     Public Function distanzaFRA(ByVal a As Point, ByVal b As Point) As Single
         Dim catX As Single = Math.Abs(a.X - b.X)
         Dim catY As Single = Math.Abs(a.Y - b.Y)
-        Dim c As Single = Math.Sqrt((catX ^ 2 + catY ^ 2))
-        Return c
+        Return Math.Sqrt((catX ^ 2 + catY ^ 2))
     End Function
     Public Function Neff_parallelo(ByVal tipoConnettore As tipoFerramenta, ByVal nf As Short, ByVal df As Single, ByVal d As Single) As Single
 

@@ -684,7 +684,7 @@ Partial Module Joint_Grafica3D
                 ' The rebuilt solid is appended at the end of the list on its original layer, so
                 ' nEntity no longer indexes it after this.
                 SW.Entities.RemoveAt(trave1.nEntity)
-                SW.Entities.Add(trave1.elementoSolido, CType(trave1.nlay, Short))
+                SW.Entities.Add(trave1.elementoSolido, trave1.nlay)
 
             End If
             If trave1a.esiste Then
@@ -693,7 +693,7 @@ Partial Module Joint_Grafica3D
                 Else
                     SW.Entities.RemoveAt(trave1a.nEntity)
                 End If
-                SW.Entities.Add(trave1a.elementoSolido, CType(trave1a.nlay, Short))
+                SW.Entities.Add(trave1a.elementoSolido, trave1a.nlay)
 
             End If
         End If
