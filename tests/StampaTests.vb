@@ -64,9 +64,9 @@ Public Class StampaTests
         Process.Start("chmod", "+x """ & cartella & "/xdg-open""").WaitForExit()
         Dim path0 As String = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", cartella & ":" & path0)
-        GestioneOpzioni.opzioni.lingua = 1
+        GestioneOpzioni.opzioni.lingua = Gestione_Archivi.ParametriLingua.lingue.English
         f.btn_help_0.PerformClick()
-        GestioneOpzioni.opzioni.lingua = 0
+        GestioneOpzioni.opzioni.lingua = Gestione_Archivi.ParametriLingua.lingue.italiano
         Environment.SetEnvironmentVariable("PATH", path0)
         For n = 1 To 20
             If IO.File.Exists(cartella & "/aperto") Then Exit For

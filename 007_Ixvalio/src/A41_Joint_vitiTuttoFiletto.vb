@@ -512,10 +512,10 @@ Module A41_Joint_vitiTuttoFiletto
                     tmpFerramenta.zp = tmpFerramenta.xa1CG * tmpFerramenta.vite.Dfiletto / Math.Cos(tmpFerramenta.angloVite)
             End Select
             '----------
-            tmpFerramenta.ViteDx_angoloSecondaria = tmpFerramenta.angloVite + tmpFerramenta.angoloSecondaria * 0.017453292F
+            tmpFerramenta.ViteDx_angoloSecondaria = tmpFerramenta.angloVite + tmpFerramenta.angoloSecondaria * DEG_rad
             tmpFerramenta.ViteDx_angoloPrincipale = 1.5707964F
             tmpFerramenta.ViteSx_angoloPrincipale = 1.5707964F
-            tmpFerramenta.ViteSx_angoloSecondaria = tmpFerramenta.angloVite - tmpFerramenta.angoloSecondaria * 0.017453292F
+            tmpFerramenta.ViteSx_angoloSecondaria = tmpFerramenta.angloVite - tmpFerramenta.angoloSecondaria * DEG_rad
             '------------------
             tmpFerramenta.LsenzaFiletto = tmpFerramenta.vite.Lvite - tmpFerramenta.vite.Lfiletto
             '--------------------------
@@ -524,14 +524,14 @@ Module A41_Joint_vitiTuttoFiletto
             tmpFerramenta.Lf3 = tmpFerramenta.vite.Lvite / 2 + tmpFerramenta.LincassoSx + tmpFerramenta.vite.Dtesta / 2 * Math.Cos(tmpFerramenta.angloVite) / Math.Tan(tmpFerramenta.angloVite)
             tmpFerramenta.Lf4 = tmpFerramenta.vite.Lvite / 2
             '-----
-            tmpFerramenta.gamma1 = tmpFerramenta.angloVite + tmpFerramenta.angoloSecondaria * 0.017453292F
+            tmpFerramenta.gamma1 = tmpFerramenta.angloVite + tmpFerramenta.angoloSecondaria * DEG_rad
             tmpFerramenta.gamma2 = tmpFerramenta.angloVite
             tmpFerramenta.gamma3 = tmpFerramenta.angloVite
-            tmpFerramenta.gamma4 = tmpFerramenta.angloVite - tmpFerramenta.angoloSecondaria * 0.017453292F
+            tmpFerramenta.gamma4 = tmpFerramenta.angloVite - tmpFerramenta.angoloSecondaria * DEG_rad
             '-----------lato destra
-            tmpFerramenta.mNT = tmpFerramenta.Lf1 * Math.Cos(tmpFerramenta.angloVite) / Math.Cos(tmpFerramenta.angoloSecondaria * 0.017453292F)
-            tmpFerramenta.mNTdx = tmpFerramenta.mNT * Math.Cos(tmpFerramenta.angoloSecondaria * 0.017453292F)  '------asse x globale
-            tmpFerramenta.mNTdy = tmpFerramenta.mNT * Math.Sin(tmpFerramenta.angoloSecondaria * 0.017453292F)  '------asse y globale
+            tmpFerramenta.mNT = tmpFerramenta.Lf1 * Math.Cos(tmpFerramenta.angloVite) / Math.Cos(tmpFerramenta.angoloSecondaria * DEG_rad)
+            tmpFerramenta.mNTdx = tmpFerramenta.mNT * Math.Cos(tmpFerramenta.angoloSecondaria * DEG_rad)  '------asse x globale
+            tmpFerramenta.mNTdy = tmpFerramenta.mNT * Math.Sin(tmpFerramenta.angoloSecondaria * DEG_rad)  '------asse y globale
             tmpFerramenta.hNT = tmpFerramenta.Lf1 * Math.Sin(tmpFerramenta.angloVite)
             tmpFerramenta.mNT1 = tmpFerramenta.Lf2 * Math.Cos(tmpFerramenta.angloVite)
             tmpFerramenta.hNT1 = tmpFerramenta.Lf2 * Math.Sin(tmpFerramenta.angloVite)
@@ -987,8 +987,8 @@ Module A41_Joint_vitiTuttoFiletto
                 compila(stringheOut1, "Lunghezza penetrazione lato punta ", "", Format(.Lf4, "0"), 1, False, "mm", False)
                 compila(stringheOut1, "Lunghezza filettata lato punta ", "tf2", Format(.Lfil4, "0"), 1, False, "mm", False)
                 '**********************
-                compila(stringheOut1, "Angolo vite/fibra lato testa - trave principale ", "γ2,p", Format(.ViteSx_angoloPrincipale * 57.29578F, "0.00"), 1, False, "°", False)
-                compila(stringheOut1, "Angolo vite/fibra lato punta - trave secondaria ", "γ2,s", Format(.ViteSx_angoloSecondaria * 57.29578F, "0.00"), 1, False, "°", False)
+                compila(stringheOut1, "Angolo vite/fibra lato testa - trave principale ", "γ2,p", Format(.ViteSx_angoloPrincipale * rad_DEG, "0.00"), 1, False, "°", False)
+                compila(stringheOut1, "Angolo vite/fibra lato punta - trave secondaria ", "γ2,s", Format(.ViteSx_angoloSecondaria * rad_DEG, "0.00"), 1, False, "°", False)
                 '*******************************
                 compila(stringheOut1, "Resistenza caratteristica ad estrazione viti lato testa - trave principale ", "Fax,Rk,3", Format(.resistenzaKviteSxLatoTesta * 0.001F, "0.00"), 1, False, "KN", False)
                 compila(stringheOut1, "Resistenza caratteristica ad estrazione viti lato punta - trave secondaria ", "Fax,Rk,4", Format(.resistenzaKviteSxLatoPunta * 0.001F, "0.00"), 1, False, "KN", False)
@@ -1001,8 +1001,8 @@ Module A41_Joint_vitiTuttoFiletto
                         compila(stringheOut1, "Lunghezza filettata lato testa ", "tf1", Format(.Lfil1, "0"), 1, False, "mm", False)
                         compila(stringheOut1, "Lunghezza penetrazione lato punta ", "", Format(.Lf2, "0"), 1, False, "mm", False)
                         compila(stringheOut1, "Lunghezza filettata lato punta ", "tf2", Format(.Lfil2, "0"), 1, False, "mm", False)
-                        compila(stringheOut1, "Angolo vite/fibra lato testa - trave secondaria ", "γ1,s", Format(.ViteDx_angoloSecondaria * 57.29578F, "0.00"), 1, False, "°", False)
-                        compila(stringheOut1, "Angolo vite/fibra lato punta - trave principale ", "γ1,p", Format(.ViteDx_angoloPrincipale * 57.29578F, "0.00"), 1, False, "°", False)
+                        compila(stringheOut1, "Angolo vite/fibra lato testa - trave secondaria ", "γ1,s", Format(.ViteDx_angoloSecondaria * rad_DEG, "0.00"), 1, False, "°", False)
+                        compila(stringheOut1, "Angolo vite/fibra lato punta - trave principale ", "γ1,p", Format(.ViteDx_angoloPrincipale * rad_DEG, "0.00"), 1, False, "°", False)
                         '*******************************
                         compila(stringheOut1, "Resistenza caratteristica ad estrazione viti lato testa - trave secondaria ", "Fax,Rk,1", Format(.resistenzaKviteDxLatoTesta * 0.001F, "0.00"), 1, False, "KN", False)
                         compila(stringheOut1, "Resistenza caratteristica ad estrazione viti lato punta - trave principale ", "Fax,Rk,2", Format(.resistenzaKviteDxLatoPunta * 0.001F, "0.00"), 1, False, "KN", False)

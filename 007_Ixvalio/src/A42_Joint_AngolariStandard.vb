@@ -1074,7 +1074,7 @@ Module A42_Joint_AngolariStandard
                          Format(.CaratteristicheFori(i).xy.Y, "0")
                datiT(2) = Format(.CaratteristicheFori(i).forze.forzaTot, "0")
                ' Angles are stored in radians; 57.29578 converts them to degrees.
-               datiT(3) = Format(.CaratteristicheFori(i).forze.angoloForzaTot * 57.29578F, "0.00")
+               datiT(3) = Format(.CaratteristicheFori(i).forze.angoloForzaTot * rad_DEG, "0.00")
                datiT(4) = ""
                datiT(5) = .CaratteristicheFori(i).attivo.ToString
                datiT(6) = .CaratteristicheFori(i).ValoriNonAttivi

@@ -247,7 +247,7 @@ Module A8_Joint_LegnoLegno
             If Not controlla_input_continuo(scheda, controllo.maggioreDiZero, cod.Hsecondaria, "altezza trave secondaria", "mm") Then check = False
 
             '----------------
-            cod.pendSec = Math.Abs(TxtToSng(scheda.txt_CR_pend.Text) * 0.017453292F)
+            cod.pendSec = Math.Abs(TxtToSng(scheda.txt_CR_pend.Text) * DEG_rad)
 
             '----------------
             cod.baseInferioreCoda = TxtToSng(scheda.txt_CR_bc1.Text)
@@ -257,10 +257,10 @@ Module A8_Joint_LegnoLegno
             Select Case calcoloLegnoLegno
                 Case tipoCalcoloLegnoLegno.codaDiRondine
                     '--------------
-                    cod.angoloCoda = TxtToSng(scheda.txt_CR_beta.Text) * 0.017453292F
-                    If Not controlla_input_continuo(scheda, controllo.maggioreDi, cod.angoloCoda * 57.29578F, "angolo coda di rondine", "°", 3) Then check = False
+                    cod.angoloCoda = TxtToSng(scheda.txt_CR_beta.Text) * DEG_rad
+                    If Not controlla_input_continuo(scheda, controllo.maggioreDi, cod.angoloCoda * rad_DEG, "angolo coda di rondine", "°", 3) Then check = False
                     '--------------
-                    cod.conicitaCoda = TxtToSng(scheda.txt_CR_alfa.Text) * 0.017453292F
+                    cod.conicitaCoda = TxtToSng(scheda.txt_CR_alfa.Text) * DEG_rad
                     If Not controlla_input_continuo(scheda, controllo.maggiorUgualeZero, cod.conicitaCoda, "angolo conicità coda di rondine", "mm") Then check = False
                 ' A tenon has no dovetail angle and no taper, so offset becomes 0 below and every
                 ' head value equals its interface value.
@@ -586,10 +586,10 @@ Module A8_Joint_LegnoLegno
                         ' This is the bearing area of a 1° strip of arc: width times R times 1° in
                         ' radians. For example, binf = 70 and R = 31.06 give about 37.9 mm² per
                         ' step.
-                        Dim areaRad As Single = binf * .raggio * 1 * 0.017453292F
+                        Dim areaRad As Single = binf * .raggio * 1 * DEG_rad
 
                         '------inclinato
-                        incliCodaDeg = .angoloCoda * 57.29578F
+                        incliCodaDeg = .angoloCoda * rad_DEG
 
                         ' i is inferred as Single and steps by 1° from β to 90°. Each step adds
                         ' one 1° strip of one half of the arc. The factor 2 below covers the
@@ -603,14 +603,14 @@ Module A8_Joint_LegnoLegno
                             cmp = cmp * .kmodSec / .yMlegnoMatSec
 
                             Select Case Int(i)
-                                Case Int(.angoloCoda * 57.29578F)
+                                Case Int(.angoloCoda * rad_DEG)
                                     fcd1Sec = cmp
                                 Case Else
                                     fcd2Sec = cmp
                             End Select
 
                             Dim parz As Single = cmp * areaRad
-                            RdSecond = RdSecond + 2 * parz * Math.Cos(Math.PI / 2 - i * 0.017453292F)
+                            RdSecond = RdSecond + 2 * parz * Math.Cos(Math.PI / 2 - i * DEG_rad)
                         Next
                         '------------
 
@@ -618,7 +618,7 @@ Module A8_Joint_LegnoLegno
 
                         If .distribuzionePressioni = pressioniCoda.tutto Then
                             '-----------------------------------PORZIONE incliato(1)
-                            wSUR = Math.PI / 2 - pend * .angoloCoda * 57.29578F
+                            wSUR = Math.PI / 2 - pend * .angoloCoda * rad_DEG
                             cmp = .legno_secondaria.fc0k * (.legno_secondaria.fc90k * kc90s) / (.legno_secondaria.fc0k * Math.Sin(wSUR) ^ 2 + .legno_secondaria.fc90k * kc90s * Math.Cos(wSUR) ^ 2)
                             cmp = cmp * .kmodSec / .yMlegnoMatSec
                             '---
@@ -641,25 +641,25 @@ Module A8_Joint_LegnoLegno
                         '------incidenza pressione giunto principale
                         '----presso vincolo
                         binf2 = .spessoreCoda + min_(.spessoreCoda, 30)
-                        areaRad = binf2 * .raggio * 1 * 0.017453292F
+                        areaRad = binf2 * .raggio * 1 * DEG_rad
                         '------inclinato
 
-                        For i = .angoloCoda * 57.29578F To 90
+                        For i = .angoloCoda * rad_DEG To 90
                             'angolo
-                            Dim r3 As Single = i * 0.017453292F
+                            Dim r3 As Single = i * DEG_rad
                             'kc90
                             cmpPrin = .legno_principale.fc0k * (.legno_principale.fc90k * kc90p) / (.legno_principale.fc0k * Math.Sin(r3) ^ 2 + .legno_principale.fc90k * kc90p * Math.Cos(r3) ^ 2)
                             cmpPrin = cmpPrin * .kmodPrinc / .yMlegnoMatPrinc
 
                             Select Case Int(i)
-                                Case Int(.angoloCoda * 57.29578F)
+                                Case Int(.angoloCoda * rad_DEG)
                                     fcd1 = cmpPrin
                                 Case Else
                                     fcd2 = cmpPrin
                             End Select
 
                             Dim parz As Single = cmpPrin * areaRad
-                            Rd = Rd + 2 * parz * Math.Cos(Math.PI / 2 - i * 0.017453292F)
+                            Rd = Rd + 2 * parz * Math.Cos(Math.PI / 2 - i * DEG_rad)
                         Next
                         '------------
                         If .distribuzionePressioni = pressioniCoda.tutto Then
@@ -712,10 +712,10 @@ Module A8_Joint_LegnoLegno
                                 incliCodaRad = .pendSec
                                 pend = incliCodaRad / 90
                                 binf = .spessoreCoda + min_(.spessoreCoda, 30)
-                                Dim areaRad As Single = binf * .raggio * 1 * 0.017453292F
+                                Dim areaRad As Single = binf * .raggio * 1 * DEG_rad
 
                                 '------inclinato
-                                incliCodaDeg = .angoloCoda * 57.29578F
+                                incliCodaDeg = .angoloCoda * rad_DEG
 
                                 For i = incliCodaDeg To 90
                                     'angolo
@@ -725,14 +725,14 @@ Module A8_Joint_LegnoLegno
                                     cmp = cmp * .kmodSec / .yMlegnoMatSec
 
                                     Select Case Int(i)
-                                        Case Int(.angoloCoda * 57.29578F)
+                                        Case Int(.angoloCoda * rad_DEG)
                                             fcd1Sec = cmp
                                         Case 90
                                             fcd2Sec = cmp
                                     End Select
 
                                     Dim parz As Single = cmp * areaRad
-                                    RdSecond = RdSecond + 2 * parz * Math.Cos(Math.PI / 2 - i * 0.017453292F)
+                                    RdSecond = RdSecond + 2 * parz * Math.Cos(Math.PI / 2 - i * DEG_rad)
                                 Next
 
                                 .verificapressioneSecondaria.valore = .Taglio / RdSecond
@@ -743,24 +743,24 @@ Module A8_Joint_LegnoLegno
                                 '------incidenza pressione giunto principale
                                 '----presso vincolo
                                 binf2 = .spessoreCoda + min_(.spessoreCoda, 30)
-                                areaRad = binf2 * .raggio * 1 * 0.017453292F
+                                areaRad = binf2 * .raggio * 1 * DEG_rad
                                 '------inclinato
-                                For i = .angoloCoda * 57.29578F To 90
+                                For i = .angoloCoda * rad_DEG To 90
                                     'angolo
-                                    Dim r3 As Single = i * 0.017453292F
+                                    Dim r3 As Single = i * DEG_rad
                                     'kc90
                                     cmpPrin = .legno_principale.fc0k * (.legno_principale.fc90k * kc90p) / (.legno_principale.fc0k * Math.Sin(r3) ^ 2 + .legno_principale.fc90k * kc90p * Math.Cos(r3) ^ 2)
                                     cmpPrin = cmpPrin * .kmodPrinc / .yMlegnoMatPrinc
 
                                     Select Case Int(i)
-                                        Case Int(.angoloCoda * 57.29578F)
+                                        Case Int(.angoloCoda * rad_DEG)
                                             fcd1 = cmpPrin
                                         Case 90
                                             fcd2 = cmpPrin
                                     End Select
 
                                     Dim parz As Single = cmpPrin * areaRad
-                                    Rd = Rd + 2 * parz * Math.Cos(Math.PI / 2 - i * 0.017453292F)
+                                    Rd = Rd + 2 * parz * Math.Cos(Math.PI / 2 - i * DEG_rad)
                                 Next
 
                                 '----------------collasso compressione
@@ -980,7 +980,7 @@ Module A8_Joint_LegnoLegno
                 ModCalc.compila(Uscita, "Base trave secondaria", "bs", frmt(.Bsecondaria, "0", 0), , , "mm")
                 ModCalc.compila(Uscita, "Altezza trave secondaria", "hs", frmt(.Hsecondaria, "0", 0), , , "mm")
                 ModCalc.compila(Uscita, "Tipo legno secondaria ", , .legno_secondaria.testoSintetico)
-                ModCalc.compila(Uscita, "Pendenza secondaria", "p", Format(.pendSec * 57.29578F, "0.00"), , , "°")
+                ModCalc.compila(Uscita, "Pendenza secondaria", "p", Format(.pendSec * rad_DEG, "0.00"), , , "°")
 
                 ' If neither option is checked the string stays Nothing, and the & operator then
                 ' adds nothing.
@@ -996,9 +996,9 @@ Module A8_Joint_LegnoLegno
                 Select Case calcoloLegnoLegno
                     Case tipoCalcoloLegnoLegno.codaDiRondine
                         ModCalc.compila(Uscita, "GEOMETRIA CODA DI RONDINE:" & stringaLatiScoll, , , 2, 1)
-                        ModCalc.compila(Uscita, "angolo verticale", "β", Format(.angoloCoda * 57.29578F, "0.00"), , , "°")
+                        ModCalc.compila(Uscita, "angolo verticale", "β", Format(.angoloCoda * rad_DEG, "0.00"), , , "°")
                         ModCalc.compila(Uscita, "spessore coda", "s", Format(.spessoreCoda, "0"), , , "mm")
-                        ModCalc.compila(Uscita, "angolo conicità", "α", Format(.conicitaCoda * 57.29578F, "0.00"), , , "°")
+                        ModCalc.compila(Uscita, "angolo conicità", "α", Format(.conicitaCoda * rad_DEG, "0.00"), , , "°")
                         ModCalc.compila(Uscita, "spostamento verticale", "z", Format(.spostamentoZ, "0"), , , "mm")
 
                         ModCalc.compila(Uscita, "su interfaccia trave:", , , 2, 1)

@@ -44,7 +44,7 @@ Module A9_Joint_Parete
         VNCParete.materialeFondazione = New cls_Materiali.parametriCalcestruzzo_EC2
         Dim car As Boolean = Carica
         Carica = True
-        VNCParete.materialeFondazione.carica_lista_classi(scheda.cmb_Parete_RIT1ancoranteL2CA, 0, CType(1, cls_Materiali.parametriCalcestruzzo_EC2.tipoStringa))
+        VNCParete.materialeFondazione.carica_lista_classi(scheda.cmb_Parete_RIT1ancoranteL2CA, 0, cls_Materiali.parametriCalcestruzzo_EC2.tipoStringa.descrizione)
         If VNCParete.ancoraggiPareti(0).IndiceCataloghi.nCat > 0 Then VNCParete.ancoraggiPareti(0).caricaComboCataloghiAziende(scheda.cmb_pareti_aziende)
         Carica = car
         azioniSettaggio_1(scheda)

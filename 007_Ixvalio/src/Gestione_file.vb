@@ -436,7 +436,7 @@ Module Gestione_file
             End If
 
             scheda.txt_BMFb.Text = .b
-            scheda.txt_BMFang.Text = Format((.ang * 57.29578F), "0.00")
+            scheda.txt_BMFang.Text = Format((.ang * rad_DEG), "0.00")
             scheda.txt_BMFbs.Text = .bs
             scheda.txt_BMFhs.Text = .hs
             scheda.txt_BMFsf.Text = .sf
@@ -682,7 +682,7 @@ Module Gestione_file
             scheda.cmb_pareti_aziende.SelectedIndex = .indiceAzienda
             azioniSettaggio_1(scheda)
 
-            VNCParete.materialeFondazione.carica_lista_classi(scheda.cmb_Parete_RIT1ancoranteL2CA, 0, CType(1, cls_Materiali.parametriCalcestruzzo_EC2.tipoStringa))
+            VNCParete.materialeFondazione.carica_lista_classi(scheda.cmb_Parete_RIT1ancoranteL2CA, 0, cls_Materiali.parametriCalcestruzzo_EC2.tipoStringa.descrizione)
             scheda.cmb_Parete_RIT1ancoranteL2CA.SelectedIndex = .materialeFondazione.indice_classe
             Select Case .tipoDistribuzione
                 Case tipiDistribuzione.HDang_TAGang
@@ -775,13 +775,13 @@ Module Gestione_file
             scheda.txt_CR_hs.Text = Format((.Hsecondaria), "0")
             scheda.cmb_CR_legnoSec.SelectedIndex = (.legno_secondaria.indice_Classe)
             scheda.txt_CR_bc1.Text = Format((.baseInferioreCoda), "0")
-            scheda.txt_CR_beta.Text = Format((.angoloCoda * 57.29578F), "0.00")
+            scheda.txt_CR_beta.Text = Format((.angoloCoda * rad_DEG), "0.00")
             scheda.txt_CR_z.Text = Format((.spostamentoZ), "0")
             scheda.txt_CR_sp.Text = Format((.spessoreCoda), "0")
             Select Case .tipoCalcolo
                 Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.codaDiRondine
-                    scheda.txt_CR_alfa.Text = Format((.conicitaCoda * 57.29578F), "0.00")
-                    scheda.txt_CR_pend.Text = Format((.pendSec * 57.29578F), "0.00")
+                    scheda.txt_CR_alfa.Text = Format((.conicitaCoda * rad_DEG), "0.00")
+                    scheda.txt_CR_pend.Text = Format((.pendSec * rad_DEG), "0.00")
                     Select Case .distribuzionePressioni
                         Case A8_Joint_LegnoLegno.pressioniCoda.soloCurva
                             scheda.rdb_CR_soloCur.Checked = True

@@ -163,19 +163,19 @@ Partial Module Joint_Grafica3D
         ' 57.29578 turns the angle in radians into degrees. The beam is shifted back by its half
         ' length times (1 - degrees/90). For example, 0.7854 rad is 45°, which gives 250 -
         ' 45/90*250 = 125.
-        difX = (larghSero / 2 - (connessione.ang * 57.29578F) / 90 * larghSero / 2)
+        difX = (larghSero / 2 - (connessione.ang * rad_DEG) / 90 * larghSero / 2)
         Dim difZ As Single
         ' Above 45° no vertical shift is applied. At or below it, the shift uses the same ratio on
         ' half of largh.
-        If connessione.ang * 57.29578F > 45 Then
+        If connessione.ang * rad_DEG > 45 Then
             difZ = 0
         Else
-            difZ = largh / 2 - (connessione.ang * 57.29578F) / 90 * largh / 2
+            difZ = largh / 2 - (connessione.ang * rad_DEG) / 90 * largh / 2
         End If
 
         ' The main beam is tilted by 90 minus the angle in degrees, so an angle of 90° leaves it
         ' unrotated.
-        Dim solidoTrave As solido = creaTraveCentrata(larghezza_colonna, largh, larghSero, direzione.Xangolato, -larghSero / 2 + difX, larghezza_colonna / 2, largh / 2 - difZ, 0, 90 - connessione.ang * 57.29578F, 0, "trv_princ", , 150)
+        Dim solidoTrave As solido = creaTraveCentrata(larghezza_colonna, largh, larghSero, direzione.Xangolato, -larghSero / 2 + difX, larghezza_colonna / 2, largh / 2 - difZ, 0, 90 - connessione.ang * rad_DEG, 0, "trv_princ", , 150)
         solidoTrave.nlay = VP.Layers.Add(solidoTrave.lay)
         VP.Entities.Add(solidoTrave.elementoSolido, solidoTrave.nlay)
 

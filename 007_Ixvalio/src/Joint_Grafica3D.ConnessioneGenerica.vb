@@ -86,17 +86,17 @@ Partial Module Joint_Grafica3D
         ' where the a1DEGorig and a2DEGorig terms change sign. 0.017453292 is pi/180 and converts
         ' degrees to radians.
         If angRAD >= 0 AndAlso angRAD <= Math.PI / 2 Then
-            ang1RAD = Math.PI / 2 + angR - connessione.a2DEGorig * 0.017453292F + connessione.a1DEGorig * 0.017453292F
-            ang2RAD = Math.PI - angR - connessione.a2DEGorig * 0.017453292F + connessione.a1DEGorig * 0.017453292F
+            ang1RAD = Math.PI / 2 + angR - connessione.a2DEGorig * DEG_rad + connessione.a1DEGorig * DEG_rad
+            ang2RAD = Math.PI - angR - connessione.a2DEGorig * DEG_rad + connessione.a1DEGorig * DEG_rad
         ElseIf angRAD >= Math.PI / 2 AndAlso angRAD <= Math.PI Then
-            ang1RAD = Math.PI / 2 - angR - connessione.a2DEGorig * 0.017453292F + connessione.a1DEGorig * 0.017453292F
-            ang2RAD = angR - connessione.a2DEGorig * 0.017453292F + connessione.a1DEGorig * 0.017453292F
+            ang1RAD = Math.PI / 2 - angR - connessione.a2DEGorig * DEG_rad + connessione.a1DEGorig * DEG_rad
+            ang2RAD = angR - connessione.a2DEGorig * DEG_rad + connessione.a1DEGorig * DEG_rad
         ElseIf angRAD >= Math.PI AndAlso angRAD <= Math.PI * 3 / 2 Then
-            ang1RAD = Math.PI / 2 + angR - connessione.a2DEGorig * 0.017453292F + connessione.a1DEGorig * 0.017453292F
-            ang2RAD = Math.PI - angR - connessione.a2DEGorig * 0.017453292F + connessione.a1DEGorig * 0.017453292F
+            ang1RAD = Math.PI / 2 + angR - connessione.a2DEGorig * DEG_rad + connessione.a1DEGorig * DEG_rad
+            ang2RAD = Math.PI - angR - connessione.a2DEGorig * DEG_rad + connessione.a1DEGorig * DEG_rad
         Else
-            ang1RAD = Math.PI / 2 + angR + connessione.a2DEGorig * 0.017453292F - connessione.a1DEGorig * 0.017453292F
-            ang2RAD = Math.PI - angR + connessione.a2DEGorig * 0.017453292F - connessione.a1DEGorig * 0.017453292F
+            ang1RAD = Math.PI / 2 + angR + connessione.a2DEGorig * DEG_rad - connessione.a1DEGorig * DEG_rad
+            ang2RAD = Math.PI - angR + connessione.a2DEGorig * DEG_rad - connessione.a1DEGorig * DEG_rad
         End If
 
         Select Case connessione.collegati
@@ -148,24 +148,24 @@ Partial Module Joint_Grafica3D
         Dim dalfaDEG As Single = connessione.a1DEGorig - connessione.a2DEGorig
 
         If dalfaDEG >= 0 AndAlso dalfaDEG <= 90 Then
-            sp = sporgenzaPunta - connessione.a1DEGorig * 0.017453292F + connessione.a2DEGorig * 0.017453292F
+            sp = sporgenzaPunta - connessione.a1DEGorig * DEG_rad + connessione.a2DEGorig * DEG_rad
         ElseIf dalfaDEG >= 90 AndAlso dalfaDEG <= 180 Then
-            sp = sporgenzaPunta + connessione.a1DEGorig * 0.017453292F - connessione.a2DEGorig * 0.017453292F - Math.PI
+            sp = sporgenzaPunta + connessione.a1DEGorig * DEG_rad - connessione.a2DEGorig * DEG_rad - Math.PI
         ElseIf dalfaDEG >= -90 AndAlso dalfaDEG <= 0 Then
-            sp = sporgenzaPunta + connessione.a1DEGorig * 0.017453292F - connessione.a2DEGorig * 0.017453292F
+            sp = sporgenzaPunta + connessione.a1DEGorig * DEG_rad - connessione.a2DEGorig * DEG_rad
         ElseIf dalfaDEG >= -180 AndAlso dalfaDEG <= -90 Then
-            sp = sporgenzaPunta - connessione.a1DEGorig * 0.017453292F + connessione.a2DEGorig * 0.017453292F - Math.PI
+            sp = sporgenzaPunta - connessione.a1DEGorig * DEG_rad + connessione.a2DEGorig * DEG_rad - Math.PI
         End If
 
         Dim dalfa2DEG As Single = -connessione.a1DEGorig + connessione.a2DEGorig
         If dalfa2DEG >= 0 AndAlso dalfa2DEG <= 90 Then
-            sp2 = sporgenzaPunta - connessione.a1DEGorig * 0.017453292F + connessione.a2DEGorig * 0.017453292F
+            sp2 = sporgenzaPunta - connessione.a1DEGorig * DEG_rad + connessione.a2DEGorig * DEG_rad
         ElseIf dalfa2DEG >= 90 AndAlso dalfa2DEG <= 180 Then
-            sp2 = sporgenzaPunta + connessione.a1DEGorig * 0.017453292F - connessione.a2DEGorig * 0.017453292F + Math.PI
+            sp2 = sporgenzaPunta + connessione.a1DEGorig * DEG_rad - connessione.a2DEGorig * DEG_rad + Math.PI
         ElseIf dalfa2DEG >= -90 AndAlso dalfa2DEG <= 0 Then
-            sp2 = sporgenzaPunta + connessione.a1DEGorig * 0.017453292F - connessione.a2DEGorig * 0.017453292F
+            sp2 = sporgenzaPunta + connessione.a1DEGorig * DEG_rad - connessione.a2DEGorig * DEG_rad
         ElseIf dalfa2DEG >= -180 AndAlso dalfa2DEG <= -90 Then
-            sp2 = sporgenzaPunta - connessione.a1DEGorig * 0.017453292F + connessione.a2DEGorig * 0.017453292F - Math.PI
+            sp2 = sporgenzaPunta - connessione.a1DEGorig * DEG_rad + connessione.a2DEGorig * DEG_rad - Math.PI
         End If
 
         s = sd * Math.Abs(Math.Cos(sp))
@@ -219,25 +219,25 @@ Partial Module Joint_Grafica3D
         Dim dalfa3DEG As Single = connessione.a1DEGorig - connessione.a2DEGorig
 
         If dalfa3DEG >= 0 AndAlso dalfa3DEG <= 90 Then
-            sp3 = sporgenzaPunta - connessione.a1DEGorig * 0.017453292F + connessione.a2DEGorig * 0.017453292F
+            sp3 = sporgenzaPunta - connessione.a1DEGorig * DEG_rad + connessione.a2DEGorig * DEG_rad
         ElseIf dalfa3DEG >= 90 AndAlso dalfa3DEG <= 180 Then
-            sp3 = sporgenzaPunta + connessione.a1DEGorig * 0.017453292F - connessione.a2DEGorig * 0.017453292F - Math.PI
+            sp3 = sporgenzaPunta + connessione.a1DEGorig * DEG_rad - connessione.a2DEGorig * DEG_rad - Math.PI
         ElseIf dalfa3DEG >= -90 AndAlso dalfa3DEG <= 0 Then
-            sp3 = sporgenzaPunta + connessione.a1DEGorig * 0.017453292F - connessione.a2DEGorig * 0.017453292F
+            sp3 = sporgenzaPunta + connessione.a1DEGorig * DEG_rad - connessione.a2DEGorig * DEG_rad
         ElseIf dalfa3DEG >= -180 AndAlso dalfa3DEG <= -90 Then
-            sp3 = sporgenzaPunta - connessione.a1DEGorig * 0.017453292F + connessione.a2DEGorig * 0.017453292F - Math.PI
+            sp3 = sporgenzaPunta - connessione.a1DEGorig * DEG_rad + connessione.a2DEGorig * DEG_rad - Math.PI
         End If
 
         Dim dalfa4DEG As Single = connessione.a1DEGorig - connessione.a2DEGorig
 
         If dalfa4DEG >= 0 AndAlso dalfa4DEG <= 90 Then
-            sp4 = sporgenzaPunta + connessione.a1DEGorig * 0.017453292F - connessione.a2DEGorig * 0.017453292F
+            sp4 = sporgenzaPunta + connessione.a1DEGorig * DEG_rad - connessione.a2DEGorig * DEG_rad
         ElseIf dalfa4DEG >= 90 AndAlso dalfa4DEG <= 180 Then
-            sp4 = sporgenzaPunta - connessione.a1DEGorig * 0.017453292F + connessione.a2DEGorig * 0.017453292F + Math.PI
+            sp4 = sporgenzaPunta - connessione.a1DEGorig * DEG_rad + connessione.a2DEGorig * DEG_rad + Math.PI
         ElseIf dalfa4DEG >= -90 AndAlso dalfa4DEG <= 0 Then
-            sp4 = sporgenzaPunta - connessione.a1DEGorig * 0.017453292F + connessione.a2DEGorig * 0.017453292F
+            sp4 = sporgenzaPunta - connessione.a1DEGorig * DEG_rad + connessione.a2DEGorig * DEG_rad
         ElseIf dalfa4DEG >= -180 AndAlso dalfa4DEG <= -90 Then
-            sp4 = sporgenzaPunta + connessione.a1DEGorig * 0.017453292F - connessione.a2DEGorig * 0.017453292F - Math.PI
+            sp4 = sporgenzaPunta + connessione.a1DEGorig * DEG_rad - connessione.a2DEGorig * DEG_rad - Math.PI
         End If
 
         s3 = sd * Math.Abs(Math.Cos(sp3))
@@ -599,12 +599,12 @@ Partial Module Joint_Grafica3D
                 Dim leaderCentro As New devDept.Geometry.Point3D(disLeaderY, 0, lung2 / 2)
                 ' This rotates the label point in the XZ plane by element 1's angle. At a1DEGorig
                 ' = 90, a point (x, 0, z) goes to (-z, 0, x).
-                Dim newX As Double = Math.Cos(connessione.a1DEGorig * 0.017453292F) * leaderPunta.X - Math.Sin(connessione.a1DEGorig * 0.017453292F) * leaderPunta.Z
-                Dim newZ As Double = Math.Sin(connessione.a1DEGorig * 0.017453292F) * leaderPunta.X + Math.Cos(connessione.a1DEGorig * 0.017453292F) * leaderPunta.Z
+                Dim newX As Double = Math.Cos(connessione.a1DEGorig * DEG_rad) * leaderPunta.X - Math.Sin(connessione.a1DEGorig * DEG_rad) * leaderPunta.Z
+                Dim newZ As Double = Math.Sin(connessione.a1DEGorig * DEG_rad) * leaderPunta.X + Math.Cos(connessione.a1DEGorig * DEG_rad) * leaderPunta.Z
 
                 ' This applies the same rotation with element 2's angle to place its label.
-                Dim newX2 As Double = Math.Cos(connessione.a2DEGorig * 0.017453292F) * leaderCentro.X - Math.Sin(connessione.a2DEGorig * 0.017453292F) * leaderCentro.Z
-                Dim newZ2 As Double = Math.Sin(connessione.a2DEGorig * 0.017453292F) * leaderCentro.X + Math.Cos(connessione.a2DEGorig * 0.017453292F) * leaderCentro.Z
+                Dim newX2 As Double = Math.Cos(connessione.a2DEGorig * DEG_rad) * leaderCentro.X - Math.Sin(connessione.a2DEGorig * DEG_rad) * leaderCentro.Z
+                Dim newZ2 As Double = Math.Sin(connessione.a2DEGorig * DEG_rad) * leaderCentro.X + Math.Cos(connessione.a2DEGorig * DEG_rad) * leaderCentro.Z
                 Dim leaderPunta2 As New devDept.Geometry.Point3D(newX, 0, newZ)
                 Dim leaderCentro2 As New devDept.Geometry.Point3D(newX2, 0, newZ2)
 

@@ -597,7 +597,7 @@ Partial Module Joint_Grafica3D
                                             dy - b / 2,
                                             dz - h / 2)
                 ' The tilt is about the Y axis through the origin, not through dx.
-                trave.elementoSolido.Rotate(-ry * 0.017453292F, devDept.Geometry.Vector3D.AxisY)
+                trave.elementoSolido.Rotate(-ry * DEG_rad, devDept.Geometry.Vector3D.AxisY)
 
                 '------------------------------------------------------
             Case direzione.menoX
@@ -625,7 +625,7 @@ Partial Module Joint_Grafica3D
                                             dy + b / 2,
                                             dz - h / 2)
                 trave.elementoSolido.Rotate(CSng(Math.PI), devDept.Geometry.Vector3D.AxisZ)
-                trave.elementoSolido.Rotate(-ry * 0.017453292F, devDept.Geometry.Vector3D.AxisY)
+                trave.elementoSolido.Rotate(-ry * DEG_rad, devDept.Geometry.Vector3D.AxisY)
 
 
                 '------------------------------------------------------
@@ -657,13 +657,13 @@ Partial Module Joint_Grafica3D
                         ' Those are the member's side edges when dy is 0, so the member swings
                         ' about an edge rather than its axis. When rz is 0 there is no turn about
                         ' Z.
-                        trave.elementoSolido.Rotate(rz * 0.017453292F, devDept.Geometry.Vector3D.AxisZ,
+                        trave.elementoSolido.Rotate(rz * DEG_rad, devDept.Geometry.Vector3D.AxisZ,
                                                  New Point3D(b / 2, 0, dz))
                     Case Is > 0
-                        trave.elementoSolido.Rotate(rz * 0.017453292F, devDept.Geometry.Vector3D.AxisZ,
+                        trave.elementoSolido.Rotate(rz * DEG_rad, devDept.Geometry.Vector3D.AxisZ,
                                                  New Point3D(-b / 2, 0, dz))
                 End Select
-                trave.elementoSolido.Rotate(rx * 0.017453292F, devDept.Geometry.Vector3D.AxisX,
+                trave.elementoSolido.Rotate(rx * DEG_rad, devDept.Geometry.Vector3D.AxisX,
                                          New Point3D(0, 0, dz))
 
                 '------------------------------------------------------
@@ -744,7 +744,7 @@ Partial Module Joint_Grafica3D
                 trave.elementoSolido.Translate(dx,
                                             dy - b / 2,
                                             dz - h / 2)
-                trave.elementoSolido.Rotate(-angolo * 0.017453292F, devDept.Geometry.Vector3D.AxisY)
+                trave.elementoSolido.Rotate(-angolo * DEG_rad, devDept.Geometry.Vector3D.AxisY)
             
                 '------------------------------------------------------
             Case direzione.menoX
@@ -771,7 +771,7 @@ Partial Module Joint_Grafica3D
                 trave.elementoSolido.Translate(dx,
                                             dy + b / 2,
                                             dz - h / 2)
-                trave.elementoSolido.Rotate(-angolo * 0.017453292F, devDept.Geometry.Vector3D.AxisY)
+                trave.elementoSolido.Rotate(-angolo * DEG_rad, devDept.Geometry.Vector3D.AxisY)
 
 
                 '------------------------------------------------------

@@ -2617,7 +2617,7 @@ Module StampaJoint
 
                 ' Angles are stored in radians, and 57.29578 is 180/π. A stored 0.5236 therefore
                 ' prints as 30.00°.
-                strInput = "Pendenza trave secondaria" & "|" & "p" & "|" & "=" & "|" & Format(.pendSec * 57.29578F, "0.00") & "°"
+                strInput = "Pendenza trave secondaria" & "|" & "p" & "|" & "=" & "|" & Format(.pendSec * rad_DEG, "0.00") & "°"
                 cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
 
                 offimage = 20
@@ -2641,11 +2641,11 @@ Module StampaJoint
                     Case A8_Joint_LegnoLegno.tipoCalcoloLegnoLegno.codaDiRondine
                         strInput = "Base inferiore" & "|" & "b'" & "|" & "=" & "|" & Format(.baseInferioreCoda, "0") & " mm"
                         cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
-                        strInput = "Angolo verticale coda" & "|" & "β" & "|" & "=" & "|" & Format(.angoloCoda * 57.29578F, "0.00") & "°"
+                        strInput = "Angolo verticale coda" & "|" & "β" & "|" & "=" & "|" & Format(.angoloCoda * rad_DEG, "0.00") & "°"
                         cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
                         strInput = "Spessore coda" & "|" & "s" & "|" & "=" & "|" & Format(.spessoreCoda, "0") & " mm"
                         cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
-                        strInput = "Angolo conicità coda" & "|" & "α" & "|" & "=" & "|" & Format(.conicitaCoda * 57.29578F, "0.00") & "°"
+                        strInput = "Angolo conicità coda" & "|" & "α" & "|" & "=" & "|" & Format(.conicitaCoda * rad_DEG, "0.00") & "°"
                         cls_bmp.scrive_stringaDistanziata(strInput, colstr, colsigl, colval, Scrivi_su_bmp.stile.descrizione, Scrivi_su_bmp.colore.nero, col_note, 1)
 
                         strInput = "Spostamento verticale da intradosso" & "|" & "z" & "|" & "=" & "|" & Format(.spostamentoZ, "0") & " mm"
