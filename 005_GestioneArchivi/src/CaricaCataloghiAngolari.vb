@@ -233,7 +233,6 @@ Public Class CaricaCataloghiAngolari
             Using fsindice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
                 Dim bfIndice As New BinaryFormatter
                 indiceCataloghi = CType(bfIndice.Deserialize(fsindice), ArcIndiceCat)
-                fsindice.Close()
             End Using
         Catch ex As FileNotFoundException
 
@@ -263,7 +262,6 @@ Public Class CaricaCataloghiAngolari
             Using fsindice As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
                 Dim bfIndice As New BinaryFormatter
                 indiceCataloghi = CType(bfIndice.Deserialize(fsindice), ArcIndiceCat)
-                fsindice.Close()
             End Using
         Catch
             Return

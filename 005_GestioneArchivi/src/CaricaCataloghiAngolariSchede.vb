@@ -421,7 +421,6 @@ Public Class CaricaCataloghiAngolariSchede
             Using strmFile1 As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
                 Dim binaryFmt1 As New BinaryFormatter
                 indiceCataloghi = binaryFmt1.Deserialize(strmFile1)
-                strmFile1.Close()
             End Using
         Catch ex As FileNotFoundException
             'new file

@@ -135,7 +135,6 @@ Public Class CaricaCataloghiLingua
             Dim formatter = New BinaryFormatter
 
             Me.indiceLingue = CType(formatter.Deserialize(inStr), StrutturaCatalogoLingua)
-            inStr.Close()
             End Using
             Return True
         Catch
@@ -255,7 +254,6 @@ Public Class CaricaCataloghiLingua
         Using StreamF As New FileStream(DirCataloghi & indiceLingue.fileLingua(indiceLinguaCorrente), FileMode.Open)
         Dim formatter = New BinaryFormatter
         Me.TmpArchivioLingua = CType(formatter.Deserialize(StreamF), StringheLingua)
-        StreamF.Close()
         End Using
     End Sub
 

@@ -59,7 +59,6 @@ Imports System.Runtime.Serialization.Formatters.Binary
             Using f As New FileStream(nomeCatalogo, FileMode.Open)
             Dim formatter As New BinaryFormatter
             archivi = CType(formatter.Deserialize(f), datiArchivi)
-            f.Close()
             End Using
             erroreCaricamento = False
         Catch

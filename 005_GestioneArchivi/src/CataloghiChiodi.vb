@@ -31,7 +31,6 @@ Public Class CataloghiChiodi
             Using FsS As New FileStream(DirCataloghi & nomeIndice, FileMode.Open)
                 Dim bf As New BinaryFormatter
                 IndiceCataloghi = CType(bf.Deserialize(FsS), ArcIndiceCat)
-                FsS.Close()
             End Using
         Catch ex As FileNotFoundException
         Catch
@@ -92,7 +91,6 @@ Public Class CataloghiChiodi
             Using FsS As New FileStream(DirCataloghi & nomeFileCatalogo, FileMode.Open)
                 Dim bf As New BinaryFormatter
                 ArchivioCatalogi = CType(bf.Deserialize(FsS), ArcCat)
-                FsS.Close()
             End Using
         Catch
             MessageBox.Show("File non trovato o corrotto", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
