@@ -245,7 +245,7 @@ Module Calcolo_caratteristiche
         Dim bs As Boolean = True
         calcolaModuliDepuratiDaForiGenerico.ret = True
         calcolaModuliDepuratiDaForiGenerico.stringaErrore = ""
-        Dim momento_calcolatoX As Single = 0, momento_calcolato As Long = 0
+        Dim momento_calcolato As Long = 0
         Dim Iy As Long, momento_rispetto_asse_forato As Single = 0, momentoForo As Single
         'in momento rispetto all asse forato è il totale dei momenti d'inerzia rispetto agl'assi forati, momentoForo e il momento rispetto
         'all'asse forato di un foro generico. N.B. (momento_rispetto_asse_forato usato senza proprietà dimensionali)
