@@ -16,7 +16,8 @@ Public Class ModuliTests
     Public Sub PiastraForataJy()
         ' piastra 10 × 400, fori d 18 a interasse 60 centrati sull'asse: Jy = s·h³/12 − Σ(s·d³/12 + s·d·y²)
         Dim netto = Function(y() As Double) 10 * 400 ^ 3 / 12 - y.Sum(Function(v) 10 * 18 ^ 3 / 12 + 10 * 18 * v ^ 2)
-        Assert.InRange(Calcolo_caratteristiche.calcolaModuliDepuratiDaForiGenerico(10, 400, 1, 3, 60, 18, 0).Jy, netto({0, 60, -60}) - 1, netto({0, 60, -60}) + 1)
+        Dim dispari = netto({0, 60, -60})
+        Assert.InRange(Calcolo_caratteristiche.calcolaModuliDepuratiDaForiGenerico(10, 400, 1, 3, 60, 18, 0).Jy, dispari - 1, dispari + 1)
         Dim pari = netto({30, -30, 90, -90, 150, -150})
         Assert.InRange(Calcolo_caratteristiche.calcolaModuliDepuratiDaForiGenerico(10, 400, 1, 6, 60, 18, 0).Jy, pari - 1, pari + 1)
     End Sub
