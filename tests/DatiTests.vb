@@ -39,5 +39,9 @@ Partial Public Class CataloghiTest
         lingua.settaLingua = ParametriLingua.lingue.italiano
         ' "|" and the character after it become a line break
         Assert.Equal("non" & vbCrLf & "verificato", lingua.archivioLinguaCorrente.stringheModuli(0).stringhe(2).stringa)
+        ' una lingua che l'indice non ha: l'avviso, poi la prima dell'indice
+        lingua.settaLingua = ParametriLingua.lingue.English
+        chiudiMessaggi(Sub() lingua.settaLingua = ParametriLingua.lingue.Deutsch)
+        Assert.Equal("Anteprima", lingua.archivioLinguaCorrente.stringheModuli(1).stringhe(1).stringa)
     End Sub
 End Class

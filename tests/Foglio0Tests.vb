@@ -117,6 +117,28 @@ Public Class Foglio0Tests
         Assert.Contains(b.lbx_allerta.Items.Cast(Of Object), Function(r) r.ToString.Contains("(d=40| dmin=48)"))
     End Sub
 
+    ''' <summary>
+    ''' Lista dei materiali collegati: l'ultima riga si seleziona; dopo acciaio-legno-acciaio (solo il
+    ''' legno 2) pannello-legno e pannello-legno-pannello rimostrano il legno 1, e il secondo l'angolo 1.
+    ''' </summary>
+    <Fact>
+    Public Sub CombinazioniCollegati()
+        Dim c = scheda0(0)
+        ' chiodi: cinque righe, l'ultima è legno-pannello-legno
+        caricaListaCollagati(c, 4)
+        Assert.Equal(4, c.lst_matCollegati.SelectedIndex)
+        Assert.Equal(ModCalc.tipoCollegati.LegnoPannelloLegno, TmpCollegati)
+
+        ' bulloni: tutte le otto combinazioni, riga = combinazione
+        Dim b = scheda0(4)
+        For Each riga As Integer In {5, 6}
+            b.lst_matCollegati.SelectedIndex = 3
+            b.lst_matCollegati.SelectedIndex = riga
+            Assert.True(b.cmb_legno1.Visible)
+        Next
+        Assert.Equal(str_FormJoint1(3), b.lbl_ang1.Text)
+    End Sub
+
     Private Function gammaNorma(ByVal n As Integer) As Double
         Return If(n = ParametriNormaZenrotec.norme.EC2009_EU, 1.3, 1.5)
     End Function

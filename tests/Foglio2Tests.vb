@@ -67,6 +67,12 @@ Public Class Foglio2Tests
                 Assert.Equal(35355, .connettore(j).ForzaDaM, 0)
             Next
         End With
+
+        ' un perno solo: Jp nullo, il controllo non passa e il calcolo non parte
+        f.txt_Gnc.Text = "1" : f.txt_Gnf.Text = "1"
+        calcoloEseguitoJoint = tipoCalcoloJoint.none
+        calcola(f, "5", "10", "0")
+        Assert.Equal(tipoCalcoloJoint.none, calcoloEseguitoJoint)
     End Sub
 
     <Fact>

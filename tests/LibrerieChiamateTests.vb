@@ -62,6 +62,12 @@ Public Class LibrerieChiamateTests
         Assert.Equal("myP", letto.datiFile.estensione)
         Assert.Equal(_share.tipoCalcoloZenrotec.ALU, letto.datiFile.tipoCalcolo)
         Assert.Equal(12.5F, CType(letto.datiFile.archivio, Ixvalio.Gestione_file.archivioJoint).CodaRondine.Taglio)
+
+        ' un .myP che non contiene un archivio: la lettura non riesce, senza eccezione
+        Using fs As New FileStream(nome, FileMode.Create)
+            Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(fs, New Drawing.Point(1, 2))
+        End Using
+        Assert.False(rispondi(Function() New GestioneFileArchivio(New OpenFileDialog With {.FileName = nome}, stringhe)).datiFile.esito)
     End Sub
 
     <Fact>

@@ -141,6 +141,7 @@
             'lettura del tipo di calcolo
             str = New System.IO.FileStream(nomeFile, IO.FileMode.Open, IO.FileAccess.Read)
             bf = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            bf.Binder = New BinderArchivio
             dato1 = bf.Deserialize(str)
             str.Close()
         Catch
@@ -153,6 +154,7 @@
         tipoCalc = dato1.typeCalc
         str = New System.IO.FileStream(nomeFile, IO.FileMode.Open, IO.FileAccess.Read)
         bf = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        bf.Binder = New BinderArchivio
         dato = bf.Deserialize(str)
         str.Close()
         datiFile.esito = True
@@ -171,5 +173,55 @@
             System.Windows.Forms.MessageBox.Show(str_GestioneFile(3), "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return False
         End If
+    End Function
+End Class
+''' <summary>
+''' Lets BinaryFormatter create only the archive's own types: the root, the types its serialized
+''' fields declare down the tree (into the framework's own classes only for mscorlib's, such as
+''' List), and a class derived from an abstract one declared, such as the Bitmap in an Image field.
+''' Without a root given, the first type of the file, the archive itself, is the root, and it may
+''' not be a framework type.
+''' </summary>
+Public NotInheritable Class BinderArchivio
+    Inherits System.Runtime.Serialization.SerializationBinder
+    Private tipi As HashSet(Of Type)
+    Public Sub New(Optional radice As Type = Nothing)
+        If radice IsNot Nothing Then tipi = raccogliTipi(radice)
+    End Sub
+    Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+        Dim tipo As Type = Type.GetType(typeName & ", " & assemblyName)
+        If tipi Is Nothing AndAlso tipo IsNot Nothing AndAlso Not diSistema(tipo) Then tipi = raccogliTipi(tipo)
+        If tipo Is Nothing OrElse tipi Is Nothing OrElse Not (tipi.Contains(tipo) OrElse tipi.Any(Function(b) b.IsClass AndAlso b.IsAbstract AndAlso b.IsAssignableFrom(tipo))) Then
+            Throw New System.Runtime.Serialization.SerializationException("Tipo non ammesso nell'archivio: " & typeName)
+        End If
+        Return tipo
+    End Function
+    Private Shared Function diSistema(t As Type) As Boolean
+        Return t.Assembly Is GetType(Object).Assembly OrElse t.Assembly.GlobalAssemblyCache
+    End Function
+    Private Shared Function raccogliTipi(radice As Type) As HashSet(Of Type)
+        Dim tipi As New HashSet(Of Type)
+        Dim daVisitare As New Stack(Of Type)
+        daVisitare.Push(radice)
+        While daVisitare.Count > 0
+            Dim t As Type = daVisitare.Pop()
+            If t Is Nothing OrElse Not tipi.Add(t) Then Continue While
+            If t.HasElementType Then daVisitare.Push(t.GetElementType())
+            If t.IsGenericType Then
+                For Each argomento As Type In t.GetGenericArguments()
+                    daVisitare.Push(argomento)
+                Next
+            End If
+            If diSistema(t) AndAlso t.Assembly IsNot GetType(Object).Assembly Then Continue While
+            ' GetFields doesn't return a base class's private fields, so each level is read
+            Dim livello As Type = t
+            While livello IsNot Nothing
+                For Each campo As Reflection.FieldInfo In livello.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly)
+                    If Not campo.IsNotSerialized Then daVisitare.Push(campo.FieldType)
+                Next
+                livello = livello.BaseType
+            End While
+        End While
+        Return tipi
     End Function
 End Class

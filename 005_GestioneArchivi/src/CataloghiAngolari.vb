@@ -298,7 +298,7 @@ Public Class CataloghiAngolari
                 .SpessoreBase = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).spessoreBase
                 .imgAngolare = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).img
                 .XYforiPiccoli = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).ForiAltezza.XYforiPiccoli
-                .XYforiPiccoliParziale = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).ForiBase.XYforiPiccoliParziale
+                .XYforiPiccoliParziale = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).ForiAltezza.XYforiPiccoliParziale
                 .img1ForiTotReportAngolare = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).img1reportAngolare
                 .img2ForiParReportAngolare = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).img2reportAngolare
                 .dxf2DALU = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).dxf2DAngolare

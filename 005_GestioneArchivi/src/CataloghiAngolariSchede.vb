@@ -104,7 +104,7 @@ Public Class CataloghiAngolariSchede
                 Select Case .tipo_ancoraggio
                     Case tipiAncoraggio.null
                         MessageBox.Show("definire tipologia")
-                    Case tipiAncoraggio.angolare
+                    Case tipiAncoraggio.angolare, tipiAncoraggio.piastraFondazione, tipiAncoraggio.piastraPiano
 
                         .denominazioneAngolare = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).denominazioneAngolare
                         .codice = ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(value).codice
@@ -236,7 +236,7 @@ Public Class CataloghiAngolariSchede
             Select Case .tipo_ancoraggio
                 Case tipiAncoraggio.null
                     MessageBox.Show("definire tipologia")
-                Case tipiAncoraggio.angolare
+                Case tipiAncoraggio.angolare, tipiAncoraggio.piastraFondazione, tipiAncoraggio.piastraPiano
                     With ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(indexAngolareCorrente_)
                         Dim ii As Int16 = -1
                         Dim ap As Int16() = Nothing
@@ -271,7 +271,7 @@ Public Class CataloghiAngolariSchede
             Select Case .tipo_ancoraggio
                 Case tipiAncoraggio.null
                     MessageBox.Show("definire tipologia")
-                Case tipiAncoraggio.angolare
+                Case tipiAncoraggio.angolare, tipiAncoraggio.piastraFondazione, tipiAncoraggio.piastraPiano
                     With ArchivioCatalogi.catalogo(indexTipoAngolareCorrente_).Angolare(indexAngolareCorrente_)
                         Dim ap As Int16() = Nothing
                         Dim ii As Int16 = -1

@@ -68,6 +68,7 @@ Public Class ParametriLingua
         Set(ByVal value As lingue)
             linguaCorrente = value
             indiceLinguaCorrente = trovaIndice(linguaCorrente)
+            If indiceLinguaCorrente = -1 Then indiceLinguaCorrente = 0 : linguaCorrente = indiceLingue.lingua(0)
             Dim nomeFileLingua As String = indiceLingue.fileLingua(indiceLinguaCorrente)
 
             Using scambio As New System.IO.FileStream(DirCataloghi + nomeFileLingua, IO.FileMode.Open)

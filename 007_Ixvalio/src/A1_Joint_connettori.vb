@@ -347,7 +347,7 @@ Module A1_Joint_connettori
                 Connessione_out.Materiale_t1 = materiali.acciaio
                 Connessione_out.Materiale_t2 = materiali.legno
                 Connessione_out.MassaVolumetrica_t1 = 0
-                Connessione_out.MassaVolumetrica_t2 = Connessione_out.Legno_1.rk
+                Connessione_out.MassaVolumetrica_t2 = Connessione_out.Legno_2.rk
                 Connessione_out.spessore_acciaio = Connessione_out.t1
                 Connessione_out.spessore_pannello = 0
 

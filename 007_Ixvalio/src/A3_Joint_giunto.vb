@@ -1447,6 +1447,7 @@ Module A3_Joint_giunto
             controlli.attivaControlloPerCambioTesto = True
         Catch
             controlli.attivaControlloPerCambioTesto = True
+            tuttoOK = False
         End Try
         Return tuttoOK
 

@@ -122,11 +122,11 @@ Module Caratteristiche_generali_connessioni
     ''' </summary>
     Public Function definisceCaratteristicheGeneraliInsiemeConnettori(connettori As GeometriaGeneraleConnessioni, angoloMatrice As Single, angoloForza As Single, Materiale As materiali, altroMateriale As materiali, flagPreforo As Boolean, flagSfalsatura As Boolean, tipoPannello As ParametriPannelliEN636_300_312.tipo_GenericoPannello, massaMateriale As Single, elemento As Int16) As GeometriaGeneraleConnessioni
 
-        ' The minimum spacings below depend on d, so a zero diameter is reported and execution
-        ' breaks at Stop.
+        ' The minimum spacings below depend on d, so a zero diameter is reported and the
+        ' connectors are returned as they came.
         If connettori.d = 0 Then
             MessageBox.Show("diametro non definito", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Stop
+            Return connettori
         End If
 
         ' ret is cleared exactly when a message is added after the header entry, so ret = False

@@ -169,9 +169,9 @@ Public Class DistribuzioneAzioniConnettori
     ''' result.
     ''' </summary>
     Public Function definisceCaratteristicheInsiemeConnessione(ByVal connettori As GeomConnessioni, ByVal Htrave As Single) As GeomConnessioni
-        ' Zero diameter halts at the Stop before any geometry is built, because the row factors
-        ' below need d.
-        If connettori.d = 0 Then MessageBox.Show("diametro non definito", "", MessageBoxButtons.OK, MessageBoxIcon.Stop) : Stop
+        ' Zero diameter is reported and the joint returned before any geometry is built, because
+        ' the row factors below need d.
+        If connettori.d = 0 Then MessageBox.Show("diametro non definito", "", MessageBoxButtons.OK, MessageBoxIcon.Stop) : Return connettori
         Dim n As Short
         Dim i, j As Short
         With connettori

@@ -303,6 +303,7 @@ Module GestioneFormPrincipale
 				scheda.lbl_ang2UNI.Text = str_FormJoint1(4)
 				scheda.lbl_ang2.Text = str_FormJoint1(5)
 
+				scheda.cmb_legno1.Visible = True
 				scheda.cmb_legno2.Visible = False
 
 				' With a panel as the first member, the panel type combo and the panel density row
@@ -333,6 +334,7 @@ Module GestioneFormPrincipale
 				scheda.txt_ang_1.Visible = True
 				scheda.txt_ang_1.Text = ""
 				scheda.lbl_ang1UNI.Visible = True
+				scheda.lbl_ang1.Text = str_FormJoint1(3)
 				scheda.lbl_ang2.Visible = False
 
 				scheda.txt_ang_2.Visible = False
@@ -341,6 +343,7 @@ Module GestioneFormPrincipale
 				scheda.lbl_ang2UNI.Text = str_FormJoint1(4)
 				scheda.lbl_ang2.Text = str_FormJoint1(5)
 
+				scheda.cmb_legno1.Visible = True
 				scheda.cmb_legno2.Visible = False
 
 				' With a panel as the second member, the panel rows sit below the timber rows, at
@@ -494,6 +497,7 @@ Module GestioneFormPrincipale
 		If ferramentaGiunto = tipoFerramenta.PernoAcciaio Then
 			scheda.lbl_G5.Visible = True
 			scheda.lbl_G5.Text = "Perni: diametro (d) - lunghezza (lp)"
+			scheda.txt_G5d.Left = 245
 			scheda.txt_G5d.Visible = True : scheda.lbl_G5x.Visible = True : scheda.lbl_G5x.Text = "-" : scheda.txt_G5l.Visible = True : scheda.lbl_G5m.Visible = True
 			scheda.lbl_G6.Visible = False : scheda.txt_G6dr.Visible = False : scheda.lbl_G6m.Visible = False
 
@@ -523,7 +527,7 @@ Module GestioneFormPrincipale
 			scheda.lbl_G5.Visible = True
 			scheda.lbl_G5.Text = "Bulloni: diametro (d) - profondità incasso (pi)"
 			' Reset to 245 on every bolt setup, because tipo 5 moves this box to 317. The pin
-			' branch does not reset it.
+			' branch resets it too.
 			scheda.txt_G5d.Left = 245
 			scheda.txt_G5d.Visible = True : scheda.lbl_G5x.Visible = True : scheda.lbl_G5x.Text = "-" : scheda.txt_G5l.Visible = True : scheda.lbl_G5m.Visible = True
 			scheda.lbl_G6.Visible = True
@@ -649,9 +653,9 @@ Module GestioneFormPrincipale
 		scheda.lst_matCollegati.Tag = collegabile
 		scheda.lst_matCollegatiCLONE.Tag = collegabile
 
-		' The selection is applied only when indice is below Count - 1. Otherwise the list keeps
-		' no selection, because Clear above removed it.
-		If indice < scheda.lst_matCollegati.Items.Count - 1 Then scheda.lst_matCollegati.SelectedIndex = indice
+		' The selection is applied only when indice is a row of the list, up to Count - 1.
+		' Otherwise the list keeps no selection, because Clear above removed it.
+		If indice <= scheda.lst_matCollegati.Items.Count - 1 Then scheda.lst_matCollegati.SelectedIndex = indice
 	End Sub
 
 

@@ -100,6 +100,7 @@ Module Gestione_file
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
         Try
             Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            fo.Binder = New Utility.BinderArchivio(GetType(dati_BMF))
             Dim o As Object = fo.Deserialize(fs)
             ScarpaInternaGlobale = If(o Is Nothing, New dati_BMF(), CType(o, dati_BMF))
         Finally
@@ -119,6 +120,7 @@ Module Gestione_file
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
         Try
             Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            fo.Binder = New Utility.BinderArchivio(GetType(dati_GIUNTO))
             Dim o As Object = fo.Deserialize(fs)
             GIUNTOglobale = If(o Is Nothing, New dati_GIUNTO(), CType(o, dati_GIUNTO))
         Finally
@@ -154,6 +156,7 @@ Module Gestione_file
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
         Try
             Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            fo.Binder = New Utility.BinderArchivio(GetType(dati_BMFStandard))
             Dim o As Object = fo.Deserialize(fs)
             BMFStandard = If(o Is Nothing, New dati_BMFStandard(), CType(o, dati_BMFStandard))
         Finally
@@ -165,6 +168,7 @@ Module Gestione_file
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
         Try
             Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            fo.Binder = New Utility.BinderArchivio(GetType(dati_GIUNTOANGOLARE))
             Dim o As Object = fo.Deserialize(fs)
             GIUNTOANGOLAREglobale = If(o Is Nothing, New dati_GIUNTOANGOLARE(), CType(o, dati_GIUNTOANGOLARE))
         Finally
@@ -176,6 +180,7 @@ Module Gestione_file
         fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
         Try
             Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            fo.Binder = New Utility.BinderArchivio(GetType(dati_ferramentaStandard))
             Dim o As Object = fo.Deserialize(fs)
             ferramentaStandard = If(o Is Nothing, New dati_ferramentaStandard(), CType(o, dati_ferramentaStandard))
         Finally
@@ -1004,6 +1009,7 @@ Module Gestione_file
             Dim listajoint As New archivioJoint
             fs = New System.IO.FileStream(nomeFile, IO.FileMode.Open)
             Dim fo As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            fo.Binder = New Utility.BinderArchivio(GetType(archivioJoint))
             Dim o As Object = fo.Deserialize(fs)
             listajoint = If(o Is Nothing, New archivioJoint(), CType(o, archivioJoint))
             fs.Close()

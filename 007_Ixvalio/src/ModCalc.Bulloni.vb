@@ -133,6 +133,7 @@ Partial Module ModCalc
                         conn.fh2k = 50 * conn.d ^ -0.6 * conn.t2 ^ 0.2
                     Case ParametriPannelliEN636_300_312.tipo_GenericoPannello.fibraGesso
                         ret.stringaRitorno = "Pannello non omologato per questi connettori"
+                        ret.RitornoConnessione = conn
                         ret.ret = False
                         Return ret
                 End Select

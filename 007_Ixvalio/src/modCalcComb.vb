@@ -410,13 +410,12 @@ RiprendiPerR_RR:
         Loop
         End
     End Sub
-    Public Function PermutazioniR(ByVal N As Long, ByVal K As Long) As Boolean
+    Public Function PermutazioniR(ByVal N As Long, ByVal K As Long, ByRef M(,) As Object) As Boolean
         ' Calcola le disposizioni ripetute -permutazioni ripetute
         ' ATTENZIONE !!!
         ' Esegue anche il REDIM
 
         Dim MemoN, S, MemoK, NP As Long
-        Dim M(,) As Object
         On Error GoTo RiprendiPerR
         'L'output dell'array M è orientato verticalmente
         NP = Vnk(N, K)
