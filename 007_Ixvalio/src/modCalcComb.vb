@@ -129,10 +129,9 @@ RiprendiCnk:
 
 
     End Function
-    Public Function CombinazioniS(ByVal N As Long, ByVal K As Long) As Boolean
+    Public Function CombinazioniS(ByVal N As Long, ByVal K As Long, ByRef M(,) As Object) As Boolean
         On Error GoTo RiprendiCS
         Dim MemoN, R, P, NumComb As Long
-        Dim M(,) As Object
         ' The table uses rows 1..NumComb and columns 1..K. Index 0 is left unused.
         NumComb = Cnk(N, K)
         ReDim M(NumComb, K)
@@ -175,10 +174,9 @@ RiprendiCS:
         Next
 
     End Function
-    Public Function DisposizioniS_V(ByVal N As Long, ByVal K As Long) As Boolean
+    Public Function DisposizioniS_V(ByVal N As Long, ByVal K As Long, ByRef M(,) As Object) As Boolean
         ' Variazioni semplici di n classe r
         Dim R, MemoN, P, T, S, Colonne, Righe, ColFinali, RK, NumDisp, Scelte As Long
-        Dim M(,) As Object
 
         On Error GoTo RiprendiDisS_V
         NumDisp = Dnk(N, K)
@@ -244,10 +242,9 @@ RiprendiDisS_V:
         End If
     End Function
 
-    Public Function DisposizioniS(ByVal N As Long, ByVal K As Long) As Boolean
+    Public Function DisposizioniS(ByVal N As Long, ByVal K As Long, ByRef M(,) As Object) As Boolean
         'Calcolo le disposizioni senza ripetizioni E trovando un algoritmo elegante
         Dim MemoN, RK, S, T, TempN, Colonne, Righe, ColFinali, R, NumDisp, Scelte As Long
-        Dim M(,) As Object
 
         On Error GoTo RiprendiDisS
         NumDisp = Dnk(N, K)
